@@ -1,0 +1,12 @@
+namespace GetuGamen
+{
+    /// <summary>
+    /// Has no members.
+    /// </summary>
+    class OutputItem
+    {
+        public OutputItem()
+        {
+        }
+    }
+}

@@ -1,0 +1,2 @@
+Partial Class kenshinMessageDataSet
+End Class

@@ -1,0 +1,73 @@
+Option Strict Off
+Option Explicit On
+Module kenshin_zip
+    Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    ' 送り先保険者のフォルダパス(dir)を選択したオブジェクト
+    Public Function MakeKenshinPathArray() As Collection
+        Dim PathArray As New Collection
+        Dim hokenshaName As Object
+
+        For Each hokenshaName In kenshin2.hokenshaListSelectedItems
+            ' Paths follow selection order; each selected name is the key into createdFolders.
+            PathArray.Add(kenshin2.createdFolders.Item(hokenshaName))
+        Next
+
+        MakeKenshinPathArray = PathArray
+    End Function
+    ' フォルダからアーカイブ
+    Public Function MakeKenshinZipArchive(ByVal zipRootPath As String, ByVal FolderPath As String) As Integer
+        Dim FileCount As Integer
+        Dim fs As Object
+        Dim NameSpacefolder As Object
+        Dim ZipFileName As String
+        Dim ZipFile As Object
+        Dim ReturnGetAbsolutePathName As String
+
+        Dim Res2013 As Integer
+        Dim shellframe As Object
+
+        fs = CreateObject("Scripting.FileSystemObject")
+        shellframe = CreateObject("Shell.Application")
+
+        FolderPath = fs.GetAbsolutePathName(FolderPath)
+
+        ' zipRootPath needs a trailing separator, e.g. "C:\out\" & "A001" gives "C:\out\A001.zip".
+        ZipFileName = zipRootPath & fs.GetFileName(FolderPath) & ".zip"
+
+        If fs.FileExists(ZipFileName) Then
+            Res2013 = MsgBox("アーカイブファイル(" & ZipFileName & ")が既に存在しています。上書きしてよろしいですか？", _
+                             vbYesNo)
+            If Res2013 = vbNo Then
+                ' Declining keeps the existing archive and returns 0.
+                Exit Function
+            Else
+                Call fs.DeleteFile(ZipFileName)
+            End If
+        End If
+
+        ZipFile = fs.CreateTextFile(ZipFileName, True)
+        ' A 22-byte empty end-of-central-directory record, so Shell opens the file as an empty zip
+        ' folder.
+        ZipFile.Write("PK" & Chr(5) & Chr(6) & New String(Chr(0), 18))
+        ZipFile.Close()
+        ZipFile = Nothing
+        On Error Resume Next
+        NameSpacefolder = shellframe.Namespace(ZipFileName)
+        On Error GoTo 0
+        If NameSpacefolder Is Nothing Then
+            MakeKenshinZipArchive = -1
+            Exit Function
+        End If
+
+        ReturnGetAbsolutePathName = fs.GetAbsolutePathName(FolderPath)
+
+        FileCount = NameSpacefolder.Items.count
+        NameSpacefolder.CopyHere(shellframe.Namespace(ReturnGetAbsolutePathName))
+        ' CopyHere returns before the copy completes, so wait a fixed 5 seconds and then pump
+        ' messages.
+        Sleep(5000)
+        Call System.Windows.Forms.Application.DoEvents()
+        MakeKenshinZipArchive = 0
+    End Function
+
+End Module
