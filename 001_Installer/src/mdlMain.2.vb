@@ -597,7 +597,7 @@ Partial Module mdlMain
                             sqls = sr.ReadToEnd().Split("/")
                         End Using
 
-                        For Each sql In sqls
+                        For Each sql As String In sqls
                             If String.IsNullOrEmpty(sql.Trim()) = False Then    '空行はスキップ
                                 Using cmd As New OleDb.OleDbCommand(sql, cn)
                                     Log.Write("[SQL] " + cmd.CommandText)
