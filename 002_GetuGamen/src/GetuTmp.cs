@@ -4,7 +4,6 @@ using System.Text;
 using System.IO;
 
 using GetuGamen.Forms;
-using DrNameSpace;
 using System.Collections.ObjectModel;
 
 namespace GetuGamen

@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using System.Data.Odbc;
-using DPCEFGDecode;
 
 namespace GetuGamen
 {
@@ -181,7 +180,7 @@ namespace GetuGamen
             if (DrsIni.Settings.YAKKYOKU == 1 && this.hosp != other.hosp)
                 return this.hosp - other.hosp;
             if (IsDPC() != other.IsDPC())
-                return IsDPC() ? 1 : 0;
+                return IsDPC() ? 1 : -1;
             else if (ShinryoTsuki != other.ShinryoTsuki)
                 return ShinryoTsuki.GetHashCode() - other.ShinryoTsuki.GetHashCode();
             return pidnum - other.pidnum;
@@ -233,7 +232,7 @@ namespace GetuGamen
         public void ChangeYamanashi()
         {
             bIsYamanashiFukusha = true;
-            if(kind == YoushiKind.KOKUHO)
+            if(kind == YoushiKind.KOKUHO_KOUKI)
                 kind = YoushiKind.KOKUHO_YAMANASHI;
             else if (kind == YoushiKind.SHAHO)
                 kind = YoushiKind.SHAHO_YAMANASHI;
@@ -432,10 +431,10 @@ namespace GetuGamen
                     if (yoshi != null)
                         ysl.Add(yoshi);
                     PaperNameTable ny = PaperNameTable.GetPaperNameTable(re.PaperId, re.ShinryoTsuki);
-                    yoshi = new YoushiItem(ny.PaperName);
+                    yoshi = new YoushiItem(ny != null ? ny.PaperName : re.PaperId.ToString());
                     // Later entries are compared with the form id from the name table, not with
                     // re.PaperId.
-                    paperid_old = ny.PaperId;
+                    paperid_old = ny != null ? ny.PaperId : re.PaperId;
                 }
                 yoshi.AddRecept(re);
 

@@ -8,7 +8,6 @@ using System.Runtime.InteropServices;
 using System.Text;
 using System.Data.OleDb;
 using drsdiag;
-using drskaika;
 
 namespace GetuGamen
 {
@@ -3002,7 +3001,7 @@ namespace GetuGamen
                     }
                 }
             }
-
+            pantb.CloseDB();
         }
 
         /// <summary>

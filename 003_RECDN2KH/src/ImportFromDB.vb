@@ -1381,9 +1381,9 @@ ErrReturn1:
                                 'phasedb用編集
                                 Select Case strFldTyp
                                     Case "C"
-                                        strStr = CutString(StRecord, Chr$(34))    '最初の""切り出し
-                                        strFldVal = CutString(StRecord, Chr$(34))   '次の""切り出し
-                                        strFldVal = TrimChar(strFldVal, Chr$(34))   '目的の""に囲まれた情報さえも文字列"01"の取り出し
+                                        strStr = CutString(StRecord, Chr(34))    '最初の""切り出し
+                                        strFldVal = CutString(StRecord, Chr(34))   '次の""切り出し
+                                        strFldVal = TrimChar(strFldVal, Chr(34))   '目的の""に囲まれた情報さえも文字列"01"の取り出し
                                         strStr = CutString(StRecord, ",")                 '読み飛ばし
                                         If strFldVal = "" Then
                                             strFldVal = " "
@@ -1403,9 +1403,9 @@ ErrReturn1:
                                 'dBASE3用編集
                                 Select Case strFldTyp
                                     Case "C"
-                                        strStr = CutString(StRecord, Chr$(34))    '最初の""切り出し
-                                        strFldVal = CutString(StRecord, Chr$(34))   '次の""切り出し
-                                        strFldVal = TrimChar(strFldVal, Chr$(34))   '目的の""に囲まれた情報さえも文字列"01"の取り出し
+                                        strStr = CutString(StRecord, Chr(34))    '最初の""切り出し
+                                        strFldVal = CutString(StRecord, Chr(34))   '次の""切り出し
+                                        strFldVal = TrimChar(strFldVal, Chr(34))   '目的の""に囲まれた情報さえも文字列"01"の取り出し
                                         strStr = CutString(StRecord, ",")                 '読み飛ばし
                                         If strFldVal = "" Then
                                             strFldVal = " "
@@ -1747,9 +1747,9 @@ NextDbRecord:
                                 'phasedb用編集
                                 Select Case strFldTyp
                                     Case "C"
-                                        strWkStr = CutString(StRecord, Chr$(34))    '最初の""切り出し
-                                        strFldVal = CutString(StRecord, Chr$(34))   '次の""切り出し
-                                        strFldVal = TrimChar(strFldVal, Chr$(34))   '目的の""に囲まれた情報さえも文字列"01"の取り出し
+                                        strWkStr = CutString(StRecord, Chr(34))    '最初の""切り出し
+                                        strFldVal = CutString(StRecord, Chr(34))   '次の""切り出し
+                                        strFldVal = TrimChar(strFldVal, Chr(34))   '目的の""に囲まれた情報さえも文字列"01"の取り出し
                                         strWkStr = CutString(StRecord, ",")                 '読み飛ばし
                                         If strFldVal = "" Then
                                             strFldVal = " "
@@ -1766,9 +1766,9 @@ NextDbRecord:
 
                                 Select Case strFldTyp
                                     Case "C"
-                                        strWkStr = CutString(StRecord, Chr$(34))    '最初の""切り出し
-                                        strFldVal = CutString(StRecord, Chr$(34))   '次の""切り出し
-                                        strFldVal = TrimChar(strFldVal, Chr$(34))   '目的の""に囲まれた情報さえも文字列"01"の取り出し
+                                        strWkStr = CutString(StRecord, Chr(34))    '最初の""切り出し
+                                        strFldVal = CutString(StRecord, Chr(34))   '次の""切り出し
+                                        strFldVal = TrimChar(strFldVal, Chr(34))   '目的の""に囲まれた情報さえも文字列"01"の取り出し
                                         strWkStr = CutString(StRecord, ",")                 '読み飛ばし
                                         If strFldVal = "" Then
                                             strFldVal = " "
@@ -2309,14 +2309,14 @@ NextDbRecord:
         Dim pos As Integer
         Dim i As Integer
         CutStringDoubleQuotation = ""
-        pos = InStr(1, str, Chr$(34), vbBinaryCompare)
+        pos = InStr(1, str, Chr(34), vbBinaryCompare)
         If pos = 0 Then
             CutStringDoubleQuotation = str
             str = ""
         Else
             i = pos + 1
-            Do Until StrComp(Mid$(str, i, 1), Chr$(44), vbBinaryCompare) = 0 Or StrComp(Mid$(str, i, 1), Chr$(34), vbBinaryCompare) = 0
-                i = InStr(i, str, Chr$(34), vbBinaryCompare)
+            Do Until StrComp(Mid$(str, i, 1), Chr(44), vbBinaryCompare) = 0 Or StrComp(Mid$(str, i, 1), Chr(34), vbBinaryCompare) = 0
+                i = InStr(i, str, Chr(34), vbBinaryCompare)
                 If i = 0 Then Exit Do
                 pos = i
                 i = i + 1
@@ -2358,7 +2358,7 @@ NextDbRecord:
         Dim secondDir As String
 
         cwd = System.IO.Directory.GetCurrentDirectory()
-        firstDir = Left$(cwd, 3)
+        firstDir = Left$(cwd, If(cwd.StartsWith("/"), 1, 3))
         secondDir = firstDir & "drs\win3\"
         ChDrive(firstDir)
         ChDir(secondDir)

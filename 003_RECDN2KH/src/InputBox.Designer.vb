@@ -1,4 +1,4 @@
-Partial Class InputBox
+Partial Class InputBoxForm
     Inherits System.Windows.Forms.Form
 
     'フォームが Dispose されるときに、コンポーネントリストをクリーンアップするために、

@@ -1,4 +1,4 @@
-Public Class InputBox
+Public Class InputBoxForm
 
     Public Sub New()
         MyBase.New()

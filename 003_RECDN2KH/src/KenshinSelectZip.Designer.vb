@@ -1,4 +1,4 @@
-Partial Class KenshinSelectZip
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class KenshinSelectZip
     Inherits System.Windows.Forms.Form
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。

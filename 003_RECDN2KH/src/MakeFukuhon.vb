@@ -40,11 +40,11 @@ FDisk:
     Public Function MakefukuhonFD2(ByVal FolderPath As String, ByVal FileName As String) As Integer
 
         Dim idx As Integer = 0
-        Dim dlgbox As InputBox
+        Dim dlgbox As InputBoxForm
         Dim newpath As String
         Dim i As Integer
 Retry:
-        dlgbox = New InputBox
+        dlgbox = New InputBoxForm
         dlgbox.info.Text = "副本の出力先を指定してください。" & vbCrLf & "副本を作成しない場合は「キャンセル」をクリックしてください。"
         dlgbox.tbFilePath.Text = FolderPath
         ' Cleared so the wait loop below blocks until this dialog, including one reopened by

@@ -7,4 +7,8 @@ Public Enum OutputUKEOption
     OutputFile = 1
     ''' <summary>「UKEファイル出力状況ダイアログ」を非表示</summary>
     NoShowWindow = 2
+    ''' <summary>メッセージボックスを出さない（ImportFromDB.bNoMsg）</summary>
+    BIT_BIKKURI_NO_MSSAGE = 4
+    ''' <summary>エラーチェック結果の一覧を ErrorReport_MakeFD.csv にも出力</summary>
+    BIT_OUTPUT_DG_TO_CSV = 8
 End Enum

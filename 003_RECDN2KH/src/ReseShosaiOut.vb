@@ -119,7 +119,7 @@ Public Class ReseShosaiOut
         End If
         'Recednのデータベースに接続する
         Dim strConn As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-                                "Data Source=\torvilio\win3\recdn2kh.mdb"
+                                "Data Source=\drs\win3\recdn2kh.mdb"
         Dim cn As New OleDbConnection(strConn)
         cn.Open()
 
@@ -188,7 +188,7 @@ Public Class ReseShosaiOut
                         ' KU_TANNI must hold at least four characters after trimming quotes, or
                         ' Substring throws.
                         tanni = tanni.Substring(0, 4)
-                        tanni_char = TORVILIOGetTanniChar(tanni)
+                        tanni_char = ReceiptShosai.DRSGetTanniChar(tanni)
                         ' An empty buf(1) keeps 診療識別 from an earlier line, so continuation lines
                         ' are matched against the last code seen.
                         If buf(1) <> "" Then
@@ -250,7 +250,7 @@ Public Class ReseShosaiOut
                         tanni = GetName(records, "KU_TANNI")
                         tanni = TrimChar(tanni, """")
                         tanni = tanni.Substring(0, 4)
-                        tanni_char = TORVILIOGetTanniChar(tanni)
+                        tanni_char = ReceiptShosai.DRSGetTanniChar(tanni)
                         If buf(1) <> "" Then
                             ku_ncode = buf(1)
                         End If
@@ -307,7 +307,7 @@ Public Class ReseShosaiOut
                         tanni = GetName(records, "KU_TANNI")
                         tanni = TrimChar(tanni, """")
                         tanni = tanni.Substring(0, 4)
-                        tanni_char = TORVILIOGetTanniChar(tanni)
+                        tanni_char = ReceiptShosai.DRSGetTanniChar(tanni)
                         If buf(1) <> "" Then
                             ku_ncode = buf(1)
                         End If

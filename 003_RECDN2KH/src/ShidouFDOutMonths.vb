@@ -14,7 +14,7 @@ Public Class ShidouFDOutMonths
 #End Region
 
     Private Declare Function TORVILIOGetProfileInt Lib "cdrs_ini.dll" Alias _
-                "TORVILIO_GetProfileInt" _
+                "DRS_GetProfileInt" _
                 (ByVal FileName As String, ByVal AppName As String, _
                 ByVal KeyName As String, ByVal Def As Integer) As Integer
 
@@ -43,7 +43,7 @@ Public Class ShidouFDOutMonths
         ' ミニマム主義が正しいかどうかは分からないけど
         ' アクセスからSIMONTHandSEMONTHテーブルを削除
         sel_con = New OleDb.OleDbConnection _
-                ("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=\torvilio\win3\recdn2kh.mdb")
+                ("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=\drs\win3\recdn2kh.mdb")
         sel_con.Open()
         sqlstr = "SELECT * FROM SIMONTHandSEMONTH"
         sqlcmd = sel_con.CreateCommand()
@@ -92,7 +92,7 @@ Public Class ShidouFDOutMonths
         Dim strWhere As String = "提出先番号 = "
         Dim item As Object
 
-        Co = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=\torvilio\win3\recdn2kh.mdb")
+        Co = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=\drs\win3\recdn2kh.mdb")
         Co.Open()
 
         For Each item In kenshin2.hokenshaListSelectedItems
@@ -174,7 +174,7 @@ Datasource_err:
         End If
 
         sel_con = New OleDb.OleDbConnection _
-            ("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=\torvilio\win3\recdn2kh.mdb")
+            ("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=\drs\win3\recdn2kh.mdb")
         sel_con.Open()
 
         sqlstr = "SELECT * FROM SIMONTHandSEMONTH WHERE 計算年月 = ?;"
@@ -230,7 +230,7 @@ Datasource_err:
         Dim tmp_row_collection As DataRowCollection
 
         sqlstr = "SELECT * FROM SIMONTHandSEMONTH"
-        src = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=\torvilio\win3\recdn2kh.mdb"
+        src = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=\drs\win3\recdn2kh.mdb"
         adp = New OleDb.OleDbDataAdapter(sqlstr, src)
 
         ds = New DataSet
@@ -286,7 +286,7 @@ Datasource_err:
             Exit Sub
         End If
 
-        Co = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=\torvilio\win3\recdn2kh.mdb")
+        Co = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=\drs\win3\recdn2kh.mdb")
         Co.Open()
         ' Error rows from the previous run are removed first, so the report opened by
         ' Msgbox_done_New shows only this run's errors.
@@ -533,7 +533,7 @@ Err_Button18_Click:
     ''' </summary>
     Private Sub MakeMonthsList(ByRef strHdrDB() As String, ByRef strMsDB() As String, ByVal lCountMonth As Integer)
 
-        Dim m_Connection As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=\torvilio\win3\recdn2kh.mdb")
+        Dim m_Connection As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=\drs\win3\recdn2kh.mdb")
 
         'データベース接続
         m_Connection.Open()

@@ -15,7 +15,7 @@ Partial Module WriteDetailRecord
         Dim rec_str As String
 
         Dim rs_mult As OleDbDataReader
-        Dim rs_Kanja As OleDbDataReader
+        Dim rs_Kanja As ADODB.Recordset
         Dim sel_mult_command As String
         Dim ASIYAC5 As String
         Dim strKarimonth As String

@@ -1,10 +1,6 @@
 Partial Module kenshin2
 
 
-    ''' <summary>
-    ''' A path starting with a backslash is resolved against the current drive of the process.
-    ''' </summary>
-    Public Const RECDN2KH_PATH As String = "\torvilio\win3\recdn2kh.mdb"
 
     Public Sub CreateKenshinJohoXMLFile(ByVal kanjanum As String, ByVal SIMONTH As String, ByVal path As String)
         Dim i As Integer
@@ -200,10 +196,10 @@ Partial Module kenshin2
         '08/10/01 メタボ年齢改修(S)
         '厚生年金被保除者退職の扱いは、本人が請求書を提出するため、考慮する必要はない。
         '関連としては、操作メニューの[65歳より国保、社保切換(0に限る、）]は使用する。
-        mflg = TORVILIOGetProfileInt("torvilio.ini", "getu", "TokuteiKenshin_65SaiKirikae", 1)
+        mflg = DRSGetProfileInt("drs.ini", "getu", "TokuteiKenshin_65SaiKirikae", 1)
         ' Both flags default to 1, so a missing key turns the 65 split on. The function returns 20
         ' unconditionally only when both keys are set to a value other than 1.
-        kflg = TORVILIOGetProfileInt("torvilio.ini", "nb1", "TokuteiKenshin_65SaiKirikae", 1)
+        kflg = DRSGetProfileInt("drs.ini", "nb1", "TokuteiKenshin_65SaiKirikae", 1)
 
         '-- 年齢により社保・国保を切り替えない。（全て30歳以上）
         If mflg = 1 Or kflg = 1 Then

@@ -5,7 +5,6 @@ Imports Microsoft.VisualBasic.Compatibility
 
 Partial Module kenshin2
 
-    Public Const ConnStr = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & RECDN2KH_PATH
 
     '問診項目
     Public Function AddEntryBlocks_kinou(ByVal kanjanum As String, ByVal SIMONTH As String) As Integer

@@ -57,7 +57,6 @@ Partial Module kenshin2
     ''' ConnStr repeats this path, so the two must change together.
     ''' </summary>
     Public Const RECDN2KH_PATH As String = "\drs\win3\recdn2kh.mdb"
-    Public Const ConnStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=\drs\win3\recdn2kh.mdb"
     Private pathTemplate As String
     Private pathTemplateKessai As String
     Private pathTemplateKoukanyo As String

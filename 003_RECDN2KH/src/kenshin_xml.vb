@@ -35,11 +35,11 @@ Module kenshin_xml
     End Structure
     Public Declare Sub MoveMemory Lib "kernel32" Alias "RtlMoveMemory" (ByRef dest As VS_FIXEDFILEINFO, ByVal Source As IntPtr, ByVal length As Integer)
 
-    Function SearchXMLItemEx(ByVal ItemName As String, ByRef parentNodeList) As Object
+    Function SearchXMLItemEx(ByVal ItemName As String, ByRef parentNodeList As Object) As Object
         SearchXMLItemEx = SearchXMLItem2(ItemName, parentNodeList)
     End Function
 
-    Private Function SearchXMLItem(ByVal ItemName As String, ByRef parentNodeList) As Object
+    Private Function SearchXMLItem(ByVal ItemName As String, ByRef parentNodeList As Object) As Object
         For Each Item In parentNodeList
             If ComStr(Item.TagName, ItemName) Then
                 SearchXMLItem = Item
@@ -49,7 +49,7 @@ Module kenshin_xml
         SearchXMLItem = Nothing
     End Function
 
-    Private Function SearchXMLItem2(ByVal ItemName As String, ByRef parentNodeList) As Object
+    Private Function SearchXMLItem2(ByVal ItemName As String, ByRef parentNodeList As Object) As Object
         For Each Item In parentNodeList
             ' baseName is the name without any prefix. Case is ignored, the first match wins, and
             ' no match gives Nothing.
@@ -194,7 +194,7 @@ ErrorHandle:
         GetSingleNode = gXMLDoc.selectSingleNode(xpath)
     End Function
 
-    Function CreateNode(ByVal parent, ByVal name As String)
+    Function CreateNode(ByVal parent As Object, ByVal name As String)
         Dim obj, Node
 
         ' Node type 1 is an element, and it takes the parent's namespace. The line breaks around
@@ -208,7 +208,7 @@ ErrorHandle:
     End Function
 
 
-    Function CreateNodeBefore(ByVal trgt, ByVal name As String)
+    Function CreateNodeBefore(ByVal trgt As Object, ByVal name As String)
         Dim obj, Node
         Dim ptte
 
@@ -222,7 +222,7 @@ ErrorHandle:
 
     End Function
 
-    Function CreateNodeAfter(ByVal trgt, ByVal name As String)
+    Function CreateNodeAfter(ByVal trgt As Object, ByVal name As String)
         Dim obj, Node
         Dim ptte
 
@@ -241,7 +241,7 @@ ErrorHandle:
 
     End Function
 
-    Sub SetNodeText(ByVal node, ByVal data As String)
+    Sub SetNodeText(ByVal node As Object, ByVal data As String)
         Dim txtnode
         txtnode = gXMLDoc.CreateTextNode(data)
 
@@ -249,7 +249,7 @@ ErrorHandle:
         node.appendChild(txtnode)
     End Sub
 
-    Sub SetNodeAttribute(ByVal node, ByVal name As String, ByVal data As String)
+    Sub SetNodeAttribute(ByVal node As Object, ByVal name As String, ByVal data As String)
         Dim objattr
 
         objattr = gXMLDoc.createAttribute(name)

@@ -863,8 +863,8 @@ namespace GetuGamen.Forms
 
       public void SetNdxIsKobetu(bool b)
       {
-         this.ucKami.SetNdxIsSoukatu(true);
-         this.ucFDMO.SetNdxIsSoukatu(true);
+         this.ucKami.SetNdxIsKanjaShitei(true);
+         this.ucFDMO.SetNdxIsKanjaShitei(true);
       }
 
       public void SetNdxIsSoukatu(bool b)

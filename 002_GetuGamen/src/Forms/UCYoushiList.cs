@@ -11,9 +11,6 @@ using System.Data;
 
 using System.Threading;
 
-using DRS.KokuhoRece;
-using DrsRece;
-using QkanSub;
 
 namespace GetuGamen.Forms
 {
@@ -1823,6 +1820,10 @@ namespace GetuGamen.Forms
         public void SetNdxIsSeikyusyo(bool bNdxIsSeikyusyo)
         {
             this.bNdxIsSeikyusyo = bNdxIsSeikyusyo;
+        }
+        public void SetNdxIsKanjaShitei(bool bNdxIsKanjaShitei)
+        {
+            this.bNdxIsKanjaShitei = bNdxIsKanjaShitei;
         }
 
         private void dgvInput_CellValueChanged(object sender, DataGridViewCellEventArgs e)
