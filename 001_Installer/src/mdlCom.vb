@@ -78,9 +78,10 @@ Module mdlCom
             Return os.Platform.ToString() & " " & strVer
         End Function
 
-        ' Windows 2000 / 98 / ME only: what it adds is not known from the first commit.
+        ' CheckOs calls this on Windows 2000 / 98 / ME only, where .NET Framework 4.8 does not run, so it is never
+        ' reached: it adds nothing, and CheckOs logs CHECK_OS = NG.
         Public Shared Function AddRegistryKey() As Boolean
-            Throw New NotImplementedException("17")
+            Return False
         End Function
     End Class
 End Module

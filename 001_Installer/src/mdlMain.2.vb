@@ -205,9 +205,9 @@ Partial Module mdlMain
                     Using dr As OleDb.OleDbDataReader = cmd.ExecuteReader()
                         ' The record with KU_ID0B1 '00' and KU_NCODE0I2 0 must exist after the
                         ' rebuild. Without it the master update is stopped and False is returned.
-                        ' The message box waits for the user.
+                        ' The message box waits for the user (not in an automatic run).
                         If dr.HasRows = False Then
-                            MessageBox.Show("KUSURI_DBFに有効期間レコードが存在しません。マスタ更新を中止します。")
+                            If gblnAutoExecute = False Then MessageBox.Show("KUSURI_DBFに有効期間レコードが存在しません。マスタ更新を中止します。")
                             Return blnRet
                         End If
                     End Using
@@ -252,6 +252,7 @@ Partial Module mdlMain
     ''' update server folder and adds a Start-menu shortcut. Errors are logged, not raised.
     ''' </summary>
     Private Sub prepareBrainsUpdateDownloader()
+        If gblnAutoExecuteUpdAgentNo = True Then Log.Write("/noupdagent : BRAINSファイル更新ダウンローダの事前準備なし") : Exit Sub
 
         Try
             Dim brainsUpdDirAtAppDir = gstrAppPath & "\BRAINSファイル更新ダウンローダ"
@@ -500,6 +501,7 @@ Partial Module mdlMain
                                 End Using
                             End If
                         Loop
+                        blnRet = True
                     End Using
                 End Using
             End Using
@@ -550,7 +552,7 @@ Partial Module mdlMain
 
             '実行すべきSQLファイル探し
             Dim files() As String = Directory.GetFiles(strDir, "*.sql", SearchOption.AllDirectories)
-            If files Is Nothing Then
+            If files.Length = 0 Then
                 Log.Write("SQLファイルなしなのでスキップ")
                 blnRet = True
                 Exit Try

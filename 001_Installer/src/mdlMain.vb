@@ -221,7 +221,7 @@ Partial Module mdlMain
             If gstrErr <> "" Then
                 Log.Write("-----     エラーが発生した処理     -----")
                 Log.Write(gstrErr)
-                MessageBox.Show(frmMain, "更新は完了しましたが、一部以下のエラーが発生しています。" & vbCrLf & _
+                If auto = False Then MessageBox.Show(frmMain, "更新は完了しましたが、一部以下のエラーが発生しています。" & vbCrLf & _
                                 "お手数ですが、jaltebexまでご連絡下さい。" & vbCrLf & vbCrLf & _
                                 "-----     ↓エラーが発生した処理     -----" & vbCrLf & _
                                 gstrErr & vbCrLf & _
@@ -279,6 +279,8 @@ Partial Module mdlMain
 
             bRtn = True
         Catch ex As Exception
+            frmMain.btnStart.Enabled = True
+            frmMain.btnEnd.Enabled = True
             Call comfn.MessageBoxShow(ex.Message, _
                                       "Main()", _
                                       MessageBoxButtons.OK, _

@@ -26,17 +26,17 @@ Public Class MainCheckTests
         Directory.Delete(root, True)
     End Sub
 
-    Private Sub WriteInstallerXml(ParamArray keys As String())
+    Private Sub WriteInstallerXml(folder As String, ParamArray keys As String())
         Dim xml As New StringBuilder("<?xml version=""1.0"" encoding=""utf-8""?>" & vbCrLf & "<Installer>" & vbCrLf)
         For i As Integer = 0 To keys.Length - 1 Step 2
             xml.AppendFormat("  <{0}>{1}</{0}>" & vbCrLf, keys(i), keys(i + 1))
         Next
-        File.WriteAllText(installerXml, xml.Append("</Installer>" & vbCrLf).ToString(), New UTF8Encoding(False))
+        File.WriteAllText(Path.Combine(folder, "Installer.xml"), xml.Append("</Installer>" & vbCrLf).ToString(), New UTF8Encoding(False))
     End Sub
 
-    ''' <summary>Runs Installer.exe with the arguments; gives its exit code and installer.log.</summary>
-    Private Function RunInstaller(arguments As String, ByRef log As String) As Integer
-        Dim start As New ProcessStartInfo(Path.Combine(cd, "Installer.exe"), arguments)
+    ''' <summary>Runs Installer.exe (of the folder exeDir, else of cd) with the arguments; gives its exit code and installer.log.</summary>
+    Private Function RunInstaller(arguments As String, ByRef log As String, Optional exeDir As String = Nothing) As Integer
+        Dim start As New ProcessStartInfo(Path.Combine(If(exeDir, cd), "Installer.exe"), arguments)
         start.UseShellExecute = False
         start.EnvironmentVariables("TMPDIR") = root
         start.EnvironmentVariables("MONO_IOMAP") = "all"
@@ -50,7 +50,7 @@ Public Class MainCheckTests
     <Fact>
     Public Sub StartButtonRunsTheChecksInOrder()
         File.WriteAllText(Path.Combine(drs, "Installer4.log"), "", sjis)
-        WriteInstallerXml("INSTALLER_VERSION", "5", "EXIST_DRS_DRIVE", "1", "EXIST_CD_DRIVE", "0",
+        WriteInstallerXml(cd, "INSTALLER_VERSION", "5", "EXIST_DRS_DRIVE", "1", "EXIST_CD_DRIVE", "0",
                           "EXIST_DBMAN_PROCESS", "1", "CHECK_LAST_INSTALLER", "1",
                           "CHECK_PROCESS", "1", "CHECK_PROCESS_FILES", "NOSUCH1.exe | NOSUCH2.exe",
                           "CHECK_OS", "0", "CHECK_SPREAD", "0", "CHECK_OFFICE", "0", "EXEC_BACKUP", "1")
@@ -84,8 +84,10 @@ Public Class MainCheckTests
             at = found
         Next
         Assert.True(Directory.Exists(drs & Format(Now, "yyyyMMdd")))
-        ' the update steps after the checks are issue 17's: the run stops there and says so
-        Assert.Equal({"Main()"}, dialogs.ToArray())
+        ' the steps (all off here) run to the end: the only message is the missing HOKEN.INI, and 開始 is back on
+        Assert.Contains("EXEC_COPY = SKIP", String.Join(vbLf, lines))
+        Assert.Equal({form.Text}, dialogs.ToArray())
+        Assert.True(form.btnStart.Enabled)
     End Sub
 
     <Fact>
@@ -100,7 +102,7 @@ Public Class MainCheckTests
     <Fact>
     Public Sub AnUpdatedDrsFolderFromTheCommandLineEndsTheRun()
         File.WriteAllText(Path.Combine(drs, "Installer5.log"), "", sjis)
-        WriteInstallerXml("INSTALLER_VERSION", "5", "EXIST_DRS_DRIVE", "1")
+        WriteInstallerXml(cd, "INSTALLER_VERSION", "5", "EXIST_DRS_DRIVE", "1")
         Dim log As String = Nothing
         Assert.Equal(1, RunInstaller("/auto /drsdir=" & drs, log))
         Assert.Contains("EXIST_DRS_DRIVE = " & drs & " ", log)
@@ -111,7 +113,7 @@ Public Class MainCheckTests
     <Fact>
     Public Sub ARunningProgramNamedInCheckProcessFilesEndsTheRun()
         ' Installer.exe itself is running while it checks
-        WriteInstallerXml("INSTALLER_VERSION", "5", "EXIST_DRS_DRIVE", "1", "CHECK_PROCESS", "1",
+        WriteInstallerXml(cd, "INSTALLER_VERSION", "5", "EXIST_DRS_DRIVE", "1", "CHECK_PROCESS", "1",
                           "CHECK_PROCESS_FILES", "NOSUCH1.exe|Installer.exe")
         Dim log As String = Nothing
         Assert.Equal(1, RunInstaller("/auto /drsdir=" & drs, log))
