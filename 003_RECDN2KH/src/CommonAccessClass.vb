@@ -108,8 +108,12 @@ Public Module CommonAccessClass
                 Dim viewer As New KenshinReportView
                 viewer.Kenshin_ErrorLogTblTableAdapter.WhereCondition = WhereCondition
                 viewer.Show()
+            Case "DumpRpt_KouhiAri", "DumpRpt_KouhiNasi"
+                Dim viewer As New DumpRptView(ReportName)
+                viewer.Show()
             Case "ch_receUKE_ruleRpt"
-                Throw New NotImplementedException("7")
+                Dim viewer As New ch_receUKE_ruleReportView
+                viewer.Show()
             Case Else
                 Throw New ArgumentException("レポート「" & ReportName & "」がありません。")
         End Select

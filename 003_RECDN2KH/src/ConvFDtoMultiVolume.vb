@@ -471,7 +471,7 @@ END_CASE:
         Dim fs As System.IO.FileStream = _
             System.IO.File.Create(lst & "\temp.txt")
         fs.Close()
-        System.IO.File.Delete(lst & "\temp.txt")
+        Kill(lst & "\temp.txt")
         Exit Function
 
 ' Any exception while creating or deleting the test file, not only a missing disk, returns 1.
@@ -516,9 +516,9 @@ ErrorCheck:
                 While readerdumptable.Read()
                     ' Each row adds only one amount: the RO points if they are nonzero, else the
                     ' HO points, else the 公費1 points.
-                    If readerdumptable("主保険分請求点fromRO") <> 0 Then
+                    If Val(readerdumptable("主保険分請求点fromRO") & "") <> 0 Then
                         kensu += readerdumptable("主保険分請求点fromRO")
-                    ElseIf readerdumptable("主保険分請求点fromHO") <> 0 Then
+                    ElseIf Val(readerdumptable("主保険分請求点fromHO") & "") <> 0 Then
                         kensu += readerdumptable("主保険分請求点fromHO")
                     ElseIf readerdumptable("公費1分請求点") <> "" Then
                         kensu = kensu + Val(readerdumptable("公費1分請求点"))

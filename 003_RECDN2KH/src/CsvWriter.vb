@@ -659,7 +659,7 @@ Module CsvWriter
 
     End Function
 
-    Public Function Make_Krankestr(krankestr As String, flag As Integer) As String
+    Public Function Make_Krankestr(krankestr As String, ByRef flag As Integer) As String
         '引数krankestrを変換して返す
         '「　」が連続する場合は分割
         '「　」が無い場合はそのまま返す

@@ -326,7 +326,7 @@ ImpCYO_ERR:
         MsgBox("UKEファイル(" & Strings.Left(rececsvfilename, 1) & ":\RECEIPTC.UKE)インポート時にエラーが発生しました。処理を中断します。" & vbCrLf & _
                 "エラー番号：" & Str(Err().Number) & vbCrLf & _
                 "エラーメッセージ：" & Err().Description)
-        Stop
+        ' Stop  (debugger stop left in the handler; the message above is enough)
         Err.Clear()
 
         flag_Chudan = 1
@@ -565,7 +565,7 @@ ImpCYO_ERR:
         MsgBox("UKEファイル(" & Strings.Left(rececsvfilename, 1) & ":\RECEIPTC.UKE)インポート時にエラーが発生しました。処理を中断します。" & vbCrLf & _
                         "エラー番号：" & Str(Err().Number) & vbCrLf & _
                         "エラーメッセージ：" & Err().Description)
-        Stop
+        ' Stop  (debugger stop left in the handler; the message above is enough)
         Err.Clear()
         flag_Chudan = 1
         Exit Function
@@ -1349,12 +1349,12 @@ ReturnKO:
 
             If sql1 <> "" Then
                 Du_rst("食事療養標準負担額2") = ch_ErrorCheckUtil.ch_YCsplit(sql1, 6)
-                Du_rst("食事療養標準負担額日数2") = ch_ErrorCheckUtil.ch_YCsplit(sql, 7)
+                Du_rst("食事療養標準負担額日数2") = ch_ErrorCheckUtil.ch_YCsplit(sql1, 7)
                 Du_rst("食事療養標準負担額負担区分2") = ch_ErrorCheckUtil.ch_YCsplit(sql1, 3)
             End If
             If sql2 <> "" Then
                 Du_rst("食事療養標準負担額3") = ch_ErrorCheckUtil.ch_YCsplit(sql2, 6)
-                Du_rst("食事療養標準負担額日数3") = ch_ErrorCheckUtil.ch_YCsplit(sql, 7)
+                Du_rst("食事療養標準負担額日数3") = ch_ErrorCheckUtil.ch_YCsplit(sql2, 7)
                 Du_rst("食事療養標準負担額負担区分3") = ch_ErrorCheckUtil.ch_YCsplit(sql2, 3)
             End If
         Finally

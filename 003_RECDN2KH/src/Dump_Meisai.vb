@@ -6,7 +6,7 @@ Module Dump_Meisai
     Public G_Rep_KouhiAri As Integer
     Public G_Rep_KouhiNasi As Integer
 
-    Public Declare Function SM_GetMatomeNo Lib "RECEPT32.DLL" Alias "SM_GetMatomeNo" (ByVal page As Integer, ByRef hokenno As String) As Integer
+    Public Declare Function SM_GetMatomeNo Lib "RECEPT32.DLL" Alias "SM_GetMatomeNo" (ByVal page As Integer, ByVal hokenno As String) As Integer
 
     Public G_OpenForm_Kokuho As Integer
     Public G_OpenForm_Shaho As Integer

@@ -14,63 +14,350 @@ Partial Class FDdump_Exp_Shaho
     'Windows フォーム デザイナで必要です。
     Private components As System.ComponentModel.IContainer
 
+    Friend WithEvents ラベル見出し As System.Windows.Forms.Label
+    Friend WithEvents フレーム外在入 As System.Windows.Forms.GroupBox
+    Friend WithEvents rb_gairai As System.Windows.Forms.RadioButton
+    Friend WithEvents rb_zaitaku As System.Windows.Forms.RadioButton
+    Friend WithEvents rb_nyuin As System.Windows.Forms.RadioButton
+    Friend WithEvents chb_ihoroukou As System.Windows.Forms.CheckBox
+    Friend WithEvents フレーム保険種類 As System.Windows.Forms.GroupBox
+    Friend WithEvents rb_iho As System.Windows.Forms.RadioButton
+    Friend WithEvents rb_kouhi As System.Windows.Forms.RadioButton
+    Friend WithEvents rb_roujin As System.Windows.Forms.RadioButton
+    Friend WithEvents chb_ihorou_kubun As System.Windows.Forms.CheckBox
     Friend WithEvents combobox_ihorou_kubun As System.Windows.Forms.ComboBox
+    Friend WithEvents chb_tanhei As System.Windows.Forms.CheckBox
+    Friend WithEvents フレーム単併 As System.Windows.Forms.GroupBox
+    Friend WithEvents rb_tandoku As System.Windows.Forms.RadioButton
+    Friend WithEvents rb_heiyou As System.Windows.Forms.RadioButton
+    Friend WithEvents chb_iho_hobetu As System.Windows.Forms.CheckBox
     Friend WithEvents combobox_iho_hobetu As System.Windows.Forms.ComboBox
+    Friend WithEvents chb_kouhi_kubun As System.Windows.Forms.CheckBox
     Friend WithEvents combobox_kouhi_kubun As System.Windows.Forms.ComboBox
+    Friend WithEvents chb_kouhi_hobetu As System.Windows.Forms.CheckBox
     Friend WithEvents combobox_kouhi_hobetu As System.Windows.Forms.ComboBox
+    Friend WithEvents ラベル説明 As System.Windows.Forms.Label
+    Friend WithEvents btnMeisai As System.Windows.Forms.Button
+    Friend WithEvents btnBack As System.Windows.Forms.Button
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.ラベル見出し = New System.Windows.Forms.Label()
+        Me.フレーム外在入 = New System.Windows.Forms.GroupBox()
+        Me.rb_gairai = New System.Windows.Forms.RadioButton()
+        Me.rb_zaitaku = New System.Windows.Forms.RadioButton()
+        Me.rb_nyuin = New System.Windows.Forms.RadioButton()
+        Me.chb_ihoroukou = New System.Windows.Forms.CheckBox()
+        Me.フレーム保険種類 = New System.Windows.Forms.GroupBox()
+        Me.rb_iho = New System.Windows.Forms.RadioButton()
+        Me.rb_kouhi = New System.Windows.Forms.RadioButton()
+        Me.rb_roujin = New System.Windows.Forms.RadioButton()
+        Me.chb_ihorou_kubun = New System.Windows.Forms.CheckBox()
         Me.combobox_ihorou_kubun = New System.Windows.Forms.ComboBox()
+        Me.chb_tanhei = New System.Windows.Forms.CheckBox()
+        Me.フレーム単併 = New System.Windows.Forms.GroupBox()
+        Me.rb_tandoku = New System.Windows.Forms.RadioButton()
+        Me.rb_heiyou = New System.Windows.Forms.RadioButton()
+        Me.chb_iho_hobetu = New System.Windows.Forms.CheckBox()
         Me.combobox_iho_hobetu = New System.Windows.Forms.ComboBox()
+        Me.chb_kouhi_kubun = New System.Windows.Forms.CheckBox()
         Me.combobox_kouhi_kubun = New System.Windows.Forms.ComboBox()
+        Me.chb_kouhi_hobetu = New System.Windows.Forms.CheckBox()
         Me.combobox_kouhi_hobetu = New System.Windows.Forms.ComboBox()
+        Me.ラベル説明 = New System.Windows.Forms.Label()
+        Me.btnMeisai = New System.Windows.Forms.Button()
+        Me.btnBack = New System.Windows.Forms.Button()
+        Me.フレーム外在入.SuspendLayout()
+        Me.フレーム保険種類.SuspendLayout()
+        Me.フレーム単併.SuspendLayout()
         Me.SuspendLayout()
+        '
+        'ラベル見出し
+        '
+        Me.ラベル見出し.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 14.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.ラベル見出し.Location = New System.Drawing.Point(12, 9)
+        Me.ラベル見出し.Name = "ラベル見出し"
+        Me.ラベル見出し.Size = New System.Drawing.Size(520, 24)
+        Me.ラベル見出し.TabIndex = 0
+        Me.ラベル見出し.Text = "明細出力条件（社保）"
+        '
+        'フレーム外在入
+        '
+        Me.フレーム外在入.Controls.Add(Me.rb_gairai)
+        Me.フレーム外在入.Controls.Add(Me.rb_zaitaku)
+        Me.フレーム外在入.Controls.Add(Me.rb_nyuin)
+        Me.フレーム外在入.Location = New System.Drawing.Point(12, 40)
+        Me.フレーム外在入.Name = "フレーム外在入"
+        Me.フレーム外在入.Size = New System.Drawing.Size(536, 50)
+        Me.フレーム外在入.TabIndex = 1
+        Me.フレーム外在入.TabStop = False
+        Me.フレーム外在入.Text = "外来・在宅・入院"
+        '
+        'rb_gairai
+        '
+        Me.rb_gairai.AutoSize = True
+        Me.rb_gairai.Location = New System.Drawing.Point(16, 20)
+        Me.rb_gairai.Name = "rb_gairai"
+        Me.rb_gairai.Size = New System.Drawing.Size(110, 22)
+        Me.rb_gairai.TabIndex = 2
+        Me.rb_gairai.Tag = "0"
+        Me.rb_gairai.Text = "外来"
+        Me.rb_gairai.Checked = True
+        Me.rb_gairai.UseVisualStyleBackColor = True
+        '
+        'rb_zaitaku
+        '
+        Me.rb_zaitaku.AutoSize = True
+        Me.rb_zaitaku.Location = New System.Drawing.Point(136, 20)
+        Me.rb_zaitaku.Name = "rb_zaitaku"
+        Me.rb_zaitaku.Size = New System.Drawing.Size(110, 22)
+        Me.rb_zaitaku.TabIndex = 3
+        Me.rb_zaitaku.Tag = "1"
+        Me.rb_zaitaku.Text = "在宅"
+        Me.rb_zaitaku.UseVisualStyleBackColor = True
+        '
+        'rb_nyuin
+        '
+        Me.rb_nyuin.AutoSize = True
+        Me.rb_nyuin.Location = New System.Drawing.Point(256, 20)
+        Me.rb_nyuin.Name = "rb_nyuin"
+        Me.rb_nyuin.Size = New System.Drawing.Size(110, 22)
+        Me.rb_nyuin.TabIndex = 4
+        Me.rb_nyuin.Tag = "2"
+        Me.rb_nyuin.Text = "入院"
+        Me.rb_nyuin.UseVisualStyleBackColor = True
+        '
+        'chb_ihoroukou
+        '
+        Me.chb_ihoroukou.AutoSize = True
+        Me.chb_ihoroukou.Location = New System.Drawing.Point(12, 112)
+        Me.chb_ihoroukou.Name = "chb_ihoroukou"
+        Me.chb_ihoroukou.Size = New System.Drawing.Size(130, 22)
+        Me.chb_ihoroukou.TabIndex = 5
+        Me.chb_ihoroukou.Text = "保険の種類"
+        Me.chb_ihoroukou.UseVisualStyleBackColor = True
+        '
+        'フレーム保険種類
+        '
+        Me.フレーム保険種類.Controls.Add(Me.rb_iho)
+        Me.フレーム保険種類.Controls.Add(Me.rb_kouhi)
+        Me.フレーム保険種類.Controls.Add(Me.rb_roujin)
+        Me.フレーム保険種類.Location = New System.Drawing.Point(150, 96)
+        Me.フレーム保険種類.Name = "フレーム保険種類"
+        Me.フレーム保険種類.Size = New System.Drawing.Size(398, 46)
+        Me.フレーム保険種類.TabIndex = 6
+        Me.フレーム保険種類.TabStop = False
+        Me.フレーム保険種類.Text = ""
+        '
+        'rb_iho
+        '
+        Me.rb_iho.AutoSize = True
+        Me.rb_iho.Location = New System.Drawing.Point(16, 16)
+        Me.rb_iho.Name = "rb_iho"
+        Me.rb_iho.Size = New System.Drawing.Size(110, 22)
+        Me.rb_iho.TabIndex = 7
+        Me.rb_iho.Tag = "1"
+        Me.rb_iho.Text = "医保"
+        Me.rb_iho.Checked = True
+        Me.rb_iho.UseVisualStyleBackColor = True
+        '
+        'rb_kouhi
+        '
+        Me.rb_kouhi.AutoSize = True
+        Me.rb_kouhi.Location = New System.Drawing.Point(136, 16)
+        Me.rb_kouhi.Name = "rb_kouhi"
+        Me.rb_kouhi.Size = New System.Drawing.Size(110, 22)
+        Me.rb_kouhi.TabIndex = 8
+        Me.rb_kouhi.Tag = "2"
+        Me.rb_kouhi.Text = "公費"
+        Me.rb_kouhi.UseVisualStyleBackColor = True
+        '
+        'rb_roujin
+        '
+        Me.rb_roujin.AutoSize = True
+        Me.rb_roujin.Location = New System.Drawing.Point(256, 16)
+        Me.rb_roujin.Name = "rb_roujin"
+        Me.rb_roujin.Size = New System.Drawing.Size(110, 22)
+        Me.rb_roujin.TabIndex = 9
+        Me.rb_roujin.Tag = "3"
+        Me.rb_roujin.Text = "老人"
+        Me.rb_roujin.UseVisualStyleBackColor = True
+        '
+        'chb_ihorou_kubun
+        '
+        Me.chb_ihorou_kubun.AutoSize = True
+        Me.chb_ihorou_kubun.Location = New System.Drawing.Point(12, 156)
+        Me.chb_ihorou_kubun.Name = "chb_ihorou_kubun"
+        Me.chb_ihorou_kubun.Size = New System.Drawing.Size(130, 22)
+        Me.chb_ihorou_kubun.TabIndex = 10
+        Me.chb_ihorou_kubun.Text = "様式の区分"
+        Me.chb_ihorou_kubun.UseVisualStyleBackColor = True
         '
         'combobox_ihorou_kubun
         '
         Me.combobox_ihorou_kubun.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.combobox_ihorou_kubun.Location = New System.Drawing.Point(12, 12)
+        Me.combobox_ihorou_kubun.Location = New System.Drawing.Point(150, 154)
         Me.combobox_ihorou_kubun.Name = "combobox_ihorou_kubun"
-        Me.combobox_ihorou_kubun.Size = New System.Drawing.Size(200, 20)
-        Me.combobox_ihorou_kubun.TabIndex = 0
+        Me.combobox_ihorou_kubun.Size = New System.Drawing.Size(300, 23)
+        Me.combobox_ihorou_kubun.TabIndex = 11
+        '
+        'chb_tanhei
+        '
+        Me.chb_tanhei.AutoSize = True
+        Me.chb_tanhei.Location = New System.Drawing.Point(12, 198)
+        Me.chb_tanhei.Name = "chb_tanhei"
+        Me.chb_tanhei.Size = New System.Drawing.Size(130, 22)
+        Me.chb_tanhei.TabIndex = 12
+        Me.chb_tanhei.Text = "単独・併用"
+        Me.chb_tanhei.UseVisualStyleBackColor = True
+        '
+        'フレーム単併
+        '
+        Me.フレーム単併.Controls.Add(Me.rb_tandoku)
+        Me.フレーム単併.Controls.Add(Me.rb_heiyou)
+        Me.フレーム単併.Location = New System.Drawing.Point(150, 182)
+        Me.フレーム単併.Name = "フレーム単併"
+        Me.フレーム単併.Size = New System.Drawing.Size(398, 46)
+        Me.フレーム単併.TabIndex = 13
+        Me.フレーム単併.TabStop = False
+        Me.フレーム単併.Text = ""
+        '
+        'rb_tandoku
+        '
+        Me.rb_tandoku.AutoSize = True
+        Me.rb_tandoku.Location = New System.Drawing.Point(16, 16)
+        Me.rb_tandoku.Name = "rb_tandoku"
+        Me.rb_tandoku.Size = New System.Drawing.Size(110, 22)
+        Me.rb_tandoku.TabIndex = 14
+        Me.rb_tandoku.Tag = "0"
+        Me.rb_tandoku.Text = "単独"
+        Me.rb_tandoku.Checked = True
+        Me.rb_tandoku.UseVisualStyleBackColor = True
+        '
+        'rb_heiyou
+        '
+        Me.rb_heiyou.AutoSize = True
+        Me.rb_heiyou.Location = New System.Drawing.Point(136, 16)
+        Me.rb_heiyou.Name = "rb_heiyou"
+        Me.rb_heiyou.Size = New System.Drawing.Size(110, 22)
+        Me.rb_heiyou.TabIndex = 15
+        Me.rb_heiyou.Tag = "1"
+        Me.rb_heiyou.Text = "公費併用"
+        Me.rb_heiyou.UseVisualStyleBackColor = True
+        '
+        'chb_iho_hobetu
+        '
+        Me.chb_iho_hobetu.AutoSize = True
+        Me.chb_iho_hobetu.Location = New System.Drawing.Point(12, 242)
+        Me.chb_iho_hobetu.Name = "chb_iho_hobetu"
+        Me.chb_iho_hobetu.Size = New System.Drawing.Size(130, 22)
+        Me.chb_iho_hobetu.TabIndex = 16
+        Me.chb_iho_hobetu.Text = "保険の法別"
+        Me.chb_iho_hobetu.UseVisualStyleBackColor = True
         '
         'combobox_iho_hobetu
         '
         Me.combobox_iho_hobetu.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.combobox_iho_hobetu.Location = New System.Drawing.Point(12, 42)
+        Me.combobox_iho_hobetu.Location = New System.Drawing.Point(150, 240)
         Me.combobox_iho_hobetu.Name = "combobox_iho_hobetu"
-        Me.combobox_iho_hobetu.Size = New System.Drawing.Size(200, 20)
-        Me.combobox_iho_hobetu.TabIndex = 1
+        Me.combobox_iho_hobetu.Size = New System.Drawing.Size(300, 23)
+        Me.combobox_iho_hobetu.TabIndex = 17
+        '
+        'chb_kouhi_kubun
+        '
+        Me.chb_kouhi_kubun.AutoSize = True
+        Me.chb_kouhi_kubun.Location = New System.Drawing.Point(12, 280)
+        Me.chb_kouhi_kubun.Name = "chb_kouhi_kubun"
+        Me.chb_kouhi_kubun.Size = New System.Drawing.Size(130, 22)
+        Me.chb_kouhi_kubun.TabIndex = 18
+        Me.chb_kouhi_kubun.Text = "公費の区分"
+        Me.chb_kouhi_kubun.UseVisualStyleBackColor = True
         '
         'combobox_kouhi_kubun
         '
         Me.combobox_kouhi_kubun.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.combobox_kouhi_kubun.Location = New System.Drawing.Point(12, 72)
+        Me.combobox_kouhi_kubun.Location = New System.Drawing.Point(150, 278)
         Me.combobox_kouhi_kubun.Name = "combobox_kouhi_kubun"
-        Me.combobox_kouhi_kubun.Size = New System.Drawing.Size(200, 20)
-        Me.combobox_kouhi_kubun.TabIndex = 2
+        Me.combobox_kouhi_kubun.Size = New System.Drawing.Size(300, 23)
+        Me.combobox_kouhi_kubun.TabIndex = 19
+        '
+        'chb_kouhi_hobetu
+        '
+        Me.chb_kouhi_hobetu.AutoSize = True
+        Me.chb_kouhi_hobetu.Location = New System.Drawing.Point(12, 318)
+        Me.chb_kouhi_hobetu.Name = "chb_kouhi_hobetu"
+        Me.chb_kouhi_hobetu.Size = New System.Drawing.Size(130, 22)
+        Me.chb_kouhi_hobetu.TabIndex = 20
+        Me.chb_kouhi_hobetu.Text = "公費の法別"
+        Me.chb_kouhi_hobetu.UseVisualStyleBackColor = True
         '
         'combobox_kouhi_hobetu
         '
         Me.combobox_kouhi_hobetu.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.combobox_kouhi_hobetu.Location = New System.Drawing.Point(12, 102)
+        Me.combobox_kouhi_hobetu.Location = New System.Drawing.Point(150, 316)
         Me.combobox_kouhi_hobetu.Name = "combobox_kouhi_hobetu"
-        Me.combobox_kouhi_hobetu.Size = New System.Drawing.Size(200, 20)
-        Me.combobox_kouhi_hobetu.TabIndex = 3
+        Me.combobox_kouhi_hobetu.Size = New System.Drawing.Size(300, 23)
+        Me.combobox_kouhi_hobetu.TabIndex = 21
+        '
+        'ラベル説明
+        '
+        Me.ラベル説明.Location = New System.Drawing.Point(12, 352)
+        Me.ラベル説明.Name = "ラベル説明"
+        Me.ラベル説明.Size = New System.Drawing.Size(536, 36)
+        Me.ラベル説明.TabIndex = 22
+        Me.ラベル説明.Text = "チェックした条件で絞り込みます。保険の種類が医保・老人のときは様式の区分・単独併用・保険の法別を、公費のときは公費の区分・公費の法別を使います。"
+        '
+        'btnMeisai
+        '
+        Me.btnMeisai.Location = New System.Drawing.Point(296, 396)
+        Me.btnMeisai.Name = "btnMeisai"
+        Me.btnMeisai.Size = New System.Drawing.Size(120, 32)
+        Me.btnMeisai.TabIndex = 23
+        Me.btnMeisai.Text = "明細表示"
+        Me.btnMeisai.UseVisualStyleBackColor = True
+        '
+        'btnBack
+        '
+        Me.btnBack.Location = New System.Drawing.Point(428, 396)
+        Me.btnBack.Name = "btnBack"
+        Me.btnBack.Size = New System.Drawing.Size(120, 32)
+        Me.btnBack.TabIndex = 24
+        Me.btnBack.Text = "戻る"
+        Me.btnBack.UseVisualStyleBackColor = True
         '
         'FDdump_Exp_Shaho
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(224, 132)
+        Me.ClientSize = New System.Drawing.Size(560, 440)
+        Me.Controls.Add(Me.ラベル見出し)
+        Me.Controls.Add(Me.フレーム外在入)
+        Me.Controls.Add(Me.chb_ihoroukou)
+        Me.Controls.Add(Me.フレーム保険種類)
+        Me.Controls.Add(Me.chb_ihorou_kubun)
         Me.Controls.Add(Me.combobox_ihorou_kubun)
+        Me.Controls.Add(Me.chb_tanhei)
+        Me.Controls.Add(Me.フレーム単併)
+        Me.Controls.Add(Me.chb_iho_hobetu)
         Me.Controls.Add(Me.combobox_iho_hobetu)
+        Me.Controls.Add(Me.chb_kouhi_kubun)
         Me.Controls.Add(Me.combobox_kouhi_kubun)
+        Me.Controls.Add(Me.chb_kouhi_hobetu)
         Me.Controls.Add(Me.combobox_kouhi_hobetu)
+        Me.Controls.Add(Me.ラベル説明)
+        Me.Controls.Add(Me.btnMeisai)
+        Me.Controls.Add(Me.btnBack)
+        Me.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.Name = "FDdump_Exp_Shaho"
         Me.Text = "明細出力条件（社保）"
+        Me.フレーム外在入.ResumeLayout(False)
+        Me.フレーム外在入.PerformLayout()
+        Me.フレーム保険種類.ResumeLayout(False)
+        Me.フレーム保険種類.PerformLayout()
+        Me.フレーム単併.ResumeLayout(False)
+        Me.フレーム単併.PerformLayout()
         Me.ResumeLayout(False)
+        Me.PerformLayout()
 
     End Sub
 End Class

@@ -44,6 +44,10 @@ Public Class FDoutMonths
                 End If
                 reader.Close()
                 SqlCmd.Dispose()
+                ' 差分請求の画面から戻ったときは、登録済みの月とバッチを一覧に示す
+                lstMonths.DataSource = lCusHdl
+                lstMonths.DisplayMember = "DisplayData"
+                lstMonths.ValueMember = "ListData1"
             Else
                 strSQL = "SELECT * FROM SIMONTHandSEMONTH"
                 SqlCmd = cnRece.CreateCommand
@@ -227,6 +231,8 @@ Public Class FDoutMonths
             ' command for the removed row.
             cmb = New OleDb.OleDbCommandBuilder(cmDiag)
             cmDiag.Update(ds, "SIMONTHandSEMONTH")
+            ' 一覧も表の中身に合わせる（リストに追加と同じ）
+            lstMonths.DataSource = CommonAccessClass.DBItemListCreate("QrySIMONTHandSEMONTH", {86, 96, 37})
         Finally
             If cmDiag IsNot Nothing Then
                 CType(cmDiag, IDisposable).Dispose()
@@ -292,11 +298,11 @@ Public Class FDoutMonths
         Else
             ch_ErrorCheckMain.flag_Chudan = 0
             Dim ShowIFB As New InputFolderBox
-            If DriveType.Tag = 1 Then
+            If CommonAccessClass.GetValueInGroupBox(DriveType) = "1" Then
                 ShowIFB.label2.Visible = False
                 ShowIFB.label1.Visible = True
             End If
-            If DriveType.Tag = 2 Then
+            If CommonAccessClass.GetValueInGroupBox(DriveType) = "2" Then
                 ShowIFB.label1.Visible = False
                 ShowIFB.label2.Visible = True
             End If
@@ -318,7 +324,7 @@ Public Class FDoutMonths
             OperationOfSetting.WriteStrSetting("RecentSavePath", strDriveName)
 
         End If
-        Dim fm1 As New FDoutMonths
+        Dim fm1 As FDoutMonths = Me
         'ステータスバーとステータスバーのテキストを表示する
         fm1.label_status.ForeColor = Color.FromArgb(0, 0, 0)
         Me.label_status.Text = "データベースをインポートしています…"
@@ -387,6 +393,10 @@ Public Class FDoutMonths
         Else
             YouShinryouYM = 4 & CStr(Val(Syear.Text) - 1988) & "0" & Smonth.Text
         End If
+        ' 見出しの SEMONTH は令和の形（50606 など）か平成の形（YouShinryouYM）で、Recdn と同じく両方を探す
+        Dim YouShinryouYMR As String = MakeRecordSet.MakeGYYMMStr(Val(Syear.Text), Val(Smonth.Text))
+        CsvWriter.G_semonth = YouShinryouYMR
+        CsvWriter.G_KokuhoShaho = Val(strIkkatsu)
 
 
         Dim iShinryoCode As Integer
@@ -400,7 +410,7 @@ Public Class FDoutMonths
 
         'CSV出力を行う
         Dim rds_d As DataTable = Nothing
-        lHdrCount = MakeRecordSet.MakeRecordSetFromHdrDBF(rds_d, strHdrDB, strIkkatsu, YouShinryouYM, YouShinryouYM, strBatchNoList, "")
+        lHdrCount = MakeRecordSet.MakeRecordSetFromHdrDBF(rds_d, strHdrDB, strIkkatsu, YouShinryouYMR, YouShinryouYM, strBatchNoList, "")
         If ch_ErrorCheckMain.flag_Chudan = 1 Then
 
             flag_FDout_Clicked = 0
@@ -450,7 +460,7 @@ Public Class FDoutMonths
             If GetShinryoCode.CheckField(rds_d_resort, "SHINRYOKA") Then
                 iCntOut = WriteDetailRecord.WriteSougou(rds_d_resort, strMsDB)
             Else
-                iCntOut = WriteDetailRecord.WriteSougou_Old(reader, strMsDB)
+                iCntOut = WriteDetailRecord.WriteSougou_Old(SougouHeaderReader(strHdrDB, rds_d_resort), strMsDB)
             End If
         Else
             ' The writes go out in file order: WriteIR_YK first, then the details, then the GO
@@ -574,10 +584,10 @@ StartOfInputDlg:
     '----------------------------------------------------------------
     Private Function GetDriveName() As String
         Dim WriteFD As String = ""
-        If DriveType.Tag = 1 Then
+        If CommonAccessClass.GetValueInGroupBox(DriveType) = "1" Then
             WriteFD = InputBox("フロッピーディスクのドライブをアルファベット指定して下さい" & Chr(13) & "(例：　A）", "ドライブの指定", "A")
         End If
-        If DriveType.Tag = 2 Then
+        If CommonAccessClass.GetValueInGroupBox(DriveType) = "2" Then
             WriteFD = InputBox("ＭＯディスクのドライブをアルファベット指定して下さい" & Chr(13) & "(例：　E）", "ドライブの指定", "E")
         End If
         Dim work As String = ""
@@ -589,7 +599,7 @@ StartOfInputDlg:
         End If
 
         Dim msg As MsgBoxResult
-        If DriveType.Tag = 1 Then
+        If CommonAccessClass.GetValueInGroupBox(DriveType) = "1" Then
             msg = MsgBox(WriteFD & "ドライブにフロッピーディスクを挿入してOKをクリックしてください", MsgBoxStyle.OkCancel)
         Else
             msg = MsgBox(WriteFD & "ドライブにＭＯディスクを挿入してOKをクリックしてください", MsgBoxStyle.OkCancel)
@@ -690,6 +700,26 @@ Err_Form_Load:
             End If
         End Using
     End Sub
+    ''' <summary>
+    ''' WriteSougou_Old が読む見出し行：出力する行（rds、請求テーブルで確かめたもの）を見出しの表から診療科コード順に
+    ''' 読む読み取り器で、最初の行に置いてある。
+    ''' </summary>
+    Private Function SougouHeaderReader(ByVal hdrdb As String, ByVal rds As DataTable) As OleDb.OleDbDataReader
+        Dim cn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=\drs\win3\recdn2kh.mdb")
+        cn.Open()
+        Dim cmd As OleDb.OleDbCommand = cn.CreateCommand()
+        Dim keys As New List(Of String)
+        For Each row As DataRow In rds.Rows
+            keys.Add("(KANJA = ? AND PAPERID = ? AND HOHDL = ? AND KO1HDL = ? AND SIMONTH = ? AND SEMONTH = ?)")
+            For Each col As String In New String() {"KANJA", "PAPERID", "HOHDL", "KO1HDL", "SIMONTH", "SEMONTH"}
+                cmd.Parameters.AddWithValue("?", row(col))
+            Next
+        Next
+        cmd.CommandText = "SELECT * FROM " & hdrdb & " WHERE " & String.Join(" OR ", keys) & " ORDER BY SHINRYOCODE,KANJA,PAPERID,HOHDL,ROHDL,KO1HDL,KO2HDL;"
+        Dim reader As OleDb.OleDbDataReader = cmd.ExecuteReader()
+        reader.Read()
+        Return reader
+    End Function
     Private Sub MakeBatchNoList(ByRef BatchNoList() As String)
         Dim strSQL As String
         Dim strConnectionString As String

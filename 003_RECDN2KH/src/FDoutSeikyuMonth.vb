@@ -116,7 +116,7 @@ L1:
             Dim fso = CreateObject("Scripting.FileSystemObject")
             folderBox.Label2.Visible = False
             folderBox.Label1.Visible = True
-            If DriveType.Tag = 2 Then
+            If CommonAccessClass.GetValueInGroupBox(DriveType) = "2" Then
                 folderBox.Label1.Visible = False
                 folderBox.Label2.Visible = True
             End If
@@ -147,7 +147,7 @@ L1:
         TimeCounter.StartTimer(2, "ImportDBF")
 
         frmMessage = New a()
-        frmMessage.label_status.ForeColor = Color.FromArgb(0, 0, 0)
+        label_status.ForeColor = Color.FromArgb(0, 0, 0)
 
         label_status.Text = "データベースをインポートしています…"
         Application.DoEvents()
@@ -184,6 +184,9 @@ L1:
         End If
         dic_year = VB.Val(Syear.Text)
         dic_mon = VB.Val(Smonth.Text)
+        ' 見出しの SEMONTH は令和の形（50606 など）か平成の形（tbl_year）で、Recdn と同じく両方を探す
+        Dim tbl_yearR As String = MakeRecordSet.MakeGYYMMStr(dic_year, dic_mon)
+        CsvWriter.G_semonth = tbl_yearR
 
         Dim i_Year As Integer = dic_year
         ' This is the month before the billing month, so January gives 0. The wrap below changes
@@ -217,14 +220,14 @@ L1:
         Dbf_Khms = KhmsName(i_Year, i_Month, Integrate, False)
 
         'Khhd
-        ImportFromDB.ImportDbf(Dbf_Khhd, VB.Val(tbl_year), VB.Val(tbl_year))
+        ImportFromDB.ImportDbf(Dbf_Khhd, VB.Val(tbl_yearR), VB.Val(tbl_year))
         If ch_ErrorCheckMain.flag_Chudan = 1 Then flag_FDout_Clicked = 0 : MakeErrorLog.Atoshimatsu() : Exit Sub
         ImportFromDB.MakeKhhdKhmsPastDbfArray(tbl_year, DbfKhhdPastArray, DbfKhmsPastArray)
 
         If (Integrate = 1) And Not DbfKhhdPastArray Is Nothing Then
             If DbfKhhdPastArray.Length > 0 Then
                 For Each DbfKhhdPast In DbfKhhdPastArray
-                    ImportFromDB.ImportDbf(DbfKhhdPast, tbl_year, tbl_year)
+                    ImportFromDB.ImportDbf(DbfKhhdPast, tbl_yearR, tbl_year)
                     If ch_ErrorCheckMain.flag_Chudan = 1 Then MakeErrorLog.Atoshimatsu() : Exit Sub
                 Next
             End If
@@ -232,12 +235,12 @@ L1:
 
         'Khms
         'MakeSeikyuieisyoCSVの中で廃止病名コードを使用しているため追加 2017-01-10
-        ImportFromDB.ImportDbf(Dbf_Khms, VB.Val(tbl_year), VB.Val(Dbf_Khhd))
+        ImportFromDB.ImportDbf(Dbf_Khms, VB.Val(tbl_yearR), VB.Val(tbl_year))
         If ch_ErrorCheckMain.flag_Chudan = 1 Then flag_FDout_Clicked = 0 : MakeErrorLog.Atoshimatsu() : Exit Sub
         If (Integrate = 1) And Not DbfKhmsPastArray Is Nothing Then
             If DbfKhmsPastArray.Length > 0 Then
                 For Each DbfKhmsPast In DbfKhmsPastArray
-                    ImportFromDB.ImportDbf(DbfKhmsPast, VB.Val(tbl_year), Dbf_Khhd)
+                    ImportFromDB.ImportDbf(DbfKhmsPast, VB.Val(tbl_yearR), VB.Val(tbl_year))
                     If ch_ErrorCheckMain.flag_Chudan = 1 Then MakeErrorLog.Atoshimatsu() : Exit Sub
                 Next
             End If
@@ -272,6 +275,7 @@ L1:
             Case "2"
                 yohou = "1"
         End Select
+        CsvWriter.G_KokuhoShaho = VB.Val(yohou)
 
         TimeCounter.StartTimer(3, "MakeRecordSetFromHdrDBF")
         Dim sougouByouin As Integer = DRSGetProfileInt("drs.ini", "madoguchi", "SOUGOU_BYOUIN", 0)
@@ -281,7 +285,7 @@ L1:
         ReDim strShinryoArray(0)
         strShinryoArray(0) = ""
         ' RowCount from getShinryoCodeFromKhms above is overwritten here.
-        RowCount = MakeRecordSet.MakeRecordSetFromHdrDBF(Sttable, Dbf_Khhd, yohou, tbl_year, tbl_year, strShinryoArray, "")
+        RowCount = MakeRecordSet.MakeRecordSetFromHdrDBF(Sttable, Dbf_Khhd, yohou, tbl_yearR, tbl_year, strShinryoArray, "")
 
         If ch_ErrorCheckMain.flag_Chudan = 1 Then flag_FDout_Clicked = 0 : MakeErrorLog.Atoshimatsu() : Exit Sub
         TimeCounter.EndTimer(3)

@@ -106,7 +106,7 @@ Public Class GetInterpretFieldMeaning
                         '対象レコード取得
                         dr = dt.NewRow()
 
-                        dr("診療識別") = strSI '診療識別のセットの仕方
+                        dr("レコード識別情報") = strSI '診療識別のセットの仕方
                         dr("診療識別") = val '診療識別名称のセットの仕方
                         '説明
                         'レコードの場所をとってくる（SI:,1)

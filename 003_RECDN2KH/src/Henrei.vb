@@ -985,6 +985,7 @@ ReadHRHDDBFErr1:
             UniqKey = "0x" & HexIndex(CLng(keyindx(row)), 4) & HexIndex(CLng(row("pidnum")), 6)
             hdtbl.SetKeyValueAndKeyLength(UniqKey, (Len(UniqKey) - 2) / 2)
             lnNum = 0
+            lineNUm = 0
             selcon1 = hdtbl.Select(1)
             ' The first pass only counts the lines, to size the arrays.
             Do While selcon1 > 0
@@ -1004,7 +1005,7 @@ ReadHRHDDBFErr1:
                     KeyNum(lineNUm + Idx - 1) = CLng(GetM16FldValue(rec, "LNUM"))
                     hdtbl.MoveNext()
                 Next
-                lineNUm = (lineNUm = selcon1)
+                lineNUm = lineNUm + selcon1
                 selcon1 = hdtbl.Select(2)
             Loop
             '他の返戻内容も検索できるよう、行カウンターと項目カウンタを使う

@@ -54,7 +54,7 @@ Public Class HenreiForm
         Return retvl
     End Function
 
-    Public Function DRSGetProfileString(ByVal FileName As String, ByVal AppName As String, ByVal KeyName As String, ByVal Def As String, ByVal Gstr As String, ByVal size As Integer) As Integer
+    Public Function DRSGetProfileString(ByVal FileName As String, ByVal AppName As String, ByVal KeyName As String, ByVal Def As String, ByRef Gstr As String, ByVal size As Integer) As Integer
         Dim Current As String
         Current = Directory.GetCurrentDirectory()
         Directory.SetCurrentDirectory(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location))
@@ -78,7 +78,7 @@ Public Class HenreiForm
             ' 1024 matches its length.
             Dim tmpStr As String = Space(1024)
             DRSGetProfileString("position.ini", "GetuGamen", "HenreiFilePath", "", tmpStr, 1024)
-            TextBox1.Text = tmpStr
+            TextBox1.Text = Split(tmpStr, vbNullChar)(0)
         End If
         UpdateList()
     End Sub

@@ -139,7 +139,7 @@ Module ImportFromDB
                         End If
                     End If
                 ElseIf strTblName.IndexOf("khms") >= 0 And intDbase3 = 0 Then  '所属khhdのインデックスか采配番号でリードするため
-                    strNdx = strTblName.Replace(".dbf", ".ndx")
+                    strNdx = strTblName & ".ndx"
                     intSt = PanTb.opendb(strDbf, strNdx)
                     If intSt = 0 Then
                         PanTb.AttachIndex(strNdx)
@@ -692,7 +692,7 @@ ErrReturn1:
                 PanTb.AttachIndex(strNdx)
             End If
         ElseIf strTblName.IndexOf("khms") >= 0 And intDbase3 = 0 Then  '所属khhdのインデックスか采配番号でリードするため
-            strNdx = strTblName.Replace(".dbf", ".ndx")
+            strNdx = strTblName & ".ndx"
             intSt = PanTb.opendb(strDbf, strNdx)
             If intSt = 0 Then
                 PanTb.AttachIndex(strNdx)
@@ -1127,7 +1127,7 @@ ErrReturn1:
         Dim stRecord As String
         Dim iCnt As Integer
 
-        For y = semonthTaisho - 40000 - 1200 - 1 To semonthTaisho - 40000 - 1300 Step -1
+        For y = semonthTaisho - If(semonthTaisho > 50000, 48200, 41200) - 1 To semonthTaisho - If(semonthTaisho > 50000, 48300, 41300) Step -1
             ' Going below a multiple of 100 jumps to 12 in the lower hundred. With semonthTaisho
             ' 42305 the scan covers 1104, 1103, 1102, 1101 and then 1012 down to 1005, twelve
             ' names in all, such as khhd1104.

@@ -214,7 +214,7 @@ L1:
                 zipret = MakeKenshinZipArchive(drive_name2 & ":\", zipArcNames.Item(i))
                 If zipret = -1 Then
                     nextForm = "KenshinMessage"
-                    CommonAccessClass.OpenForm(nextForm, "", Nothing, 0, i)
+                    CommonAccessClass.OpenForm(nextForm, "", Nothing, 0, zipArcNames.Item(i))
                 End If
             Next
             Me.label_status.Text = "終了"

@@ -201,7 +201,7 @@ Public Class KenshinFDOutMonths
                     ret_zip = MakeKenshinZipArchive(strDrv & ":\", selectZipPathes(k))
                     If ret_zip = -1 Then
                         formName = "KenshinMessage"
-                        OpenForm(formName, "", "", 0, k)
+                        OpenForm(formName, "", "", 0, selectZipPathes(k))
                     End If
                 Next
 
@@ -539,8 +539,7 @@ error_catch:
 
         ' kenshin, khhd をインポート
         ' ※エラーログ保存用の表および「提出先」と「KENBAN」のリレーション表はインポートしない
-        Dim frm As New KenshinFDOutMonths
-        frm.label_status.ForeColor = Color.Black
+        label_status.ForeColor = Color.Black
         label_status.Text = "データベースをインポートしています…"
         System.Windows.Forms.Application.DoEvents()   ' CPUに処理を譲る
         ChangeDirToWin3()   ' カレントディレクトリをwin3に移動
@@ -677,7 +676,7 @@ error_catch:
                     ' the remaining insurers.
                     If ret_zip = -1 Then
                         formName = "KenshinMessage"
-                        OpenForm(formName, "", "", 0, k)
+                        OpenForm(formName, "", "", 0, selectZipPathes(k))
                     End If
                 Next
 

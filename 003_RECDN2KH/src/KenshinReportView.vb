@@ -1,6 +1,7 @@
 Public Class KenshinReportView
     Private Sub KenshinReportView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Kenshin_ErrorLogTblTableAdapter.Fill(Me.KenshinReport.kenshin_ErrorLogTbl)
+        Me.DataGridView1.DataSource = Me.KenshinReport.kenshin_ErrorLogTbl
         '通番を入れる
         Dim i As Integer
         ' Column1 is unbound, so it is numbered here after Fill, starting at 1; no user rows can

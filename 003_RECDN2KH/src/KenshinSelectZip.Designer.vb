@@ -61,6 +61,7 @@
         Me.HokenshaList.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.HokenshaList.Location = New System.Drawing.Point(37, 151)
         Me.HokenshaList.Name = "HokenshaList"
+        Me.HokenshaList.SelectionMode = System.Windows.Forms.SelectionMode.MultiExtended
         Me.HokenshaList.Size = New System.Drawing.Size(257, 200)
         Me.HokenshaList.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.HokenshaList.Enabled = True

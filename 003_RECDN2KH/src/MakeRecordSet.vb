@@ -348,7 +348,7 @@ Module MakeRecordSet
       Dim IsUseShinryoCode As Long = DRSGetProfileInt(inifilename, AppName, KeyName, 0)
 
       sqlstr2 = "SELECT * FROM " & hdrdbf
-      sqlstr3 = " WHERE ((SEMONTH = " & semonth & "OR SEMONTH =" & semonthHeisei & ") AND KIKAN = " & kikan & ")"
+      sqlstr3 = " WHERE ((SEMONTH = " & semonth & " OR SEMONTH =" & semonthHeisei & ") AND KIKAN = " & kikan & ")"
       '過渡処理
       If kantokusho <> "" Then
         sqlstr3 = sqlstr3 & " AND (TEISHUTU = """ & Replace(kantokusho, """", """""") & """)"

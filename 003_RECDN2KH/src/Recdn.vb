@@ -385,6 +385,7 @@ Public Class Recdn
             End If
             'Kensuuプロパティ用
             kensuuLast = totalKensuu
+            If flag_Chudan = 1 Then GoTo end_of_function
 
             TimeCounter.StartTimer(5, "ch_rececheck")
             ucErrors = label_status_ext
@@ -436,7 +437,7 @@ Public Class Recdn
                     End If
                 Next
             Else
-                System.IO.File.Copy(Folder_Path + "\\" + CsvWriter.GetOutputFileName(kokuhoShaho), "copy" + CsvWriter.GetOutputFileName(kokuhoShaho), True)
+                System.IO.File.Copy(Folder_Path + "\" + CsvWriter.GetOutputFileName(kokuhoShaho), "copy" + CsvWriter.GetOutputFileName(kokuhoShaho), True)
             End If
 
             TimeCounter.EndTimer(TIMER_ALL)
@@ -949,7 +950,7 @@ end_of_function:
         End If
 
         shinryoYYMMStr = MakeRecordSet.MakeGYYMMStr(seikyuYear, seikyuMonth)
-        ret = kenshin_ImportDbfForMonths(strKenShinDbNames, MID_1003, CInt(Val(shinryoYYMMStr)))
+        ret = kenshin_ImportDbfForMonths2(strKenShinDbNames, MID_1003, CInt(Val(shinryoYYMMStr)))
         strKenShinDbName = strKenShinDbNames(0)
 
         If flag_Chudan = 1 Then
@@ -1045,7 +1046,7 @@ end_of_function:
             ' position. The loop then goes on with the next insurer.
             If (tmp = -1) Then
                 strFormName = "KenshinMessage"
-                CommonAccessClass.OpenForm(strFormName, "", "", 0, Path_loop)
+                CommonAccessClass.OpenForm(strFormName, "", "", 0, ListOfPath(Path_loop))
             End If
         Next
         Application.DoEvents()
@@ -1340,7 +1341,7 @@ end_of_function:
                 End If
 
                 If KokuhoShahoRousai <> 3 Then
-                    If rec_group_flag Then
+                    If rec_group_flag And G_UseDao <> 1 Then
                         WriteHeaderAndEndRecord.WriteGOUsingEachRecord(datTable)
                     Else
                         If G_UseDao = 1 Then
@@ -1351,9 +1352,9 @@ end_of_function:
                     End If
                 Else
                     If G_UseDao = 1 Then
-                        WriteHeaderAndEndRecord.WriteRS(kantokusho, rset)
+                        WriteHeaderAndEndRecord.WriteRS(kantokusho, rset, MsDBName)
                     Else
-                        WriteHeaderAndEndRecord.WriteRS(kantokusho, datTable)
+                        WriteHeaderAndEndRecord.WriteRS(kantokusho, datTable, MsDBName)
                     End If
                 End If
             End If

@@ -2,6 +2,8 @@ Public Class ReportViewMakeFD
 
     Private Sub ReportViewMakeFD_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.ErLogTbl_makeFD2TableAdapter.Fill(Me.Report1.ErLogTbl_makeFD2)
+        ' Mono の BindingSource は DataMember を捨ててデータセットそのものを一行として見せるので、読み込んだ表に直接つなぐ
+        Me.DataGridView1.DataSource = Me.Report1.ErLogTbl_makeFD2
 
         '行番号設定
         For i As Integer = 0 To DataGridView1.Rows.Count - 1
@@ -45,7 +47,12 @@ Public Class ReportViewMakeFD
         CommonAccessClass.OutputCsvGridCore(DataGridView1, "report2.csv")
 
         'CSVファイルを開く
+        Try
         System.Diagnostics.Process.Start("report2.csv")
+        Catch ex As System.ComponentModel.Win32Exception
+            ' CSV を開くプログラムが決まっていない（Linux で xdg-open がない）ときは保存先を知らせる
+            MsgBox(System.IO.Path.GetFullPath("report2.csv") & " に保存しました。" & vbCrLf & ex.Message)
+        End Try
     End Sub
 
 End Class

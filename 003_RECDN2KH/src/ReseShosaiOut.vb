@@ -12,7 +12,7 @@ Public Class ReseShosaiOut
         Dim file As String
         file = GetFileName()
         text1.Focus()
-        text1.Text = file
+        text1.Text = file.Replace("/", "\")
     End Sub
     Private Sub shosaiok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles shosaiok.Click
         text1.Focus()
@@ -173,7 +173,7 @@ Public Class ReseShosaiOut
                     found = ku_pan.Select(1)
                     If found = 0 Then
                         MsgBox("電算コード" & buf(3) & "番のレコードはみつかりません")
-                        Print(outputfilenumber, "該当する電算コードはみつかりませんでした" & lineText)
+                        PrintLine(outputfilenumber, "該当する電算コードはみつかりませんでした" & lineText)
                     Else
                         retu = ku_pan.Movetop()
                         Dim records As String
@@ -194,12 +194,15 @@ Public Class ReseShosaiOut
                         If buf(1) <> "" Then
                             ku_ncode = buf(1)
                         End If
+                        Dim hit As Boolean = False
+                        dr = cm.ExecuteReader()
                         Do While dr.Read()
                             If dr("診療識別") = ku_ncode And dr("レコード識別情報") = buf(0) And dr("フィールド番号") = 7 Then
+                                hit = True
                                 Exit Do
                             End If
                         Loop
-                        If Not dr.Read() Then
+                        If hit Then
                             ' tuuti_tanni is never cleared, so a unit string found for an earlier
                             ' line carries into later rows when no new one is set.
                             If dr("単位文字列") <> "" Then tuuti_tanni = dr("単位文字列")
@@ -210,10 +213,10 @@ Public Class ReseShosaiOut
                         If buf(1) = "" Then
                             ' The columns are name, points with 点, quantity with its unit
                             ' character, count with its unit string, and then the original line.
-                            Print(outputfilenumber, " ", ku_name & "," & buf(5) & "点" & "," & buf(4) & tanni_char & "," & buf(6) & tuuti_tanni & "," & lineText)
+                            PrintLine(outputfilenumber, " ", ku_name & "," & buf(5) & "点" & "," & buf(4) & tanni_char & "," & buf(6) & tuuti_tanni & "," & lineText)
 
                         Else
-                            Print(outputfilenumber, ku_name & "," & buf(5) & "点" & "," & buf(4) & tanni_char & "," & buf(6) & tuuti_tanni & "," & lineText)
+                            PrintLine(outputfilenumber, ku_name & "," & buf(5) & "点" & "," & buf(4) & tanni_char & "," & buf(6) & tuuti_tanni & "," & lineText)
 
                         End If
                     End If
@@ -237,7 +240,7 @@ Public Class ReseShosaiOut
                     found = ku_pan.Select(1)
                     If found = 0 Then
                         MsgBox("電算コード" & buf(3) & "番のレコードはみつかりません")
-                        Print(outputfilenumber, "該当する電算コードはみつかりませんでした" & lineText)
+                        PrintLine(outputfilenumber, "該当する電算コードはみつかりませんでした" & lineText)
                     Else
                         retu = ku_pan.Movetop()
                         Dim records As String
@@ -258,19 +261,21 @@ Public Class ReseShosaiOut
                         ' A new reader is opened per line because a data reader only moves forward
                         ' and the scan above consumes it.
                         Dim dr1 As OleDbDataReader = cm.ExecuteReader()
+                        Dim hit As Boolean = False
                         Do While dr1.Read()
                             If dr1("診療識別") = ku_ncode And dr1("レコード識別情報") = buf(0) And dr1("フィールド番号") = 7 Then
+                                hit = True
                                 Exit Do
                             End If
                         Loop
-                        If Not dr1.Read() Then
-                            If dr("単位文字列") <> "" Then tuuti_tanni = dr("単位文字列")
+                        If hit Then
+                            If dr1("単位文字列") <> "" Then tuuti_tanni = dr1("単位文字列")
                         End If
                         dr1.Close()
                         If buf(1) = "" Then
-                            Print(outputfilenumber, " ", ku_name & "," & buf(5) & "点" & "," & buf(4) & tanni_char & "," & buf(6) & tuuti_tanni & "," & lineText)
+                            PrintLine(outputfilenumber, " ", ku_name & "," & buf(5) & "点" & "," & buf(4) & tanni_char & "," & buf(6) & tuuti_tanni & "," & lineText)
                         Else
-                            Print(outputfilenumber, ku_name & "," & buf(5) & "点" & "," & buf(4) & tanni_char & "," & buf(6) & tuuti_tanni & "," & lineText)
+                            PrintLine(outputfilenumber, ku_name & "," & buf(5) & "点" & "," & buf(4) & tanni_char & "," & buf(6) & tuuti_tanni & "," & lineText)
                         End If
 
                     End If
@@ -294,7 +299,7 @@ Public Class ReseShosaiOut
                     found = ku_pan.Select(1)
                     If found = 0 Then
                         MsgBox("電算コード" & buf(3) & "番のレコードはみつかりません")
-                        Print(outputfilenumber, "該当する電算コードはみつかりませんでした" & lineText)
+                        PrintLine(outputfilenumber, "該当する電算コードはみつかりませんでした" & lineText)
                     Else
                         retu = ku_pan.Movetop()
                         Dim records As String
@@ -313,19 +318,21 @@ Public Class ReseShosaiOut
                         End If
                         Dim dr1 As OleDbDataReader = cm.ExecuteReader()
 
+                        Dim hit As Boolean = False
                         Do While dr1.Read()
                             If dr1("診療識別") = ku_ncode And dr1("レコード識別情報") = buf(0) And dr1("フィールド番号") = 7 Then
+                                hit = True
                                 Exit Do
                             End If
                         Loop
-                        If Not dr1.Read() Then
-                            If dr1("単位文字列") <> "" Then tuuti_tanni = dr("単位文字列")
+                        If hit Then
+                            If dr1("単位文字列") <> "" Then tuuti_tanni = dr1("単位文字列")
                         End If
                         dr1.Close()
                         If buf(1) = "" Then
-                            Print(outputfilenumber, " ", ku_name & "," & buf(5) & "点" & "," & buf(4) & tanni_char & "," & buf(6) & tuuti_tanni & "," & lineText)
+                            PrintLine(outputfilenumber, " ", ku_name & "," & buf(5) & "点" & "," & buf(4) & tanni_char & "," & buf(6) & tuuti_tanni & "," & lineText)
                         Else
-                            Print(outputfilenumber, ku_name & "," & buf(5) & "点" & "," & buf(4) & tanni_char & "," & buf(6) & tuuti_tanni & "," & lineText)
+                            PrintLine(outputfilenumber, ku_name & "," & buf(5) & "点" & "," & buf(4) & tanni_char & "," & buf(6) & tuuti_tanni & "," & lineText)
                         End If
                     End If
                     susumu.label_status1.Text = lineCount & "件目出力中"
@@ -354,7 +361,7 @@ Public Class ReseShosaiOut
                     found = by_pan.Select(1)
                     If found = 0 Then
                         MsgBox("電算コード" & buf(1) & "番のレコードはみつかりません")
-                        Print(outputfilenumber, "該当する電算コードはみつかりませんでした" & lineText)
+                        PrintLine(outputfilenumber, "該当する電算コードはみつかりませんでした" & lineText)
                     Else
                         retu = by_pan.Movetop()
                         Dim records As String
@@ -364,7 +371,7 @@ Public Class ReseShosaiOut
                         by_name = TrimChar(by_name, """")
                         ' A disease row carries only the name, then seven empty columns, then the
                         ' original line.
-                        Print(outputfilenumber, by_name & "," & "," & "," & "," & "," & "," & "," & lineText)
+                        PrintLine(outputfilenumber, by_name & "," & "," & "," & "," & "," & "," & "," & lineText)
                     End If
                     susumu.label_status1.Text = lineCount & "件目出力中"
                 Else
@@ -373,12 +380,12 @@ Public Class ReseShosaiOut
                     If buf(1) <> "" Then
                         ku_ncode = buf(1)
                     End If
-                    Print(outputfilenumber, lineText)
+                    PrintLine(outputfilenumber, lineText)
                     susumu.label_status1.Text = lineCount & "件目出力中"
                 End If
             Else
                 ' Blank input lines are copied through unchanged and are not counted.
-                Print(outputfilenumber, lineText)
+                PrintLine(outputfilenumber, lineText)
             End If
         Loop
         MsgBox(outputdir & "に出力しました。EXCELでファイルを開きます")

@@ -57,6 +57,7 @@ Public Class ShidouFDOutMonths
             sqlcmd2.CommandText = sqlstr
             sqlcmd2.ExecuteNonQuery()
             sqlcmd2.Dispose()
+            lstMonths.DataSource = Nothing
             lstMonths.Refresh()
         End If
         myReader.Close()
@@ -108,8 +109,8 @@ Public Class ShidouFDOutMonths
                 errorFLAG = True
             End If
         Next
-        dsReader.Close()
-        Command.Dispose()
+        dsReader?.Close()
+        Command?.Dispose()
         Co.Close()
         Co.Dispose()
 
@@ -120,6 +121,7 @@ Public Class ShidouFDOutMonths
 
             Dim orptName As String
             orptName = "kenshin_ErrorLogRpt"
+            strWhere = Microsoft.VisualBasic.Left(strWhere, Len(strWhere) - Len(" OR 提出先番号 = "))
             CommonAccessClass.OpenReport(orptName, CommonAccessClass.PrintType.acViewPreview, "", strWhere)
 
             MsgBox("書き込みが終了しました。" & vbCrLf & _
@@ -209,6 +211,9 @@ Datasource_err:
         sel_con.Close()
         sel_con.Dispose()
 
+        lstMonths.DataSource = CommonAccessClass.DBItemListCreate("QrySIMONTHandSEMONTH", New Integer() {124, 96})
+        lstMonths.DisplayMember = "DisplayData"
+        lstMonths.ValueMember = "ListData1"
         lstMonths.Refresh()
 
         ' After the first month is added, the billing year/month is locked so that later months
@@ -242,6 +247,7 @@ Datasource_err:
         ' The list index is used as the row index, so it relies on the list and the table
         ' returning rows in the same order.
         index = lstMonths.SelectedIndex
+        tmp_cnt = lstMonths.Items.Count
         If index <> -1 Then
 
             If tmp_cnt > 0 Then
@@ -301,8 +307,7 @@ Datasource_err:
 
         Dim ret As Integer
 
-        Dim fm As New ShidouFDOutMonths
-        fm.label_status.ForeColor = Color.Black
+        Me.label_status.ForeColor = Color.Black
 
         Me.label_status.Text = "データベースをインポートしています…"
         Application.DoEvents()
@@ -412,7 +417,7 @@ Datasource_err:
         '★★★★'20140519②
 
         '2020/02/10 特定保健手数料追加　Start
-        errNumber = kenshin2.CreateXMLFiles(mstrtmp, driveName & ":\", responseString3, intNumber, strFirstYear, RECDN2KH.Master.HS_OR_SK.KENSHIN)
+        errNumber = kenshin2.CreateXMLFiles(mstrtmp, driveName & ":\", responseString3, intNumber, strFirstYear, RECDN2KH.Master.HS_OR_SK.SHIDOU)
         If errNumber = -1 Then
             MsgBox("特定保健指導XMLファイルを作成中にエラーが発生したので処理を中断します")
             ch_ErrorCheckMain.flag_Chudan = 1
@@ -433,6 +438,7 @@ Datasource_err:
 
         ' Nothing here means the selection form was cancelled.
         If kenshin2.hokenshaListSelectedItems Is Nothing Then
+            flag_FDout_Clicked = 0
             label_status.Text = "キャンセル"
             Exit Sub
         End If
@@ -457,7 +463,7 @@ Datasource_err:
             ' A failed archive shows a message for this insurer, and the loop continues with the
             ' next one.
             If reZip = -1 Then
-                CommonAccessClass.OpenForm("KenshinMessage", "", strResponce, 0, intLoop)
+                CommonAccessClass.OpenForm("KenshinMessage", "", strResponce, 0, tmp_row_collection.Item(intLoop))
             End If
         Next
 
@@ -531,7 +537,7 @@ Err_Button18_Click:
     ''' Builds the intermediate database names, one per registered calculation month, in query
     ''' order.
     ''' </summary>
-    Private Sub MakeMonthsList(ByRef strHdrDB() As String, ByRef strMsDB() As String, ByVal lCountMonth As Integer)
+    Private Sub MakeMonthsList(ByRef strHdrDB() As String, ByRef strMsDB() As String, ByRef lCountMonth As Integer)
 
         Dim m_Connection As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=\drs\win3\recdn2kh.mdb")
 

@@ -66,3 +66,16 @@ Namespace Report1TableAdapters
         End Function
     End Class
 End Namespace
+
+Namespace ch_receUKE_ruleRptReportDataSetTableAdapters
+    ''' <summary>レセ電算請求データチェックのチェックルール（表 ch_receUKE_rule）、重要度フラグの順。</summary>
+    Partial Public Class ch_receUKE_ruleTableAdapter
+        Public Property ClearBeforeFill() As Boolean = True
+
+        Public Function Fill(ByVal dataTable As ch_receUKE_ruleRptReportDataSet.ch_receUKE_ruleDataTable) As Integer
+            Return TableAdapterCore.FillTable(dataTable, _
+                "SELECT rule_no, レコード識別情報, 項目番号, チェックルール, ユーザー対処方法, 重要度, 重要度フラグ " & _
+                "FROM ch_receUKE_rule ORDER BY 重要度フラグ, rule_no", ClearBeforeFill)
+        End Function
+    End Class
+End Namespace

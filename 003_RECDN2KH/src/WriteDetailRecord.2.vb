@@ -138,9 +138,9 @@ Partial Module WriteDetailRecord
                     rs_mult = sel_com2.ExecuteReader()
 
                     Dim ffuri As Integer = 0
-                    For Each rec_mult_obj As Object In rs_hdr
+                    For rec_mult_obj As Integer = 0 To rs_hdr.FieldCount - 1
 
-                        If rec_mult_obj.name = "YOMI" Then
+                        If rs_hdr.GetName(rec_mult_obj) = "YOMI" Then
                             ffuri = 1
                         End If
                     Next

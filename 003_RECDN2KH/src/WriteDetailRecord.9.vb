@@ -50,7 +50,7 @@ Partial Module WriteDetailRecord
         strFrom = ch_ErrorCheckUtil.GetSeirekiStr(SIMONTH) & "01"
         ' Both ends of the FROM–TO period are inclusive.
         strSQL = "SELECT * FROM tblExceptionalUnit WHERE (電算化コード = ?" & _
-                " AND FROM <= " & strFrom & " AND " & strFrom & " <= TO)"
+                " AND [FROM] <= " & strFrom & " AND " & strFrom & " <= [TO])"
 
         Using conn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=\drs\win3\recdn2kh.mdb")
             conn.Open()

@@ -190,7 +190,7 @@ Module WriteHeaderAndEndRecord
     '機能説明：無し
     'ENS to DRSを考慮
 
-    Public Function WriteRS(ByVal kantokusho As String, ByVal rs_hdr As DAO.Recordset)
+    Public Function WriteRS(ByVal kantokusho As String, ByVal rs_hdr As DAO.Recordset, ByVal khmsName As String)
 
         Dim rtn As New List(Of String)
         Dim MsDBName As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=\drs\win3\recdn2kh.mdb"
@@ -203,10 +203,10 @@ Module WriteHeaderAndEndRecord
         If rs_hdr("paperid").Value = 139 Then
             ' When paperid is 139, the AS record is read instead of the RS record, and field 12 is
             ' left empty below. Every filter value comes from the first header record.
-            SQL_STRING = "SELECT SEMONTH, DATA0, DATA1, DATA2, DATA3 FROM KHMS WHERE (RECORD = ""AS"") AND (SEMONTH = " & rs_hdr("semonth").Value & " AND SIMONTH = " & rs_hdr("SIMONTH").Value & " AND KIKAN = " & rs_hdr("kikan").Value & " AND KANJA = " & rs_hdr("kanja").Value & " AND PAPERID = " & rs_hdr("paperid").Value & " AND HOHDL = " & rs_hdr("hohdl").Value & " AND ROHDL = " & rs_hdr("ROHDL").Value & " AND KO1HDL = " & rs_hdr("ko1hdl").Value & " AND KO2HDL = " & rs_hdr("ko2hdl").Value & " ) ORDER BY NUM;"
+            SQL_STRING = "SELECT SEMONTH, DATA0, DATA1, DATA2, DATA3 FROM " & khmsName & " WHERE (RECORD = ""AS"") AND (SEMONTH = " & rs_hdr("semonth").Value & " AND SIMONTH = " & rs_hdr("SIMONTH").Value & " AND KIKAN = " & rs_hdr("kikan").Value & " AND KANJA = " & rs_hdr("kanja").Value & " AND PAPERID = " & rs_hdr("paperid").Value & " AND HOHDL = " & rs_hdr("hohdl").Value & " AND ROHDL = " & rs_hdr("ROHDL").Value & " AND KO1HDL = " & rs_hdr("ko1hdl").Value & " AND KO2HDL = " & rs_hdr("ko2hdl").Value & " ) ORDER BY NUM;"
             as_rec = True
         Else
-            SQL_STRING = "SELECT SEMONTH, DATA0, DATA1, DATA2, DATA3 FROM KHMS WHERE (RECORD = ""RS"") AND (SEMONTH = " & rs_hdr("semonth").Value & " AND SIMONTH = " & rs_hdr("SIMONTH").Value & " AND KIKAN = " & rs_hdr("kikan").Value & " AND KANJA = " & rs_hdr("kanja").Value & " AND PAPERID = " & rs_hdr("paperid").Value & " AND HOHDL = " & rs_hdr("hohdl").Value & " AND ROHDL = " & rs_hdr("ROHDL").Value & " AND KO1HDL = " & rs_hdr("ko1hdl").Value & " AND KO2HDL = " & rs_hdr("ko2hdl").Value & " ) ORDER BY NUM;"
+            SQL_STRING = "SELECT SEMONTH, DATA0, DATA1, DATA2, DATA3 FROM " & khmsName & " WHERE (RECORD = ""RS"") AND (SEMONTH = " & rs_hdr("semonth").Value & " AND SIMONTH = " & rs_hdr("SIMONTH").Value & " AND KIKAN = " & rs_hdr("kikan").Value & " AND KANJA = " & rs_hdr("kanja").Value & " AND PAPERID = " & rs_hdr("paperid").Value & " AND HOHDL = " & rs_hdr("hohdl").Value & " AND ROHDL = " & rs_hdr("ROHDL").Value & " AND KO1HDL = " & rs_hdr("ko1hdl").Value & " AND KO2HDL = " & rs_hdr("ko2hdl").Value & " ) ORDER BY NUM;"
         End If
 
         Dim rirekismitibunnwaken As Integer = DRSGetProfileInt("drs.ini", "getu", "RecednSeirekiRousai", 1)
@@ -301,7 +301,7 @@ Module WriteHeaderAndEndRecord
     '機能説明：無し
     'ENS to DRSを考慮
 
-    Public Function WriteRS(ByVal kantokusho As String, ByVal dt As DataTable)
+    Public Function WriteRS(ByVal kantokusho As String, ByVal dt As DataTable, ByVal khmsName As String)
 
         Dim MsDBName As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=\drs\win3\recdn2kh.mdb"
 
@@ -311,9 +311,9 @@ Module WriteHeaderAndEndRecord
         ' dt must have at least one row, because every filter value is taken from row 0.
         If dt.Rows(0)("paperid") = 139 Then
             as_rec = True
-            SQL_STRING = "SELECT DATA0, DATA1, DATA2, DATA3 FROM KHMS WHERE (RECORD = ""AS"") AND (SEMONTH = " & dt.Rows(0)("semonth") & " AND SIMONTH = " & dt.Rows(0)("SIMONTH") & " AND KIKAN = " & dt.Rows(0)("kikan") & " AND KANJA = " & dt.Rows(0)("kanja") & " AND PAPERID = " & dt.Rows(0)("paperid") & " AND HOHDL = " & dt.Rows(0)("hohdl") & " AND ROHDL = " & dt.Rows(0)("ROHDL") & " AND KO1HDL = " & dt.Rows(0)("ko1hdl") & " AND KO2HDL = " & dt.Rows(0)("ko2hdl") & " ) ORDER BY NUM;"
+            SQL_STRING = "SELECT DATA0, DATA1, DATA2, DATA3 FROM " & khmsName & " WHERE (RECORD = ""AS"") AND (SEMONTH = " & dt.Rows(0)("semonth") & " AND SIMONTH = " & dt.Rows(0)("SIMONTH") & " AND KIKAN = " & dt.Rows(0)("kikan") & " AND KANJA = " & dt.Rows(0)("kanja") & " AND PAPERID = " & dt.Rows(0)("paperid") & " AND HOHDL = " & dt.Rows(0)("hohdl") & " AND ROHDL = " & dt.Rows(0)("ROHDL") & " AND KO1HDL = " & dt.Rows(0)("ko1hdl") & " AND KO2HDL = " & dt.Rows(0)("ko2hdl") & " ) ORDER BY NUM;"
         Else
-            SQL_STRING = "SELECT DATA0, DATA1, DATA2, DATA3 FROM KHMS WHERE (RECORD = ""RS"") AND (SEMONTH = " & dt.Rows(0)("semonth") & " AND SIMONTH = " & dt.Rows(0)("SIMONTH") & " AND KIKAN = " & dt.Rows(0)("kikan") & " AND KANJA = " & dt.Rows(0)("kanja") & " AND PAPERID = " & dt.Rows(0)("paperid") & " AND HOHDL = " & dt.Rows(0)("hohdl") & " AND ROHDL = " & dt.Rows(0)("ROHDL") & " AND KO1HDL = " & dt.Rows(0)("ko1hdl") & " AND KO2HDL = " & dt.Rows(0)("ko2hdl") & " ) ORDER BY NUM;"
+            SQL_STRING = "SELECT DATA0, DATA1, DATA2, DATA3 FROM " & khmsName & " WHERE (RECORD = ""RS"") AND (SEMONTH = " & dt.Rows(0)("semonth") & " AND SIMONTH = " & dt.Rows(0)("SIMONTH") & " AND KIKAN = " & dt.Rows(0)("kikan") & " AND KANJA = " & dt.Rows(0)("kanja") & " AND PAPERID = " & dt.Rows(0)("paperid") & " AND HOHDL = " & dt.Rows(0)("hohdl") & " AND ROHDL = " & dt.Rows(0)("ROHDL") & " AND KO1HDL = " & dt.Rows(0)("ko1hdl") & " AND KO2HDL = " & dt.Rows(0)("ko2hdl") & " ) ORDER BY NUM;"
         End If
 
         Dim rtn As New List(Of String)

@@ -27,7 +27,7 @@ Public Class batchNo
 
         If UBound(OpenArgsVal) <> 2 Then
             MsgBox("対象のDBFが指定されていません")
-            Call Close_Click(e, sender)
+            Call Close_Click(sender, e) : Exit Sub
         Else
             Me.SIMONTH = OpenArgsVal(0)
             Me.semonth = OpenArgsVal(1)
@@ -36,7 +36,7 @@ Public Class batchNo
 
         If hdrdbf = "" Then
             MsgBox("対象のDBFが指定されていません")
-            Call Close_Click(e, sender)
+            Call Close_Click(sender, e) : Exit Sub
         End If
 
         lblTitle.Text = SIMONTH & "分請求差分情報"
@@ -45,6 +45,10 @@ Public Class batchNo
         Call MakeRecordSet.DelTblAllRecEx("BATCHNUM")
 
         Call HdrReadDBF(Me.hdrdbf)
+        ' バッチ番号一覧は BATCHNUM を読み込んでから作り直す（先に作った一覧は前回の内容）
+        bnoList.DataSource = CommonAccessClass.DBItemListCreate("BNO_List")
+        bnoList.DisplayMember = "DisplayData"
+        bnoList.ValueMember = "ListData1"
     End Sub
 
     Private Sub AddMonth_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddMonth.Click
@@ -71,7 +75,7 @@ Public Class batchNo
                         ' semonth and 計算年月 takes SIMONTH.
                         cmd.Parameters.AddWithValue("@請求年月", semonth)
                         cmd.Parameters.AddWithValue("@計算年月", SIMONTH)
-                        cmd.Parameters.AddWithValue("@バッチ番号", CStr(.SelectedItems(i)))
+                        cmd.Parameters.AddWithValue("@バッチ番号", CStr(.SelectedItems(i).ListData1))
 
                         Dim MihariDr As OleDb.OleDbDataReader = cmd.ExecuteReader()
                         If Not MihariDr.HasRows Then
@@ -85,7 +89,7 @@ Public Class batchNo
                             ' month-to-column mapping.
                             icmd.Parameters.AddWithValue("@計算年月", SIMONTH)
                             icmd.Parameters.AddWithValue("@請求年月", semonth)
-                            icmd.Parameters.AddWithValue("@バッチ番号", CStr(.SelectedItems(i)))
+                            icmd.Parameters.AddWithValue("@バッチ番号", CStr(.SelectedItems(i).ListData1))
                             icmd.ExecuteNonQuery()
                             icmd.Dispose()
                         End If
@@ -102,7 +106,7 @@ ErrorHandler:
         Exit Sub
     End Sub
 
-    Private Sub bnoList_AfterUpdate()
+    Private Sub bnoList_AfterUpdate() Handles bnoList.SelectedIndexChanged
         Call PersonListUpdate()
     End Sub
 
@@ -276,10 +280,10 @@ ErrorEnd:
                         ' Each selected batch adds one parenthesized term, joined by OR. Batches
                         ' 12 and 15 give "(BATCH_NO = '12') OR (BATCH_NO = '15')".
                         strSQL = strSQL & "(BATCH_NO = '" _
-                                      & .SelectedItems(i) & "')"
+                                      & .SelectedItems(i).ListData1 & "')"
                     Else
                         strSQL = strSQL & " OR (BATCH_NO = '" _
-                                      & .SelectedItems(i) & "')"
+                                      & .SelectedItems(i).ListData1 & "')"
                     End If
                 Next
             End With
@@ -307,10 +311,10 @@ ErrorHandler:
                 For i = 0 To .SelectedItems.Count - 1
                     If strSQL = "" Then
                         strSQL = strSQL & "(BATCH_NO = '" _
-                                      & .SelectedItems(i) & "')"
+                                      & .SelectedItems(i).ListData1 & "')"
                     Else
                         strSQL = strSQL & " OR (BATCH_NO = '" _
-                                      & .SelectedItems(i) & "')"
+                                      & .SelectedItems(i).ListData1 & "')"
                     End If
                 Next
             End With
@@ -318,6 +322,8 @@ ErrorHandler:
 
         strSQL = ("SELECT DISTINCT PIDNUM AS 患者番号,PNAME AS 患者氏名 " _
                   & "FROM BATCHNUM WHERE " & strSQL)
+        pidList.DataSource = CommonAccessClass.DBItemListCreate(strSQL)
+        pidList.DisplayMember = "DisplayData"
         Exit Sub
 
 ErrorHandler:

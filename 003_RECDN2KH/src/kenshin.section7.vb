@@ -168,6 +168,7 @@ Partial Module kenshin2
         fs = CreateObject("Scripting.FileSystemObject")
 
         For Each folderItem In createdFolders
+            If Not folderItem.EndsWith("_" & kubun & "\") Then Continue For
             folder = fs.GetFolder(fs.GetAbsolutePathName(folderItem))
             fName = folder.name
             ' Folder names must hold at least two underscores, as in "A_B_x", which gives sender
@@ -383,10 +384,12 @@ Partial Module kenshin2
             End If
             ' The submission number falls back to field "0", the same value stored as the insurer
             ' number. This lookup runs even when kanjanum is empty.
+            If kanjanum <> "" Then
             If GetDataExceptKensaFromChuukanTable(kanjanum, SIMONTH, DAIKOUBAN) <> "" Then
                 rs.Fields("提出先番号").Value = GetDataExceptKensaFromChuukanTable(kanjanum, SIMONTH, DAIKOUBAN)
             Else
                 rs.Fields("提出先番号").Value = GetDataExceptKensaFromChuukanTable(kanjanum, SIMONTH, "0")
+            End If
             End If
             rs.Update()
             rs.Close()

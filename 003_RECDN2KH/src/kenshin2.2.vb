@@ -203,10 +203,11 @@ Partial Module kenshin2
                 Kill("kenshin_XMLCheck.log")
             End If
             Dim dirname As Object
-            Dim doXCok As Boolean
+            Dim doXCok As Boolean = True
 
             For Each dirname In createdFolders
-                doXCok = kenshin_xmlcheck.DoXmlCheck(dirname, papertypeLoopCnt)
+                If Not dirname.EndsWith("_" & papertypeLoopCnt & "\") Then Continue For
+                doXCok = kenshin_xmlcheck.DoXmlCheck(dirname, papertypeLoopCnt) And doXCok
             Next dirname
             If doXCok = False Then
                 MsgBox("XMLファイルのスキーマチェックでエラーまたは警告が発生しました。サポートに連絡してください。")
@@ -226,6 +227,7 @@ Func_Normally_Exit:
         ret = ix
 
 Func_Exit:
+        If ret = -1 Then Call UninitPantbForKusuridbf()
         Return ret
 
     End Function

@@ -253,7 +253,7 @@ loop_Next_kekka:
         'value = "5.5", format = "#0.0"の時に表示値が0.6となってしまう問題に対策
         If Len(value) > Len(res) AndAlso Mid(value, Len(res) + 1, 1) = "5" Then
             res = Left(value, Len(res)) & "6"
-            res = Format(res, FormatString)
+            res = VB6.Format(res, FormatString)
         End If
 
         posPoint1 = InStr(1, FormatString, ".")

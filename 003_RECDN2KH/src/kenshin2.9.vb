@@ -401,7 +401,7 @@ Partial Module kenshin2
                     kenshin_PrintErrorRecord("異常なid3ncode : " & Data0, "", kanjanum, SIMONTH)
                 End If
 
-                recdr = recd.OpenRecordSet("SELECT * FROM XMLhg08tab WHERE XML用項目コード = '" & Replace(codeinkusuridbf, "'", "''") & "'")
+                recdr = recd.OpenQuery("SELECT * FROM XMLhg08tab WHERE XML用項目コード = '" & Replace(codeinkusuridbf, "'", "''") & "'")
                 If recdr.HasRows = False Then
                 Else
 

@@ -261,7 +261,7 @@ Partial Module kenshin2
         ' With count 5, the name ends in _000005.xml. Counts above 999999 keep only their last six
         ' digits. count runs across all patients rather than per folder, and the same base name is
         ' used in both DATA (prefix h) and CLAIMS (prefix c).
-        xmlfilename = GetDataExceptKensaFromChuukanTable(kanjanum, SIMONTH, KIBAN) & "_" & Today.ToString("yyyyMMdd") & "_" & sousinkaisuu & "_" & kubun & "_" & Right("000000" & count, 6) & ".xml"
+        xmlfilename = GetDataExceptKensaFromChuukanTable(kanjanum, SIMONTH, KIBAN) & "_" & teishutubi & "_" & sousinkaisuu & "_" & kubun & "_" & Right("000000" & count, 6) & ".xml"
         ' kubun 1 writes checkup data and its billing file. Any other value writes guidance data
         ' and its billing file.
         If kubun = 1 Then
@@ -330,7 +330,7 @@ Partial Module kenshin2
             End If
             ' The key is the agent or insurer code, not the folder name. Collection.Add raises an
             ' error if that key is already present.
-            createdFolders.Add(folderSyonyuInfo, sentaku)
+            createdFolders.Add(folderSyonyuInfo, sentaku & "_" & kubun)
             MkDir(folderSyonyuInfo)
             MkDir(folderSyonyuInfo & "DATA")
             MkDir(folderSyonyuInfo & "CLAIMS")
@@ -439,7 +439,7 @@ Partial Module kenshin2
 
             dtadrs.CommandText = strSelect
 
-            Dim reader As OleDbDataReader = dtadrs.ExecuteReader()
+            Dim reader As DataTableReader = New DataView(tyukanDataTable, "PAPERID = " & (134 + kubun), "KANJA", DataViewRowState.CurrentRows).ToTable(True, "KANJA", "SIMONTH", "SEMONTH", "PAPERID", "HOHDL", "KO1HDL").CreateDataReader()
             kazoe = 0
             While reader.Read()
                 ' 指定した請求対象月のデータのみ処理を行う
@@ -454,6 +454,7 @@ Partial Module kenshin2
                         ' "ERROR" stops the whole run with -1. The summary files and the schema
                         ' check below are skipped.
                         If tempResult = "ERROR" Then
+                            kenshin_util.UninitPantbForKusuridbf()
                             Return -1
                         End If
                         ProcessPersonData(reader.Item("kanja"), reader.Item("SIMONTH"), drivepath, teishutubi, sousinkaisuu, kazoe, kubun)

@@ -34,6 +34,7 @@ Public Class kenshinMessage
             "手動でアーカイブファイルを作成する場合は" & vbCrLf & "(1)ｄｒｓフォルダの下の「" & FSO.GetFileName(OpenArgs) & _
             "」というフォルダをアーカイブしてください。" & vbCrLf & _
             "(2)アーカイブファイル名は「" & FSO.GetFileName(OpenArgs) & ".zip」にしてください。" & vbCrLf
+        ラベル63.Text = Msg
     End Sub
 
     Property RecordSource() As String

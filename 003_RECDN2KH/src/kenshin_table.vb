@@ -1121,7 +1121,7 @@ ErrExit:
                         Exit For
                     End If
                     drin = matchDrs(i + j)
-                    If drin.Item("data0") = item1 _
+                    If drin.Item("data0") = item1 And drin.Item("KANJA") = dr.Item("KANJA") And drin.Item("SIMONTH") = dr.Item("SIMONTH") _
                             And (semonth = 0 Or (CType(drin.Item("SEMONTH"), System.Object)).ToString = semonth.ToString) Then
                         item2 = item2 & drin.Item("Data1")
                         item2 = item2 & drin.Item("Data2")

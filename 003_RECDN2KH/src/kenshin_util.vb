@@ -125,7 +125,7 @@ Module kenshin_util
         Dim cmd0 As OleDbCommand
         Dim cmd2 As OleDbCommand
         Dim dr0 As OleDbDataReader
-        Dim dr2 As OleDbDataReader
+        Dim dr2 As DataTableReader
         Dim id3ncode As String
         Dim SQLstr As String
         Dim jlac10codeFound As Boolean
@@ -163,7 +163,7 @@ Module kenshin_util
             ' order as in the SQL: KANJA first, then SIMONTH.
             cmd2.Parameters.AddWithValue("@KANJA", kanjanum)
             cmd2.Parameters.AddWithValue("@SIMONTH", SIMONTH)
-            dr2 = cmd2.ExecuteReader()
+            dr2 = kenshin2.MakeKensakekkaTable(kanjanum, SIMONTH).CreateDataReader()
 
             Do While dr2.Read()
                 ' Only data0 of the patient's KK records for that month is compared against the

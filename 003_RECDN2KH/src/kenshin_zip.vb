@@ -6,11 +6,20 @@ Module kenshin_zip
     Public Function MakeKenshinPathArray() As Collection
         Dim PathArray As New Collection
         Dim hokenshaName As Object
+        Dim selected As New Collection
+        Dim kubun As Integer
 
         For Each hokenshaName In kenshin2.hokenshaListSelectedItems
             ' Paths follow selection order; each selected name is the key into createdFolders.
-            PathArray.Add(kenshin2.createdFolders.Item(hokenshaName))
+            ' 健診（_1）と指導（_2）のフォルダがあればそれぞれを、その保険者の名前と組にして返す。
+            For kubun = 1 To 2
+                If kenshin2.createdFolders.Contains(hokenshaName & "_" & kubun) Then
+                    PathArray.Add(kenshin2.createdFolders.Item(hokenshaName & "_" & kubun))
+                    selected.Add(hokenshaName)
+                End If
+            Next
         Next
+        kenshin2.hokenshaListSelectedItems = selected
 
         MakeKenshinPathArray = PathArray
     End Function

@@ -1,7 +1,8 @@
 /*
  * Stand-in for the Scripting runtime's FileSystemObject (COM "Scripting.FileSystemObject", scrrun.dll;
  * DESIGN.md stand-in 4), with the members that 003 calls (kenshin2.vb, kenshin.section7.vb, kenshin_zip.vb,
- * kenshin_xmlcheck.vb, kenshinMessage.vb, kenshin_util.vb, Henrei.vb, Recdn.vb OutputFukuhon).
+ * kenshin_xmlcheck.vb, kenshinMessage.vb, kenshin_util.vb, Henrei.vb, Recdn.vb OutputFukuhon, the 副本 step of
+ * FDoutSeikyuMonth.vb and FDoutMonths.vb).
  * Paths are Windows paths: backslashes, drive letters and names in any case. Mono's File.Exists,
  * Directory.Exists and Directory.GetFiles take neither backslashes nor other cases, so each path is turned
  * into its Linux form first; a drive letter is a folder "X:" in the current folder, and C: may be a link
@@ -69,6 +70,9 @@ namespace Scripting
             return new Drive(Local(name));
         }
 
+        /// <summary>The drives by name: Drives("A:") is GetDrive("A:").</summary>
+        public Drives Drives => new Drives(this);
+
         public Folder GetFolder(string FolderPath)
         {
             if (!Directory.Exists(Local(FolderPath)))
@@ -92,6 +96,15 @@ namespace Scripting
         /// <summary>IOMode 8 (ForAppending) with Create True, as the caller opens it.</summary>
         public TextStream OpenTextFile(string FileName, int IOMode = 1, bool Create = false, int Format = 0) =>
             new TextStream(new FileStream(Local(FileName), Create ? FileMode.Append : FileMode.Open, FileAccess.Write));
+    }
+
+    public class Drives
+    {
+        readonly FileSystemObject fso;
+
+        internal Drives(FileSystemObject fso) { this.fso = fso; }
+
+        public Drive this[string Key] => fso.GetDrive(Key);
     }
 
     public class Drive

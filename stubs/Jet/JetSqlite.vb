@@ -135,7 +135,12 @@ Namespace Global.JetSqlite
             If m.Success Then
                 Dim table As String = m.Groups(1).Value.Trim("["c, "]"c, """"c)
                 If Query("SELECT 1 FROM pragma_table_info(?) WHERE name = 'jet_nocolumns'", New Object() {table}, False).Rows.Count > 0 Then
-                    Raw("ALTER TABLE [" & table & "] DROP COLUMN jet_nocolumns", Nothing)
+                    ' SQLite refuses the drop while a view made on an earlier table of this name names columns not
+                    ' added yet (Jet doesn't check views); the next ADD tries again.
+                    Try
+                        Raw("ALTER TABLE [" & table & "] DROP COLUMN jet_nocolumns", Nothing)
+                    Catch ex As Global.Mono.Data.Sqlite.SqliteException
+                    End Try
                 End If
             End If
             Return n

@@ -63,9 +63,14 @@ public class PantbObject
         return fields == null ? "" : string.Concat(fields.Select(f => f.Name + " " + f.Type + " " + f.Size + ","));
     }
 
-    /// <summary>Creates an empty table from "NAME T S,NAME T S,..." (names upper-cased as dBASE keeps them).</summary>
+    /// <summary>
+    /// Creates an empty table from "NAME T S,NAME T S,..." (names upper-cased as dBASE keeps them).
+    /// An existing table is kept: 003's returned-claim import calls this when only the index is
+    /// missing and goes on to index the table and add to it; 002 makes its copies in a new folder.
+    /// </summary>
     public short CreateTable(string dbf, string fieldInfo)
     {
+        if (File.Exists(Find("", dbf))) return 0;
         var defs = fieldInfo.Split(',').Select(x => x.Split(new[] { ' ' }, StringSplitOptions.RemoveEmptyEntries)).Where(x => x.Length >= 3).ToList();
         int hl = 33 + 32 * defs.Count;
         var b = new byte[hl + 1];
@@ -161,7 +166,11 @@ public class PantbObject
 
     public short MoveNext() { current++; return 0; }
 
-    /// <summary>"NAME T S value,..." of the current record: C values in double quotes, I decimal, B 0x hex; * first when removed.</summary>
+    /// <summary>
+    /// "NAME T S value,..." of the current record: C values in double quotes without the blanks that pad them (an empty
+    /// field gives "", which 003's import turns into " "; its SQL compares RECORD, BATCH_NO, TEISHUTU with unpadded
+    /// text), I decimal, B 0x hex; * first when removed.
+    /// </summary>
     public string GetFields()
     {
         if (current < batchStart || current >= batchStart + batchCount) return "";
@@ -269,7 +278,7 @@ public class PantbObject
 
     string Show(Field f, byte[] r)
     {
-        if (f.Type == 'C') return "\"" + Sjis.GetString(r, f.Offset, f.Size) + "\"";
+        if (f.Type == 'C') return "\"" + Sjis.GetString(r, f.Offset, f.Size).TrimEnd(' ') + "\"";
         if (f.Type == 'B') return "0x" + BitConverter.ToString(r, f.Offset, f.Size).Replace("-", "");
         if (f.Type != 'I') return Sjis.GetString(r, f.Offset, f.Size).Trim();
         long v = 0;

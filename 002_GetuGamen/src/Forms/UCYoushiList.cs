@@ -1747,11 +1747,12 @@ namespace GetuGamen.Forms
                 if (re.Kind == kind && re.SeikyuTsuki != seikyuTsuki && re.KeisanzumiDensan)
                 {
                     sb.AppendLine().Append(re.Pidnum).Append(" ").Append(re.Pname);
+                    bMsgShow = true;
                 }
             }
             if (bMsgShow)
             {
-                MessageBox.Show("請求年月が異なるため、電算出力されません。請求年月を変更してから出力してください。");
+                MessageBox.Show("請求年月が異なるため、電算出力されません。請求年月を変更してから出力してください。" + sb.ToString());
             }
         }
 

@@ -11,10 +11,12 @@
 //   /Z4     差分 run: the khhd rows get a BATCH_NO
 //   /Z15    件数照合: no calculation; the output lists each paper's sorted and calculated counts
 //   /L      hoken.txt (Claims.WriteHokenTxt)
-//   /Ze6 [/Z6printer]  print: the receipts are added to the print spool getusb.prn (this machine has no printer);
+//   /Ze6 [/Z6printer]  print: the receipts are added to the print spool getusb.prn (no printer is reached);
 //   /P<file> (GetuGamen passes /P/gout.txt)  file output: the receipts are written to the file.
-// Other switches change nothing here. Each calculated claim gets (or has overwritten) its receipt row in seisan.dbf
-// in the layout that Funcs.CheckKeisanzumiInSeisanDbf* read: SE_KIND the paper, SE_SYUBETU 0x0A00 (a clean month
+// Other switches change nothing here (/Z17, for one: the stand-in makes no temporary receipt to skip); 総括 runs
+// (getu.tmp mode 16, /Z2<sumopt>) and 患者請求書 runs (/Z14) make no receipts and are left alone.
+// Each calculated claim gets (or has overwritten) its receipt row in seisan.dbf in the layout that
+// Funcs.CheckKeisanzumiInSeisanDbf* read: SE_KIND the paper, SE_SYUBETU 0x0A00 (a clean month
 // claim), SE_ORGSEI9 handle << 16 | designated insurance << 8, SE_SEI9BI / SE_FROM / SE_TO the billing month and
 // the treatment month as month codes (0: billing month not decided), SE_HOTEN / SE_TOTAL the points, SE_TIME the
 // time (Unix seconds), SE_DATA bytes 17-18 points * 2, SE_DATA2 byte 35 the billing method (getu.tmp's
@@ -56,6 +58,8 @@ namespace GetuHosts
             };
 
             var t = new GetuTmpFile(tmp);
+            if (t.Mode == 16 || has("/Z14") || args.Any(a => a.StartsWith("/Z2", StringComparison.OrdinalIgnoreCase)))
+                return 0;
             HashSet<string> sorted = Claims.ReadListKeys(Claims.ListFile);
             if (sorted == null)
             {

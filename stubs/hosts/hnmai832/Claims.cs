@@ -61,6 +61,9 @@ namespace GetuHosts
         public int Month { get { return Value(3); } }
         public int PidnumStart { get { return Value(7); } }
         public int DayFrom { get { return Value(8); } }
+        /// <summary>kikan_end: the last treatment month of the run (the treatment month unless GetuTmpParams gave another).</summary>
+        public int EndYear { get { return Value(9) + 1900; } }
+        public int EndMonth { get { return Value(10); } }
         public int PidnumEnd { get { return Value(14); } }
         public int DayTo { get { return Value(15); } }
         /// <summary>The billing month (0, 0 when none is given).</summary>

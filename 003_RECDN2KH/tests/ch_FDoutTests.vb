@@ -1,0 +1,167 @@
+Imports System.Reflection
+
+''' <summary>
+''' The claim-file check (レセ電算請求データチェック, ch_FDout → ch_ErrorCheckMain.ch_rececheck) on a RECEIPTC.UKE in drive A
+''' (/drs/win3/A:), its result list (ReportViewMakeFD over ErLogTbl_makeFD2) and the check-rule report of the menu, in a
+''' /drs/win3 laid out from the settings that 003 ships. The master check of RecednChecker is left out (CheckBox1).
+''' </summary>
+Public Class ch_FDoutTests
+    Implements IDisposable
+
+    Private Const Win3 As String = "/drs/win3"
+    Private ReadOnly oldDir As String = Directory.GetCurrentDirectory()
+    Private ReadOnly backup As String = Path.Combine(Path.GetTempPath(), "recdn2kh-tests-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly shipped As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "win3")
+    Private ReadOnly laidOut As New List(Of String) From {"recdn2kh.mdb", "report2.csv", "A:/RECEIPTC.UKE"}
+    Private ReadOnly driveA As String = Path.Combine(Win3, "A:")
+    Private ReadOnly madeDriveA As Boolean = Not Directory.Exists(Path.Combine(Win3, "A:"))
+    Private ReadOnly sjis As Encoding = Encoding.GetEncoding(932)
+    ''' <summary>The texts of the message boxes that the program showed, in order.</summary>
+    Private ReadOnly messages As New List(Of String)
+    Private WithEvents closer As New Timer With {.Interval = 50}
+    Private answer As DialogResult = DialogResult.OK
+
+    Public Sub New()
+        Directory.CreateDirectory(driveA)
+        Directory.CreateDirectory(backup)
+        For Each file As String In Directory.GetFiles(shipped)
+            laidOut.Add(Path.GetFileName(file))
+        Next
+        For Each name As String In laidOut
+            Dim file As String = Path.Combine(Win3, name)
+            If System.IO.File.Exists(file) Then System.IO.File.Move(file, Path.Combine(backup, name.Replace("/", "_")))
+            If System.IO.File.Exists(Path.Combine(shipped, name)) Then System.IO.File.Copy(Path.Combine(shipped, name), file)
+        Next
+        closer.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        closer.Stop()
+        For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+            f.Dispose()
+        Next
+        OleDbRecdn2kh.CloseDB()
+        Directory.SetCurrentDirectory(oldDir)
+        For Each name As String In laidOut
+            Dim file As String = Path.Combine(Win3, name)
+            If System.IO.File.Exists(file) Then System.IO.File.Delete(file)
+            If System.IO.File.Exists(Path.Combine(backup, name.Replace("/", "_"))) Then System.IO.File.Move(Path.Combine(backup, name.Replace("/", "_")), file)
+        Next
+        If madeDriveA Then Directory.Delete(driveA)
+        Directory.Delete(backup, True)
+    End Sub
+
+    ''' <summary>Answers each message box as the user would (answer), keeping its text.</summary>
+    Private Sub closer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles closer.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If f.Visible AndAlso f.GetType().Name.Contains("MessageBox") Then
+                Dim text As New StringBuilder
+                For Each field As FieldInfo In f.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+                    If field.FieldType Is GetType(String) Then text.Append(CStr(field.GetValue(f))).Append(" ")
+                Next
+                messages.Add(text.ToString())
+                f.DialogResult = answer
+            End If
+        Next
+    End Sub
+
+    ''' <summary>A claim file (社保, 請求 R6/06) with one patient: IR, RE, HO, SI, SY, GO, in Shift_JIS with CR LF.</summary>
+    Private Sub WriteClaimFile(ByVal name As String, ByVal insurer As String, ByVal siFields As Integer, ByVal disease As String)
+        Dim re As String = "RE,1,1112,50605," & name & ",1,3450101,,,,,,,0001" & New String(","c, 24)
+        Dim si As String = "SI,11,1,111000110,,288,1" & New String(","c, siFields - 7)
+        Dim lines() As String = {
+            "IR,1,13,1,1234567,,テスト医院,50606,00,03-1234-5678",
+            re,
+            "HO," & insurer & ",１２３,４５６７,1,288,,,,,,,,,",
+            si,
+            "SY,0000999,50605,1,," & disease & ",,",
+            "GO,1,288,99"}
+        System.IO.File.WriteAllText(Path.Combine(driveA, "RECEIPTC.UKE"), String.Join(vbCrLf, lines) & vbCrLf, sjis)
+    End Sub
+
+    ''' <summary>Drive A typed into the check screen, the master check off, チェック開始 clicked.</summary>
+    Private Function RunCheck() As ch_FDout
+        Dim screen As New ch_FDout
+        screen.Show()
+        screen.Controls.Find("texboxdrive", True)(0).Text = "A"
+        CType(screen.Controls.Find("CheckBox1", True)(0), CheckBox).Checked = True
+        CType(screen.Controls.Find("ch_FDout", True)(0), Button).PerformClick()
+        Application.DoEvents()
+        Return screen
+    End Function
+
+    Private Function LoggedRules() As List(Of Integer)
+        Using db As New OleDbRecdn2kh("\drs\win3\recdn2kh.mdb")
+            Return db.OpenDataTable("ErLogTbl_makeFD2").Rows.Cast(Of DataRow)().Select(Function(r) CInt(r("rule_no"))).ToList()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub CheckListsTheFaultsOfTheClaimFileOnDriveA()
+        ' 氏名に姓名間の空白なし、保険者番号なし、SI の項目が一つ足りない、傷病名に外字
+        WriteClaimFile("山田太郎", "", 43, "胃炎①")
+
+        RunCheck()
+
+        Assert.Equal(New List(Of Integer) From {4, 8, 302, 2}, LoggedRules())
+        Assert.Contains(messages, Function(m) m.Contains("CSVファイルエラーチェックが完了しました。"))
+        Dim list As ReportViewMakeFD = Application.OpenForms.OfType(Of ReportViewMakeFD)().Single()
+        Dim grid As DataGridView = list.GetGrid()
+        Assert.Equal(4, grid.Rows.Count)
+        Assert.Equal("患者番号：0001 の患者氏名「山田太郎」の姓名間に空白文字がありません。", grid.Rows(0).Cells(2).Value)
+        Assert.Equal("患者番号：0001 のSIレコードのフィールド数が43でした。", grid.Rows(2).Cells(3).Value)
+    End Sub
+
+    <Fact>
+    Public Sub CheckOfACleanClaimFileLogsNothing()
+        WriteClaimFile("山田　太郎", "06130012", 44, "")
+
+        Dim screen As ch_FDout = RunCheck()
+
+        Assert.Empty(LoggedRules())
+        Assert.Equal("エラーチェックが終了しました。", screen.Controls.Find("label_status", True)(0).Text)
+        Assert.Equal(0, Application.OpenForms.OfType(Of ReportViewMakeFD)().Single().GetGrid().Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub CheckOfAMissingFileTellsTheUserAndStops()
+        answer = DialogResult.Cancel
+        Directory.SetCurrentDirectory(Win3)
+        Dim recdn As New Recdn
+
+        recdn.ErrorCheck("A:", "RECEIPTC.UKE")
+
+        Assert.Contains(messages, Function(m) m.Contains("チェックするファイル「A:\RECEIPTC.UKE」がありません。"))
+        Assert.Contains(messages, Function(m) m.Contains("処理を中断します。"))
+    End Sub
+
+    <Fact>
+    Public Sub ListSavedAndOpenedWithoutAnOpenerKeepsTheProgramRunning()
+        WriteClaimFile("山田太郎", "06130012", 44, "")
+        RunCheck()
+        Dim list As ReportViewMakeFD = Application.OpenForms.OfType(Of ReportViewMakeFD)().Single()
+
+        CType(list.Controls.Find("btnSaveOpen", True)(0), Button).PerformClick()
+
+        Dim csv() As String = System.IO.File.ReadAllLines(Path.Combine(Win3, "report2.csv"), sjis)
+        Assert.Equal("通番,rule_no,内容1,内容2,処置", csv(0))
+        Assert.StartsWith("1,4,患者番号：0001 の患者氏名「山田太郎」", csv(1))
+        Assert.Contains(messages, Function(m) m.Contains("/drs/win3/report2.csv に保存しました。"))
+    End Sub
+
+    <Fact>
+    Public Sub MenuReportButtonShowsTheCheckRulesMostImportantFirst()
+        Directory.SetCurrentDirectory(Win3)
+        Using menu As New FDmenu
+            menu.Show()
+            CType(menu.Controls.Find("コマンド13", True)(0), Button).PerformClick()
+            Application.DoEvents()
+
+            Dim report As Form = Application.OpenForms.Cast(Of Form)().Single(Function(f) f.Name = "ch_receUKE_ruleReportView")
+            Dim grid As DataGridView = CType(report.Controls.Find("DataGridView1", True)(0), DataGridView)
+            Assert.Equal(30, grid.Rows.Count)
+            Assert.Equal(2, grid.Rows(0).Cells(0).Value)
+            Assert.Equal("TS", grid.Rows(29).Cells(1).Value)
+        End Using
+    End Sub
+End Class
