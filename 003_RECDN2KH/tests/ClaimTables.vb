@@ -95,24 +95,29 @@ Public MustInherit Class ClaimTables
     Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs) Handles answerer.Tick
         For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
             If Not f.Visible Then Continue For
-            Select Case f.GetType().Name
-                Case "Form"
-                    ' the VB runtime's InputBox (the drive letter of the old screens): its proposed answer
-                    Messages.Add(f.Controls.OfType(Of Label)().First().Text)
-                    f.Controls.OfType(Of Button)().First(Function(b) b.DialogResult = DialogResult.OK).PerformClick()
-                Case "MessageBoxForm"
-                    Messages.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
-                    Dim buttons = f.Controls.OfType(Of Button)()
-                    Dim ok = buttons.FirstOrDefault(Function(b) b.DialogResult = DialogResult.OK OrElse b.DialogResult = DialogResult.Yes)
-                    If ok Is Nothing Then ok = buttons.First()
-                    ok.PerformClick()
-                Case "InputFolderBox"
-                    f.Controls.Find("input", True)(0).Text = FolderAnswer
-                    CType(f.Controls.Find("OKbutton", True)(0), Button).PerformClick()
-                Case "InputBoxForm"
-                    f.Controls.Find("tbFilePath", True)(0).Text = FukuhonAnswer
-                    CType(f.Controls.Find(If(FukuhonAnswer = "Nothing", "btnCancel", "btnOK"), True)(0), Button).PerformClick()
-            End Select
+            Try
+                Select Case f.GetType().Name
+                    Case "Form"
+                        ' the VB runtime's InputBox (the drive letter of the old screens): its proposed answer
+                        Messages.Add(f.Controls.OfType(Of Label)().First().Text)
+                        f.Controls.OfType(Of Button)().First(Function(b) b.DialogResult = DialogResult.OK).PerformClick()
+                    Case "MessageBoxForm"
+                        Messages.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                        Dim buttons = f.Controls.OfType(Of Button)()
+                        Dim ok = buttons.FirstOrDefault(Function(b) b.DialogResult = DialogResult.OK OrElse b.DialogResult = DialogResult.Yes)
+                        If ok Is Nothing Then ok = buttons.First()
+                        ok.PerformClick()
+                    Case "InputFolderBox"
+                        f.Controls.Find("input", True)(0).Text = FolderAnswer
+                        CType(f.Controls.Find("OKbutton", True)(0), Button).PerformClick()
+                    Case "InputBoxForm"
+                        f.Controls.Find("tbFilePath", True)(0).Text = FukuhonAnswer
+                        CType(f.Controls.Find(If(FukuhonAnswer = "Nothing", "btnCancel", "btnOK"), True)(0), Button).PerformClick()
+                End Select
+            Catch ex As Exception
+                ' an exception here would end the test host: keep it where the test's assertions see it
+                Messages.Add("answering " & f.GetType().Name & ": " & ex.Message)
+            End Try
         Next
     End Sub
 

@@ -46,7 +46,7 @@ Public Class FDoutTests
     End Function
 
     <Fact>
-    Public Sub ClaimMonthScreenWritesToDriveAAndMakesTheFukuhon()
+    Public Sub ClaimMonthScreenWritesToDriveAChecksItAndMakesTheFukuhon()
         Dim patients = {Taro(), Hanako()}
         WriteClaims("", 50606, 50605, 1, patients)
         WriteSeisan(50606, 50605, patients)
@@ -56,6 +56,7 @@ Public Class FDoutTests
         Click(menu, "GoFDoutForm_Tsuki")
         Dim screen As FDoutSeikyuMonth = Opened(Of FDoutSeikyuMonth)()
         Pick(screen)
+        Find(Of RadioButton)(screen, "optCheckYes").Checked = True
         Find(Of CheckBox)(screen, "chb_fukuhon").Checked = True
         Click(screen, "FDout")
 
@@ -68,6 +69,8 @@ Public Class FDoutTests
         Assert.Equal({"書き込みが無事終了しました。" & vbCrLf & "出力先：A:\RECEIPTC.UKE", "副本の作成が完了しました。"}, Messages)
         Assert.Equal("終了： 2件のレセプトをファイル「A:\RECEIPTC.UKE」に出力しました。", Find(Of Label)(screen, "label_status").Text)
         Assert.Equal("A:", New Recdn().ReadSettingFromMDB("RecentSavePath", ""))
+        ' the check after writing found nothing: its list is open and empty
+        Assert.Equal(0, Find(Of DataGridView)(Opened(Of ReportViewMakeFD)(), "DataGridView1").Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
     End Sub
 
     <Fact>

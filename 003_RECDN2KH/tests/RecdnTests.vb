@@ -91,6 +91,25 @@ Public Class RecdnTests
     End Sub
 
     <Fact>
+    Public Sub TheCheckAfterWritingShowsTheFixesAndSavesThemAsCsv()
+        Dim p2 = Hanako()
+        p2.Name = "試験　①子"
+        p2.Yomi = "シケン　イチコ"
+        WriteMonth("", 50605, 1, {Taro(), p2})
+
+        Dim r As New Recdn()
+        r.OutputUKE(2024, 6, 1, True, OutDir, False, False, OutputUKEOption.BIT_BIKKURI_NO_MSSAGE Or OutputUKEOption.BIT_OUTPUT_DG_TO_CSV)
+
+        ' ① is outside JIS: the name became its furigana, and the fix is listed in the window and in the CSV
+        Assert.StartsWith("RE,2,1212,50605,シケン　イチコ,", ReadUke(Path.Combine(OutDir, "RECEIPTC.UKE"))(5))
+        Assert.Same(Recdn.ReportForms(0), Application.OpenForms.OfType(Of ReportViewMakeFD)().Single())
+        Dim csv() As String = System.IO.File.ReadAllLines(Path.Combine(OutDir, "ErrorReport_MakeFD.csv"), Sjis)
+        Assert.Equal(2, csv.Length)
+        Assert.StartsWith("1,6,患者番号：1002 の患者氏名「試験　①子」にJIS規格外文字「①」が含まれていました。", csv(1))
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
     Public Sub LateClaimsOfPastTreatmentMonthsAreMergedIntoOneFile()
         ' no khhd.dbf: the claims billed in 2024/06 are in the tables of treatment months 2024/04 and 2024/03
         WriteMonth("2404", 50604, 1, {Taro()})

@@ -194,7 +194,7 @@ namespace GetuGamen.Forms
          // next start.
          if (DrsIni.Settings.UseKaigo == 1 && DrsIni.Settings.KaigoRecednGetuGamen == -1)
          {
-            string kaigoMsg = "drs.iniの[getu]UseKaigoMDB=0の設定が無いので、新月末計算プログラムでは、電算ファイルの作成ができません。設定を変更しますか？" +
+            string kaigoMsg = "drs.iniの[getu]KaigoRecednGetuGamen=1の設定が無いので、新月末計算プログラムでは、電算ファイルの作成ができません。設定を変更しますか？" +
                "\r\n設定を変更した場合、従来の介護用電算ファイル作成プログラムでは使用できなくなります。" +
                "\r\n設定を変更せず、このメッセージを再表示しない場合は、いいえを選んで下さい。" +
                "\r\n設定を変更せず、このメッセージを再表示する場合は、キャンセルを選んで下さい。";

@@ -13,8 +13,9 @@
 //   /L      hoken.txt (Claims.WriteHokenTxt)
 //   /Ze6 [/Z6printer]  print: the receipts are added to the print spool getusb.prn (no printer is reached);
 //   /P<file> (GetuGamen passes /P/gout.txt)  file output: the receipts are written to the file.
-// Other switches change nothing here (/Z17, for one: the stand-in makes no temporary receipt to skip); 総括 runs
-// (getu.tmp mode 16, /Z2<sumopt>) and 患者請求書 runs (/Z14) make no receipts and are left alone.
+// Other switches change nothing here (/Z17, for one: the stand-in makes no temporary receipt to skip). 総括 runs
+// (getu.tmp mode 16, /Z2<sumopt>: 診療報酬請求書, 保険者別診療内訳書, 様式40, 様式31) and 患者請求書 runs (modes 12-20)
+// calculate nothing: Reports.cs makes their output, which goes out as the receipts do.
 // Each calculated claim gets (or has overwritten) its receipt row in seisan.dbf in the layout that
 // Funcs.CheckKeisanzumiInSeisanDbf* read: SE_KIND the paper, SE_SYUBETU 0x0A00 (a clean month
 // claim), SE_ORGSEI9 handle << 16 | designated insurance << 8, SE_SEI9BI / SE_FROM / SE_TO the billing month and
@@ -58,8 +59,11 @@ namespace GetuHosts
             };
 
             var t = new GetuTmpFile(tmp);
-            if (t.Mode == 16 || has("/Z14") || args.Any(a => a.StartsWith("/Z2", StringComparison.OrdinalIgnoreCase)))
+            if (Reports.IsReportRun(t, args))
+            {
+                Output(Reports.Make(t, args), args);
                 return 0;
+            }
             HashSet<string> sorted = Claims.ReadListKeys(Claims.ListFile);
             if (sorted == null)
             {
@@ -112,7 +116,20 @@ namespace GetuHosts
                 errors.RemoveAll(e => !done.Any(c => c.Pidnum == e.Key));
             }
 
-            if (has("/Ze6"))
+            Output(output, args);
+
+            if (errors.Count > 0)
+            {
+                Fail(errors.Select(e => e.Value).ToList());
+                return 1;
+            }
+            return 0;
+        }
+
+        /// <summary>Prints the output (/Ze6: to the spool file getusb.prn) or writes it to the /P file.</summary>
+        static void Output(List<string> output, string[] args)
+        {
+            if (args.Any(a => a.Equals("/Ze6", StringComparison.OrdinalIgnoreCase)))
             {
                 int z6 = Array.FindIndex(args, a => a.StartsWith("/Z6", StringComparison.OrdinalIgnoreCase));
                 string printer = z6 < 0 ? "" : string.Join(" ", new[] { args[z6].Substring(3) }.Concat(args.Skip(z6 + 1).TakeWhile(a => !a.StartsWith("/"))));
@@ -124,13 +141,6 @@ namespace GetuHosts
                 string file = args.Where(a => a.StartsWith("/P", StringComparison.OrdinalIgnoreCase)).Select(a => a.Substring(2).TrimStart('/')).LastOrDefault(a => a.Length > 0);
                 if (file != null) File.WriteAllLines(file, output.ToArray(), Encoding.Default);
             }
-
-            if (errors.Count > 0)
-            {
-                Fail(errors.Select(e => e.Value).ToList());
-                return 1;
-            }
-            return 0;
         }
 
         static void Fail(List<string> errors)
@@ -231,7 +241,7 @@ namespace GetuHosts
         static Dictionary<int, string> paperNames;
 
         /// <summary>The names of papername.txt (GetuGamen's PaperNameTable file), when it is there.</summary>
-        static string PaperName(int paperId)
+        internal static string PaperName(int paperId)
         {
             if (paperNames == null)
             {
