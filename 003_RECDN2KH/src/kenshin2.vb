@@ -328,8 +328,8 @@ Partial Module kenshin2
             If sentaku = "" Then
                 sentaku = GetDataExceptKensaFromChuukanTable(kanjanum, SIMONTH, hoban)
             End If
-            ' The key is the agent or insurer code, not the folder name. Collection.Add raises an
-            ' error if that key is already present.
+            ' The key is the agent or insurer code with the kubun, not the folder name. Collection.Add
+            ' raises an error if that key is already present.
             createdFolders.Add(folderSyonyuInfo, sentaku & "_" & kubun)
             MkDir(folderSyonyuInfo)
             MkDir(folderSyonyuInfo & "DATA")

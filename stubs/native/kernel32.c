@@ -5,15 +5,14 @@
  * - GetTempFileNameA / DeleteFileA: the write test of the output drive (003 FDoutMonths.vb:609-617,
  *   FDoutSeikyuMonth.vb:524-532): GetTempFileNameA(dir, prefix, 0, buffer) creates the empty file
  *   dir\<prefix, 3 chars><hex number>.tmp and writes that name into the buffer (0 when it can't be made).
- * - GetSystemDirectoryA (003 kenshin_xml.vb GetMSXMLMajorVersionNumber): the system folder is the one
- *   that holds the stand-ins of the Windows DLLs, i.e. this library's folder.
+ * - GetSystemDirectoryA (003 kenshin_xml.vb GetMSXMLMajorVersionNumber): the system folder is the DRS
+ *   folder /drs/win3, where the start command installs the programs with the stand-ins of the Windows DLLs.
  * Mono passes strings as UTF-8; a VB "ByVal s As String" buffer comes back to VB whole (its length in
  * bytes), so what is written here ends with a NUL and leaves the rest of the buffer as it was, as on
  * Windows. Paths may hold backslashes and drive letters (a drive letter is a folder "X:" in the current
  * folder, DESIGN.md "Drive letters"); they are opened with '/' for '\'.
  */
 #define _GNU_SOURCE
-#include <dlfcn.h>
 #include <errno.h>
 #include <fcntl.h>
 #include <limits.h>
@@ -83,14 +82,9 @@ int DeleteFileA(const char *name)
 
 unsigned int GetSystemDirectoryA(char *buffer, unsigned int size)
 {
-    Dl_info info;
-    char dir[PATH_MAX];
-    if (!dladdr((void *)GetSystemDirectoryA, &info) || !realpath(info.dli_fname, dir))
-        return 0;
-    *strrchr(dir, '/') = '\0';
-    size_t len = strlen(dir);
-    if (size <= len)
-        return (unsigned int)len + 1;
-    memcpy(buffer, dir, len + 1);
-    return (unsigned int)len;
+    static const char dir[] = "/drs/win3";
+    if (size < sizeof dir)
+        return sizeof dir;
+    memcpy(buffer, dir, sizeof dir);
+    return sizeof dir - 1;
 }
