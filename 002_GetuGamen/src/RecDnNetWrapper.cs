@@ -52,6 +52,54 @@ namespace GetuGamen
             return (string)Invoke("ReadSettingFromMDB", key, defaultValue);
         }
 
+        public int WriteSettingToMDB(string key, string value)
+        {
+            return (int)Invoke("WriteSettingToMDB", key, value);
+        }
+
+        /// <summary>The claim file of one 審査支払機関 (kokuhoShaho: the KIKAN of the claims) and claim month.</summary>
+        public int OutputUKE(int seikyuYear, int seikyuMonth, int kokuhoShaho, bool doErrCheck, string folder, bool append, bool isDPC)
+        {
+            return (int)Invoke("OutputUKE", seikyuYear, seikyuMonth, kokuhoShaho, doErrCheck, folder, append, isDPC);
+        }
+
+        /// <summary>The same for the listed claims only (RecdnOutTarget: treatment month, patient, paper).</summary>
+        public int OutputUKE_KanjaPaper(int seikyuYear, int seikyuMonth, int kokuhoShaho, bool doErrCheck, string folder, ReceptElement[] targets, bool append, bool isDPC)
+        {
+            Type targetType = type.Assembly.GetType("RECDN2KH.RecdnOutTarget", true);
+            Array list = Array.CreateInstance(targetType, targets.Length);
+            for (int i = 0; i < targets.Length; i++)
+                list.SetValue(Activator.CreateInstance(targetType, targets[i].ShinryoTsuki.Year, targets[i].ShinryoTsuki.Month, targets[i].Pidnum, targets[i].PaperId), i);
+            return (int)Invoke("OutputUKE_KanjaPaper", seikyuYear, seikyuMonth, kokuhoShaho, doErrCheck, folder, list, append, isDPC);
+        }
+
+        public int OutputFukuhon(string folder)
+        {
+            return (int)Invoke("OutputFukuhon", folder);
+        }
+
+        public int OutputDPCData(int seikyuYear, int seikyuMonth, int dFileOrEFFile, string folder)
+        {
+            return (int)Invoke("OutputDPCData", seikyuYear, seikyuMonth, dFileOrEFFile, folder);
+        }
+
+        public string MakeDPCDataFileName(int shinryoYear, int shinryoMonth, int dFileOrEFFile)
+        {
+            return (string)Invoke("MakeDPCDataFileName", shinryoYear, shinryoMonth, dFileOrEFFile);
+        }
+
+        /// <summary>The number of claims the last output wrote.</summary>
+        public int Kensuu
+        {
+            get { return (int)type.GetProperty("Kensuu").GetValue(obj, null); }
+        }
+
+        /// <summary>The label that the output writes its progress and result to (null: none).</summary>
+        public System.Windows.Forms.Label LabelStatus
+        {
+            set { type.GetProperty("LabelStatus").SetValue(obj, value, null); }
+        }
+
         /// <summary>
         /// Calls the method of that name whose parameters take the arguments given; an exception
         /// of the method reaches the caller as itself.

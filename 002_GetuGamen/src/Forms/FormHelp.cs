@@ -20,7 +20,7 @@ namespace GetuGamen.Forms
             this.tsuki = tsuki;
             DRSTsuki claim = tsuki.NextMonth();
             this.tbHelp.Text = string.Join(Environment.NewLine, new[] {
-                "月末計算 " + typeof(FormHelp).Assembly.GetName().Version,
+                "月末計算（GetuGamen）",
                 "",
                 string.Format("{0}年{1}月診療分のレセプトは、{2}年{3}月10日までに提出する「請求年月」{2}年{3}月のレセプトとして計算します。",
                     tsuki.Year, tsuki.Month, claim.Year, claim.Month),
@@ -33,6 +33,7 @@ namespace GetuGamen.Forms
                 "",
                 "「計算結果を保存」は、サポートから依頼があったときに使います。この月の計算結果を",
                 "RECERESULT（日付と番号）フォルダに書き出します。" });
+            this.ActiveControl = btnClose;
         }
 
         private void btnExtract_Click(object sender, EventArgs e)

@@ -7,7 +7,8 @@
 //   /Z10:n  claims of n points or more; /Z11:n  claims under n points
 //   /Z12    マル長 claims only; /Z13  no マル長 claims (the tables have no マル長 mark: /Z12 selects none)
 //   /Z9     仮レセプト and /Fu 複写: output only, the tables are left as they are
-//   /Z3     電算 (レセ電) run: each claim also gets its header row in khhd.dbf
+//   /Z3     電算 (レセ電) run: each claim also gets its header row in khhd.dbf and its records in khms.dbf (ClaimLines.cs)
+//   /Z19 /Z33  DPC data run (入院 / 外来): each claim also gets its header row in ddhd.dbf and its EF lines in ddms.dbf
 //   /Z4     差分 run: the khhd rows get a BATCH_NO
 //   /Z15    件数照合: no calculation; the output lists each paper's sorted and calculated counts
 //   /L      hoken.txt (Claims.WriteHokenTxt)
@@ -36,7 +37,7 @@ namespace GetuHosts
     {
         const string SeisanLayout = "SE_PIDNUM I 3,SE_KIND B 1,SE_SYUBETU B 2,SE_ORGSEI9 I 4,SE_SEI9BI I 3,SE_FROM I 3,SE_TO I 3," +
             "SE_HOTEN I 4,SE_TOTAL I 4,SE_TIME I 4,SE_HOSP I 2,SE_DATA B 64,SE_DATA2 B 64";
-        const string KhhdLayout = "KANJA I 4,PAPERID I 4,HOHDL I 4,ROHDL I 4,KO1HDL I 4,KO2HDL I 4,KO3HDL I 4,SEMONTH I 4," +
+        internal const string KhhdLayout = "KANJA I 4,PAPERID I 4,HOHDL I 4,ROHDL I 4,KO1HDL I 4,KO2HDL I 4,KO3HDL I 4,SEMONTH I 4," +
             "SIMONTH I 4,KIKAN I 4,BYOINID I 4,HOTEN I 4,ROTEN I 4,KO1TEN I 4,KO3TEN I 4,YOMI C 40,TEISHUTU C 40,BATCH_NO C 10";
 
         static readonly string[] MethodNames = { "当月分", "月遅れ", "返戻", "月送り", "月送り(請求月未定)" };
@@ -92,6 +93,9 @@ namespace GetuHosts
 
                 var seisan = Open("seisan.dbf", SeisanLayout, new[] { "seisan.ndx SE_PIDNUM SE_TO", "se_to.ndx SE_TO SE_PIDNUM", "sei9bi.ndx SE_SEI9BI SE_PIDNUM" });
                 var khhd = has("/Z3") && write ? Open("khhd.dbf", KhhdLayout, new[] { "khhd.ndx KANJA PAPERID HOHDL SIMONTH", "khhd2.ndx SEMONTH KANJA PAPERID HOHDL SIMONTH" }) : null;
+                var khms = khhd != null ? ClaimLines.Open("khms") : null;
+                var ddhd = write && (has("/Z19") || has("/Z33")) ? Open("ddhd.dbf", KhhdLayout, new[] { "ddhd.ndx KANJA PAPERID HOHDL SIMONTH", "ddhd2.ndx SEMONTH KANJA PAPERID HOHDL SIMONTH" }) : null;
+                var ddms = ddhd != null ? ClaimLines.Open("ddms") : null;
                 var done = new List<Claim>();
                 foreach (Claim c in claims)
                 {
@@ -108,10 +112,19 @@ namespace GetuHosts
                     {
                         int[] khhdKey = { c.Pidnum, c.PaperId, c.Hdl, Month.Khhd(t.Year, t.Month) };
                         Store(khhd, Seek(khhd, "khhd.ndx", new[] { "KANJA", "PAPERID", "HOHDL", "SIMONTH" }, khhdKey, f => true), KhhdRow(t, c, has("/Z4")));
+                        ClaimLines.Store(khms, t, c, c.Kokuho ? 2 : 1, null);
+                    }
+                    if (ddhd != null)
+                    {
+                        int[] ddhdKey = { c.Pidnum, c.PaperId, c.Hdl, Month.Khhd(t.Year, t.Month) };
+                        Store(ddhd, Seek(ddhd, "ddhd.ndx", new[] { "KANJA", "PAPERID", "HOHDL", "SIMONTH" }, ddhdKey, f => true), KhhdRow(t, c, false) + ",KIKAN 2");
+                        ClaimLines.Store(ddms, t, c, 2, has("/Z33") ? "0" : "1");
                     }
                 }
                 seisan.CloseDB();
                 if (khhd != null) khhd.CloseDB();
+                if (khms != null) khms.CloseDB();
+                if (ddhd != null) { ddhd.CloseDB(); ddms.CloseDB(); }
                 if (has("/L")) Claims.WriteHokenTxt(done);
                 errors.RemoveAll(e => !done.Any(c => c.Pidnum == e.Key));
             }
@@ -150,7 +163,7 @@ namespace GetuHosts
         }
 
         /// <summary>The table opened on its first index; a missing table is made with its indexes, a missing index is made.</summary>
-        static PantbObject Open(string dbf, string layout, string[] indexes)
+        internal static PantbObject Open(string dbf, string layout, string[] indexes)
         {
             var db = new PantbObject();
             if (db.OpenDB(dbf, "") != 0)
@@ -198,7 +211,7 @@ namespace GetuHosts
             db.StoreToDB(overwrite ? 1 : 0);
         }
 
-        static void BillingMonth(GetuTmpFile t, out int year, out int month)
+        internal static void BillingMonth(GetuTmpFile t, out int year, out int month)
         {
             year = t.SeikyuYear;
             month = t.SeikyuMonth;
