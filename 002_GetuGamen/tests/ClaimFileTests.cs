@@ -13,12 +13,14 @@ namespace GetuGamen.Tests
 {
     /// <summary>
     /// The claim files and returned claims that GetuGamen's window reaches through RECDN2KH (Recdn2kh.exe): 電算ファイル
-    /// 書き込み after the sorting and calculation, the file check, the 返戻 tab. RECDN2KH works in \drs\win3, so the
-    /// tests lay out a /drs/win3 of their own (what was there is put back afterwards) with the settings that 002
-    /// ships, the sorter and calculation engine, and the month's tables of two patients of 2026/10 made through the
-    /// pantb stand-in: 1001 山田太郎 社保本人 (paper 3, insurer 06130013), visits on the 5th and 12th, 361 points;
-    /// 1002 鈴木花子 国保 (paper 7, insurer 138016), a visit on the 7th, 500 points. The lists ask for claim month
-    /// 2026/11. Dialogs are answered by a timer, after it has returned; message boxes' texts are kept in Messages.
+    /// 書き込み after the sorting and calculation, 電算ファイル作成 without sorting, the EF file, the file check, the
+    /// dump, the 返戻 tab. RECDN2KH works in \drs\win3, so the tests lay out a /drs/win3 of their own (what was there
+    /// is put back afterwards) with the settings that 002 ships, the sorter and calculation engine, the facility in
+    /// home.dat (医療機関コード 1312345, prefecture 13), an empty disease master (by_maste.dbf) and the month's tables of
+    /// two patients of 2026/10 made through the pantb stand-in: 1001 山田太郎 社保本人 (paper 3, insurer 06130013),
+    /// visits on the 5th and 12th, 361 points; 1002 鈴木花子 国保 (paper 7, insurer 138016), a visit on the 7th, 500
+    /// points. The lists ask for claim month 2026/11. Dialogs are answered by a timer, after it has returned; message
+    /// boxes' texts are kept in Messages.
     /// </summary>
     public class ClaimFileTests : IDisposable
     {
@@ -31,6 +33,7 @@ namespace GetuGamen.Tests
         readonly List<string> Messages = new List<string>();
         readonly Dictionary<string, Action<Form>> dialogs = new Dictionary<string, Action<Form>>();
         GetuMain window;
+        string proposed;
 
         public ClaimFileTests()
         {
@@ -42,7 +45,12 @@ namespace GetuGamen.Tests
                 File.Copy(file, Path.Combine(Win3, Path.GetFileName(file)));
             foreach (string file in new[] { "hnmai832.exe", "getusb.exe", "Pantb.dll" })
                 File.Copy(Path.Combine(exeDir, file), Path.Combine(Win3, file));
+            // the facility: prefecture 13, 医療機関コード 1312345
+            File.WriteAllLines(Path.Combine(Win3, "home.dat"), new[] { "drslicense_start", "home_str5=1312345", "home_str9=13" }, sjis);
             Directory.CreateDirectory(Path.Combine(Win3, "uke"));
+            // C: stands for drive C (file.tbl names \drs\win3 on it), as start.sh makes it
+            if (!Directory.Exists(Path.Combine(Win3, "C:")))
+                System.Diagnostics.Process.Start("ln", "-s / " + Win3 + "/C:").WaitForExit();
             Directory.SetCurrentDirectory(Win3);
             DeleteIniFiles();
             File.WriteAllText(Path.Combine(exeDir, "position.ini"), "[GetuGamen]\r\nGetuGamenPrintRecept=0\r\n");
@@ -57,6 +65,7 @@ namespace GetuGamen.Tests
                 "PIDNUM 1002,HO_HDL 1,HO_NO \"138016\",HO_SHURUI 220,HO_KAISHI 0x000000,HO_SHUURYO 0x000000");
             Table("comeh.dbf", "PIDNUM I 3,CVISIT I 3,TENSU I 4", "cnum.ndx", "PIDNUM CVISIT",
                 Visit(1001, 5, 288), Visit(1001, 12, 73), Visit(1002, 7, 500));
+            Table("by_maste.dbf", "BY_DENCD C 7,BY_NAME C 40,BY_KIGEN I 4", "BYMDENCD.NDX", "BY_DENCD");
 
             answerer.Interval = 100;
             answerer.Tick += Answer;
@@ -165,8 +174,8 @@ namespace GetuGamen.Tests
         }
 
         /// <summary>
-        /// Sorts and calculates the 社保 claims as レセ電, then writes them with 電算ファイル書き込み into the folder given;
-        /// the text that the output screen showed afterwards.
+        /// Sorts and calculates the 社保 claims as レセ電, then writes them with 電算ファイル書き込み into the folder given
+        /// (null: the one the output screen proposes, kept in proposed); the text that the screen showed afterwards.
         /// </summary>
         string WriteShahoFile(UCYoushiList fdmo, string folder)
         {
@@ -176,7 +185,9 @@ namespace GetuGamen.Tests
             Select(fdmo, "社保");
             string status = null;
             dialogs["FormOutRecdn"] = f => {
-                Find<TextBox>(f, "tbFolder").Text = folder;
+                proposed = Find<TextBox>(f, "tbFolder").Text;
+                if (folder != null)
+                    Find<TextBox>(f, "tbFolder").Text = folder;
                 Click(f, "btnOutput");
                 status = Find<Label>(f, "labelStatus").Text;
                 Click(f, "btnClose");
@@ -193,28 +204,28 @@ namespace GetuGamen.Tests
         [Fact]
         public void FdmoWritesTheCalculatedClaimsOfTheKindIntoTheConfiguredFolder()
         {
-            if (Environment.GetEnvironmentVariable("H14_WIP") == null) return; // TEMP
+            File.AppendAllText(Path.Combine(exeDir, "position.ini"), "UKEPathShaho=\\drs\\win3\\uke\r\n");
             UCYoushiList fdmo = Open(0);
-            string status = WriteShahoFile(fdmo, @"\drs\win3\uke");
-            File.WriteAllLines("/tmp/h14/msgs.txt", Messages.Concat(new[] { "status=" + status }).Concat(Find<DataGridView>(fdmo, "dgvInput").Rows.Cast<DataGridViewRow>().Select(r => string.Join("|", r.Cells.Cast<DataGridViewCell>().Select(c => Convert.ToString(c.Value)))))); // TEMP
+            string status = WriteShahoFile(fdmo, null);
 
+            Assert.Equal(@"\drs\win3\uke", proposed);
             string[] lines = Uke(Path.Combine(Win3, "uke", "RECEIPTC.UKE"));
             Assert.Equal(new[] { "IR", "RE", "HO", "GO" }, lines.Select(l => l.Substring(0, 2)).ToArray());
-            Assert.Equal("IR,1,13,1,0000000,,,50611,00,", lines[0]);
-            Assert.StartsWith("RE,1,1112,50610,山田太郎,,,,,,,,,1001,", lines[1]);
+            Assert.Equal("IR,1,13,1,1312345,,,50811,00,", lines[0]);
+            Assert.StartsWith("RE,1,1112,50810,山田太郎,,,,,,,,,1001,", lines[1]);
             Assert.Equal("HO,06130013,,,2,361,,,,,,,,,", lines[2]);
             Assert.Equal("GO,1,361,99", lines[3]);
             Assert.StartsWith("終了： 1件のレセプトを", status);
-            Assert.Contains(@"UKEPathShaho=\drs\win3\uke", File.ReadAllText(Path.Combine(exeDir, "position.ini"), sjis));
             Assert.Empty(Messages);
         }
 
         [Fact]
-        public void ErrorCheckListsTheFileOfTheConfiguredFolderAndChecksIt()
+        public void ErrorCheckListsTheFileOfTheFolderWrittenToAndChecksIt()
         {
-            if (Environment.GetEnvironmentVariable("H14_WIP") == null) return; // TEMP
             UCYoushiList fdmo = Open(0);
             WriteShahoFile(fdmo, @"\drs\win3\uke");
+            Assert.Equal("A:", proposed);
+            Assert.Contains(@"UKEPathShaho=\drs\win3\uke", File.ReadAllText(Path.Combine(exeDir, "position.ini"), sjis));
 
             List<string> listed = null;
             string result = null;
@@ -232,6 +243,95 @@ namespace GetuGamen.Tests
 
             Assert.Equal(new[] { "RECEIPTC.UKE" }, listed.Select(Path.GetFileName).ToArray());
             Assert.EndsWith("エラーはありません。", result);
+        }
+
+        [Fact]
+        public void AClaimBilledInAnotherMonthIsNamedAndLeftOutOfTheFile()
+        {
+            // 1001's claim of 2026/10 is carried to claim month 2026/12 (月送り) and calculated so.
+            UCYoushiList fdmo = Open(0);
+            Click(fdmo, "btnShiwake");
+            Select(fdmo);
+            DataGridView kobetu = Find<DataGridView>(fdmo.ucKanjaKobetu, "dgvKanja");
+            DataGridViewRow row = kobetu.Rows[kobetu.Rows.Add()];
+            row.Cells["colMethod"].Value = "月送り";
+            row.Cells["colSeikyu"].Value = "2026/12";
+            row.Cells["colPidnum"].Value = "1001";
+            Application.DoEvents();
+            Click(fdmo, "btnStartCalc");
+            Select(fdmo, "社保");
+            string status = null;
+            dialogs["FormOutRecdn"] = f => {
+                Find<TextBox>(f, "tbFolder").Text = @"\drs\win3\uke";
+                Click(f, "btnOutput");
+                status = Find<Label>(f, "labelStatus").Text;
+                Click(f, "btnClose");
+            };
+            Click(fdmo, "btnFDMOFukusha");
+
+            Assert.Contains("請求年月が異なるため、電算出力されません。請求年月を変更してから出力してください。" + Environment.NewLine + "1001 山田太郎", Messages);
+            Assert.Equal("電算ファイルに出力するレセプトがありませんでした。", status);
+        }
+
+        [Fact]
+        public void MakeFDWritesTheFileOfTheChosenKindFromTheCalculatedClaims()
+        {
+            UCYoushiList fdmo = Open(0);
+            Click(fdmo, "btnShiwake");
+            Select(fdmo, "国保・後期高齢");
+            Click(fdmo, "btnStartCalc");
+            string month = null;
+            dialogs["FormMakeFD"] = f => {
+                month = Find<TextBox>(f, "tbYear").Text + "/" + Find<TextBox>(f, "tbMonth").Text;
+                Find<ComboBox>(f, "cbKind").SelectedItem = "国保・後期高齢";
+                dialogs["FormOutRecdn"] = o => {
+                    Find<TextBox>(o, "tbFolder").Text = @"\drs\win3\uke";
+                    Click(o, "btnOutput");
+                    Click(o, "btnClose");
+                };
+                Click(f, "btnNext");
+                Click(f, "btnClose");
+            };
+            Menu("miMakeFD");
+
+            Assert.Equal("2026/11", month);
+            string[] lines = Uke(Path.Combine(Win3, "uke", "RECEIPTC.UKE"));
+            Assert.Equal("IR,2,13,1,1312345,,,50811,00,", lines[0]);
+            Assert.StartsWith("RE,1,1112,50810,鈴木花子,", lines[1]);
+            Assert.Equal("HO,138016,,,1,500,,,,,,,,,", lines[2]);
+            Assert.Equal("GO,1,500,99", lines[3]);
+        }
+
+        [Fact]
+        public void DpcDataRunsGetusbWithItsSwitchAndWritesTheEfFileOfTheMonth()
+        {
+            Open(0);
+            string status = null;
+            dialogs["FormDPCData"] = f => {
+                Find<RadioButton>(f, "rbGairai").Checked = true;
+                Find<TextBox>(f, "tbFolder").Text = @"\drs\win3\uke";
+                Click(f, "btnStart");
+                status = Find<Label>(f, "labelStatus").Text;
+                Click(f, "btnClose");
+            };
+            Menu("miDPCData");
+
+            Assert.Equal(new[] {
+                "131312345,0000001001,00000000,00000000,,1,0,,,,,,,288,0,288,,288,0,0,1,06130013,1112,20261005,,,,,,0,",
+                "131312345,0000001001,00000000,00000000,,2,0,,,,,,,73,0,73,,73,0,0,1,06130013,1112,20261012,,,,,,0,",
+                "131312345,0000001002,00000000,00000000,,1,0,,,,,,,500,0,500,,500,0,0,1,138016,1112,20261007,,,,,,0," },
+                Uke(Path.Combine(Win3, "uke", "EFg_131312345_2610.txt")));
+            Assert.Equal(@"終了： 2件のデータをファイル「\drs\win3\uke\EFg_131312345_2610.txt」に出力しました。", status);
+            Assert.Contains(@"DPCDataPath=\drs\win3\uke", File.ReadAllText(Path.Combine(exeDir, "position.ini"), sjis));
+        }
+
+        [Fact]
+        public void NaiyouHyoujiOpensRecdnsClaimFileDump()
+        {
+            Open(0);
+            Menu("miNaiyouHyouji");
+
+            Assert.Single(Application.OpenForms.Cast<Form>(), f => f.GetType().FullName == "RECDN2KH.FDdump" && f.Visible);
         }
 
         /// <summary>A returned-claim file (as RECDN2KH's import reads it) with one claim of each patient.</summary>

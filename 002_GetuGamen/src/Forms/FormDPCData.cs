@@ -1,5 +1,4 @@
 using System;
-using System.IO;
 using System.Windows.Forms;
 
 namespace GetuGamen.Forms
@@ -77,7 +76,12 @@ namespace GetuGamen.Forms
                 int code = gairai ? 3 : 2;
                 int count = rec.OutputDPCData(seikyu.Year, seikyu.Month, code, folder);
                 labelStatus.Text = count == 0 ? "EFファイルに出力するデータがありませんでした。"
-                    : string.Format("終了： {0}件のデータをファイル「{1}」に出力しました。", count, Path.Combine(folder, rec.MakeDPCDataFileName(year, month, code)));
+                    : string.Format("終了： {0}件のデータをファイル「{1}」に出力しました。", count, folder.TrimEnd('\\') + "\\" + rec.MakeDPCDataFileName(year, month, code));
+            }
+            catch (Exception ex)
+            {
+                labelStatus.Text = "EFファイルを作成できませんでした。";
+                MessageBox.Show(ex.Message, "エラー");
             }
             finally
             {

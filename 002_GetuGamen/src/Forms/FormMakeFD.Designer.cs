@@ -46,7 +46,7 @@ namespace GetuGamen.Forms
          // 
          // tbYear
          // 
-         this.tbYear.Location = new System.Drawing.Point(110, 60);
+         this.tbYear.Location = new System.Drawing.Point(128, 60);
          this.tbYear.Name = "tbYear";
          this.tbYear.Size = new System.Drawing.Size(60, 23);
          this.tbYear.TabIndex = 2;
@@ -54,7 +54,7 @@ namespace GetuGamen.Forms
          // label2
          // 
          this.label2.AutoSize = true;
-         this.label2.Location = new System.Drawing.Point(174, 64);
+         this.label2.Location = new System.Drawing.Point(192, 64);
          this.label2.Name = "label2";
          this.label2.Size = new System.Drawing.Size(24, 16);
          this.label2.TabIndex = 3;
@@ -62,7 +62,7 @@ namespace GetuGamen.Forms
          // 
          // tbMonth
          // 
-         this.tbMonth.Location = new System.Drawing.Point(202, 60);
+         this.tbMonth.Location = new System.Drawing.Point(220, 60);
          this.tbMonth.Name = "tbMonth";
          this.tbMonth.Size = new System.Drawing.Size(40, 23);
          this.tbMonth.TabIndex = 4;
@@ -70,7 +70,7 @@ namespace GetuGamen.Forms
          // label3
          // 
          this.label3.AutoSize = true;
-         this.label3.Location = new System.Drawing.Point(246, 64);
+         this.label3.Location = new System.Drawing.Point(264, 64);
          this.label3.Name = "label3";
          this.label3.Size = new System.Drawing.Size(24, 16);
          this.label3.TabIndex = 5;
@@ -81,14 +81,14 @@ namespace GetuGamen.Forms
          this.label4.AutoSize = true;
          this.label4.Location = new System.Drawing.Point(16, 100);
          this.label4.Name = "label4";
-         this.label4.Size = new System.Drawing.Size(88, 16);
+         this.label4.Size = new System.Drawing.Size(104, 16);
          this.label4.TabIndex = 6;
          this.label4.Text = "レセプト種類";
          // 
          // cbKind
          // 
          this.cbKind.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
-         this.cbKind.Location = new System.Drawing.Point(110, 96);
+         this.cbKind.Location = new System.Drawing.Point(128, 96);
          this.cbKind.Name = "cbKind";
          this.cbKind.Size = new System.Drawing.Size(220, 24);
          this.cbKind.TabIndex = 7;

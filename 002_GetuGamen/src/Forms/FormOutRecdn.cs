@@ -31,8 +31,9 @@ namespace GetuGamen.Forms
             labelMonth.Text = string.Format("{0}年{1}月請求分", seikyuTsuki.Year, seikyuTsuki.Month);
             if (pathName != null)
                 tbFolder.Text = (string)typeof(DrsIni).GetProperty(pathName).GetValue(DrsIni.Settings, null);
+            // drive A, named as RECDN2KH keeps it (without the last \)
             if (tbFolder.Text == "")
-                tbFolder.Text = @"A:\";
+                tbFolder.Text = "A:";
         }
 
         public void SetParentForm(Form parent)
@@ -121,6 +122,11 @@ namespace GetuGamen.Forms
                     labelStatus.Text = "電算ファイルに出力するレセプトがありませんでした。";
                 else if (cbFukuhon.Checked)
                     rec.OutputFukuhon(folder);
+            }
+            catch (Exception ex)
+            {
+                labelStatus.Text = "電算ファイルを作成できませんでした。";
+                MessageBox.Show(ex.Message, "エラー");
             }
             finally
             {
