@@ -306,7 +306,7 @@ Public Class FDoutMonths
                 ShowIFB.label1.Visible = False
                 ShowIFB.label2.Visible = True
             End If
-            strDriveName = GetFolderName()
+            strDriveName = GetFolderName(ShowIFB)
             ShowIFB.label1.Visible = False
             ShowIFB.label2.Visible = False
 
@@ -397,6 +397,8 @@ Public Class FDoutMonths
         Dim YouShinryouYMR As String = MakeRecordSet.MakeGYYMMStr(Val(Syear.Text), Val(Smonth.Text))
         CsvWriter.G_semonth = YouShinryouYMR
         CsvWriter.G_KokuhoShaho = Val(strIkkatsu)
+        CsvWriter.G_MiddlePointAsGaiji = DRSGetProfileInt("drs.ini", "getu", "MiddlePointAsGaiji", 0)
+        OperationOfSetting.G_RE_PnameHankaku = DRSGetProfileInt("drs.ini", "getu", "RE_PnameHankaku", 1)
 
 
         Dim iShinryoCode As Integer
@@ -549,12 +551,11 @@ L0:     Me.label_status.Text = strDriveName & "\" & strFileName & "に上書き�
         KhmsName = strRet
     End Function
 
-    Private Function GetFolderName() As String
+    Private Function GetFolderName(ByVal ShowIFB As InputFolderBox) As String
         Dim SaveFolder As String = ""
         ' "A:" is offered when no folder has been saved yet.
         Dim RecentSavePath As String = OperationOfSetting.ReadStrSetting("RecentSavePath", "A:")
 
-        Dim ShowIFB As New InputFolderBox
         ShowIFB.Visible = True
         ShowIFB.input.Text = RecentSavePath
 StartOfInputDlg:

@@ -126,7 +126,7 @@ L1:
             Dim InitialPath As String = OperationOfSetting.ReadStrSetting("RecentSavePath", "A:")
             folderBox.input.Text = InitialPath
 
-            fnddir = GetFolderName()
+            fnddir = GetFolderName(folderBox)
             folderBox.Label1.Visible = False
             folderBox.Label2.Visible = False
 
@@ -187,6 +187,8 @@ L1:
         ' 見出しの SEMONTH は令和の形（50606 など）か平成の形（tbl_year）で、Recdn と同じく両方を探す
         Dim tbl_yearR As String = MakeRecordSet.MakeGYYMMStr(dic_year, dic_mon)
         CsvWriter.G_semonth = tbl_yearR
+        CsvWriter.G_MiddlePointAsGaiji = DRSGetProfileInt("drs.ini", "getu", "MiddlePointAsGaiji", 0)
+        OperationOfSetting.G_RE_PnameHankaku = DRSGetProfileInt("drs.ini", "getu", "RE_PnameHankaku", 1)
 
         Dim i_Year As Integer = dic_year
         ' This is the month before the billing month, so January gives 0. The wrap below changes
@@ -228,7 +230,7 @@ L1:
             If DbfKhhdPastArray.Length > 0 Then
                 For Each DbfKhhdPast In DbfKhhdPastArray
                     ImportFromDB.ImportDbf(DbfKhhdPast, tbl_yearR, tbl_year)
-                    If ch_ErrorCheckMain.flag_Chudan = 1 Then MakeErrorLog.Atoshimatsu() : Exit Sub
+                    If ch_ErrorCheckMain.flag_Chudan = 1 Then flag_FDout_Clicked = 0 : MakeErrorLog.Atoshimatsu() : Exit Sub
                 Next
             End If
         End If
@@ -241,7 +243,7 @@ L1:
             If DbfKhmsPastArray.Length > 0 Then
                 For Each DbfKhmsPast In DbfKhmsPastArray
                     ImportFromDB.ImportDbf(DbfKhmsPast, VB.Val(tbl_yearR), VB.Val(tbl_year))
-                    If ch_ErrorCheckMain.flag_Chudan = 1 Then MakeErrorLog.Atoshimatsu() : Exit Sub
+                    If ch_ErrorCheckMain.flag_Chudan = 1 Then flag_FDout_Clicked = 0 : MakeErrorLog.Atoshimatsu() : Exit Sub
                 Next
             End If
         End If
@@ -464,10 +466,9 @@ L1: 'Error
     ''' Polls the folder box until it returns text. The string "Nothing" means cancel; the function
     ''' then returns Nothing and sets flag_Chudan.
     ''' </summary>
-    Private Function GetFolderName() As String
+    Private Function GetFolderName(ByVal form As InputFolderBox) As String
 
         Dim result As String = ""
-        Dim form = New InputFolderBox
         form.Visible = True
 
         Do

@@ -202,7 +202,7 @@ Module kenshin_util
 
         jlac10codeFound = False
         Do While dr.Read()
-            If dr("項目コード１５桁") = jlac10code Then
+            If dr("XML用項目コード17桁").ToString() = jlac10code Then
                 jlac10codeFound = True
                 Exit Do
             End If

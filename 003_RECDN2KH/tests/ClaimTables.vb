@@ -19,6 +19,8 @@ Public MustInherit Class ClaimTables
     ''' <summary>What the folder boxes are answered with (InputFolderBox, and InputBoxForm for the 副本).</summary>
     Protected FolderAnswer As String = "A:"
     Protected FukuhonAnswer As String = "Nothing"
+    ''' <summary>The folder that the last folder box proposed.</summary>
+    Protected ProposedFolder As String
     Private WithEvents answerer As New Timer With {.Interval = 100}
 
     Public Class Patient
@@ -108,6 +110,7 @@ Public MustInherit Class ClaimTables
                         If ok Is Nothing Then ok = buttons.First()
                         ok.PerformClick()
                     Case "InputFolderBox"
+                        ProposedFolder = f.Controls.Find("input", True)(0).Text
                         f.Controls.Find("input", True)(0).Text = FolderAnswer
                         CType(f.Controls.Find("OKbutton", True)(0), Button).PerformClick()
                     Case "InputBoxForm"

@@ -58,6 +58,7 @@ Public Class FDoutTests
         Pick(screen)
         Find(Of RadioButton)(screen, "optCheckYes").Checked = True
         Find(Of CheckBox)(screen, "chb_fukuhon").Checked = True
+        Call New Recdn().WriteSettingToMDB("RecentSavePath", "\drs\win3\fukuhon")
         Click(screen, "FDout")
 
         Dim file As String = Path.Combine(Win3, "A:", "RECEIPTC.UKE")
@@ -68,6 +69,8 @@ Public Class FDoutTests
         Assert.Equal(System.IO.File.ReadAllBytes(file), System.IO.File.ReadAllBytes(Path.Combine(Win3, "fukuhon", "RECEIPTC.UKE")))
         Assert.Equal({"書き込みが無事終了しました。" & vbCrLf & "出力先：A:\RECEIPTC.UKE", "副本の作成が完了しました。"}, Messages)
         Assert.Equal("終了： 2件のレセプトをファイル「A:\RECEIPTC.UKE」に出力しました。", Find(Of Label)(screen, "label_status").Text)
+        ' the folder box proposed the folder saved last; the one written to is kept
+        Assert.Equal("\drs\win3\fukuhon", ProposedFolder)
         Assert.Equal("A:", New Recdn().ReadSettingFromMDB("RecentSavePath", ""))
         ' the check after writing found nothing: its list is open and empty
         Assert.Equal(0, Find(Of DataGridView)(Opened(Of ReportViewMakeFD)(), "DataGridView1").Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
