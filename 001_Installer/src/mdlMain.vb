@@ -73,10 +73,12 @@ Partial Module mdlMain
             deleteOldBackupDir()
 
             '同期用にバックアップする
-            io.FileCopy(gstrDrsDir & "\win3\File.tbl", gstrBackupDir & "\win3\File.tbl", "", True)
-            io.FileCopy(gstrDrsDir & "\win3\Drs.ini", gstrBackupDir & "\win3\Drs.ini", "", True)
-            io.FileCopy(gstrDrsDir & "\win3\position.ini", gstrBackupDir & "\win3\position.ini", "", True)
-            io.FileCopy(gstrDrsDir & "\win3\OnlineSK.ini", gstrBackupDir & "\win3\OnlineSK.ini", "", True)
+            If gstrBackupDir <> "" Then
+                io.FileCopy(gstrDrsDir & "\win3\File.tbl", gstrBackupDir & "\win3\File.tbl", "", True)
+                io.FileCopy(gstrDrsDir & "\win3\Drs.ini", gstrBackupDir & "\win3\Drs.ini", "", True)
+                io.FileCopy(gstrDrsDir & "\win3\position.ini", gstrBackupDir & "\win3\position.ini", "", True)
+                io.FileCopy(gstrDrsDir & "\win3\OnlineSK.ini", gstrBackupDir & "\win3\OnlineSK.ini", "", True)
+            End If
 
             'ODBC使用の場合は大文字に変換
             If CInt(ToNumber(ini.ReadIni("dbman", "UseODBC", gstrDrsDir & "\win3\drs.ini"))) = 1 Then

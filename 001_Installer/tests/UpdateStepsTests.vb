@@ -168,4 +168,15 @@ Partial Public Class MainCheckTests
         Assert.Equal({"drs", "drs20200102_01", "drs" & Format(Now, "yyyyMMdd"), "drs_other"},
                      Directory.GetDirectories(root, "drs*").Select(Function(d) Path.GetFileName(d)).OrderBy(Function(n) n, StringComparer.Ordinal).ToArray())
     End Sub
+
+    <Fact>
+    Public Sub WithoutABackupTheSettingsAreNotCopiedToTheDriveRoot()
+        MakeCd("INSTALLER_VERSION", "7", "EXIST_DRS_DRIVE", "1", "EXEC_BACKUP", "0")
+
+        Dim log As String = Nothing
+        Assert.Equal(0, RunInstaller("/auto /drsdir=" & drs, log, cdMade))
+
+        Assert.Contains("EXEC_BACKUP = SKIP", log)
+        Assert.False(Directory.Exists("/win3"))
+    End Sub
 End Class
