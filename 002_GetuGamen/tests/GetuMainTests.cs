@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Data;
 using System.IO;
+using System.Linq;
 using System.Reflection;
 using System.Windows.Forms;
 using GetuGamen.Forms;
@@ -181,10 +182,12 @@ namespace GetuGamen.Tests
             // RECDN2KH keeps its database at \drs\win3\recdn2kh.mdb (a SQLite file for the Jet
             // stand-in). One with 2 MB of deleted rows shrinks when the window closes.
             string mdb = "/drs/win3/recdn2kh.mdb";
-            string saved = mdb + ".getugamen-test";
             Directory.CreateDirectory("/drs/win3");
-            if (File.Exists(mdb))
-                File.Move(mdb, saved);
+            // one under any spelling (RECDN2KH.MDB) is the same database to the program: all are moved aside
+            string[] saved = Directory.GetFiles("/drs/win3")
+                .Where(f => Path.GetFileName(f).Equals("recdn2kh.mdb", StringComparison.OrdinalIgnoreCase)).ToArray();
+            foreach (string f in saved)
+                File.Move(f, f + ".getugamen-test");
             try {
                 using (SqliteConnection cn = new SqliteConnection("Data Source=" + mdb)) {
                     cn.Open();
@@ -207,8 +210,8 @@ namespace GetuGamen.Tests
                 Assert.True(new FileInfo(mdb).Length < before / 10);
             } finally {
                 File.Delete(mdb);
-                if (File.Exists(saved))
-                    File.Move(saved, mdb);
+                foreach (string f in saved)
+                    File.Move(f + ".getugamen-test", f);
             }
         }
     }

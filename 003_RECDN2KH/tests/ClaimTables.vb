@@ -12,7 +12,7 @@ Public MustInherit Class ClaimTables
     Protected Const Win3 As String = "/drs/win3"
     Protected ReadOnly Sjis As Encoding = Encoding.GetEncoding(932)
     Private ReadOnly oldDir As String = Directory.GetCurrentDirectory()
-    Private ReadOnly backup As String = Path.Combine(Path.GetTempPath(), "recdn2kh-tests-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly folder As New Win3Folder
 
     ''' <summary>The texts of the message boxes that were answered, in order.</summary>
     Protected ReadOnly Messages As New List(Of String)
@@ -58,15 +58,6 @@ Public MustInherit Class ClaimTables
     End Function
 
     Public Sub New()
-        Directory.CreateDirectory(Win3)
-        Directory.CreateDirectory(backup)
-        For Each entry As String In Directory.GetFileSystemEntries(Win3)
-            If Path.GetFileName(entry) = "C:" Then Continue For
-            If Directory.Exists(entry) Then Directory.Move(entry, Path.Combine(backup, Path.GetFileName(entry))) Else File.Move(entry, Path.Combine(backup, Path.GetFileName(entry)))
-        Next
-        For Each file As String In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "win3"))
-            System.IO.File.Copy(file, Path.Combine(Win3, Path.GetFileName(file)))
-        Next
         Directory.CreateDirectory(Path.Combine(Win3, "A:"))
         If Not Directory.Exists(Path.Combine(Win3, "C:")) Then Process.Start("ln", "-s / " & Win3 & "/C:").WaitForExit()
         Directory.SetCurrentDirectory(Win3)
@@ -83,14 +74,7 @@ Public MustInherit Class ClaimTables
         Next
         OleDbRecdn2kh.CloseDB()
         Directory.SetCurrentDirectory(oldDir)
-        For Each entry As String In Directory.GetFileSystemEntries(Win3)
-            If Path.GetFileName(entry) = "C:" Then Continue For
-            If Directory.Exists(entry) Then Directory.Delete(entry, True) Else File.Delete(entry)
-        Next
-        For Each entry As String In Directory.GetFileSystemEntries(backup)
-            If Directory.Exists(entry) Then Directory.Move(entry, Path.Combine(Win3, Path.GetFileName(entry))) Else File.Move(entry, Path.Combine(Win3, Path.GetFileName(entry)))
-        Next
-        Directory.Delete(backup, True)
+        folder.Dispose()
     End Sub
 
     ''' <summary>Answers what a run shows: message boxes with OK or Yes, the folder boxes with the answers above.</summary>

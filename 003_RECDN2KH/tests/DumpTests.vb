@@ -12,23 +12,10 @@ Public Class DumpTests
     Private Const Win3 As String = "/drs/win3"
     Private ReadOnly driveA As String = Path.Combine(Win3, "A:")
     Private ReadOnly oldDir As String = Directory.GetCurrentDirectory()
-    Private ReadOnly backup As String = Path.Combine(Path.GetTempPath(), "recdn2kh-tests-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly shipped As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "win3")
-    Private ReadOnly laidOut As New List(Of String) From {"recdn2kh.mdb", "A:", "ku_maste.dbf", "by_maste.dbf", "TMPK_DENC.NDX", "TMPB_DENC.NDX"}
+    Private ReadOnly folder As New Win3Folder
     Private ReadOnly sjis As Encoding = Encoding.GetEncoding(932)
 
     Public Sub New()
-        Directory.CreateDirectory(Win3)
-        Directory.CreateDirectory(backup)
-        For Each file As String In Directory.GetFiles(shipped)
-            laidOut.Add(Path.GetFileName(file))
-        Next
-        For Each name As String In laidOut
-            Dim file As String = Path.Combine(Win3, name)
-            If System.IO.File.Exists(file) Then System.IO.File.Move(file, Path.Combine(backup, name))
-            If Directory.Exists(file) Then Directory.Move(file, Path.Combine(backup, name))
-            If System.IO.File.Exists(Path.Combine(shipped, name)) Then System.IO.File.Copy(Path.Combine(shipped, name), file)
-        Next
         Directory.CreateDirectory(driveA)
         Directory.SetCurrentDirectory(Win3)
     End Sub
@@ -40,14 +27,7 @@ Public Class DumpTests
         Next
         OleDbRecdn2kh.CloseDB()
         Directory.SetCurrentDirectory(oldDir)
-        For Each name As String In laidOut
-            Dim file As String = Path.Combine(Win3, name)
-            If System.IO.File.Exists(file) Then System.IO.File.Delete(file)
-            If Directory.Exists(file) Then Directory.Delete(file, True)
-            If System.IO.File.Exists(Path.Combine(backup, name)) Then System.IO.File.Move(Path.Combine(backup, name), file)
-            If Directory.Exists(Path.Combine(backup, name)) Then Directory.Move(Path.Combine(backup, name), file)
-        Next
-        Directory.Delete(backup, True)
+        folder.Dispose()
     End Sub
 
     ''' <summary>

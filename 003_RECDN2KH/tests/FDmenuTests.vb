@@ -9,23 +9,8 @@ Public Class FDmenuTests
 
     Private Const Win3 As String = "/drs/win3"
     Private ReadOnly oldDir As String = Directory.GetCurrentDirectory()
-    Private ReadOnly backup As String = Path.Combine(Path.GetTempPath(), "recdn2kh-tests-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly shipped As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "win3")
-    Private ReadOnly laidOut As New List(Of String) From {"recdn2kh.mdb"}
+    Private ReadOnly folder As New Win3Folder
     Private ReadOnly sjis As Encoding = Encoding.GetEncoding(932)
-
-    Public Sub New()
-        Directory.CreateDirectory(Win3)
-        Directory.CreateDirectory(backup)
-        For Each file As String In Directory.GetFiles(shipped)
-            laidOut.Add(Path.GetFileName(file))
-        Next
-        For Each name As String In laidOut
-            Dim file As String = Path.Combine(Win3, name)
-            If System.IO.File.Exists(file) Then System.IO.File.Move(file, Path.Combine(backup, name))
-            If System.IO.File.Exists(Path.Combine(shipped, name)) Then System.IO.File.Copy(Path.Combine(shipped, name), file)
-        Next
-    End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
@@ -33,12 +18,7 @@ Public Class FDmenuTests
         Next
         OleDbRecdn2kh.CloseDB()
         Directory.SetCurrentDirectory(oldDir)
-        For Each name As String In laidOut
-            Dim file As String = Path.Combine(Win3, name)
-            If System.IO.File.Exists(file) Then System.IO.File.Delete(file)
-            If System.IO.File.Exists(Path.Combine(backup, name)) Then System.IO.File.Move(Path.Combine(backup, name), file)
-        Next
-        Directory.Delete(backup, True)
+        folder.Dispose()
     End Sub
 
     ''' <summary>Sets one value of the table Setting, through the program's own data class.</summary>

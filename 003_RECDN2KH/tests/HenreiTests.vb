@@ -8,25 +8,12 @@ Public Class HenreiTests
 
     Private Const Win3 As String = "/drs/win3"
     Private ReadOnly oldDir As String = Directory.GetCurrentDirectory()
-    Private ReadOnly backup As String = Path.Combine(Path.GetTempPath(), "recdn2kh-henrei-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly shipped As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "win3")
+    Private ReadOnly folder As New Win3Folder
     ' HenreiForm reads and writes position.ini beside the program.
     Private ReadOnly exeDir As String = Path.GetDirectoryName(GetType(HenreiForm).Assembly.Location)
-    Private ReadOnly laidOut As New List(Of String) From {"recdn2kh.mdb", "RECEIPTC.HEN", "RECEIPTC.SAH",
-        "hrhd.dbf", "hrhd.ndx", "hrms.dbf", "hrms.ndx", "hrshd.dbf", "hrshd.ndx", "hrsms.dbf", "hrsms.ndx"}
     Private ReadOnly sjis As Encoding = Encoding.GetEncoding(932)
 
     Public Sub New()
-        Directory.CreateDirectory(Win3)
-        Directory.CreateDirectory(backup)
-        For Each file As String In Directory.GetFiles(shipped)
-            laidOut.Add(Path.GetFileName(file))
-        Next
-        For Each name As String In laidOut
-            Dim file As String = Path.Combine(Win3, name)
-            If System.IO.File.Exists(file) Then System.IO.File.Move(file, Path.Combine(backup, name))
-            If System.IO.File.Exists(Path.Combine(shipped, name)) Then System.IO.File.Copy(Path.Combine(shipped, name), file)
-        Next
         Directory.SetCurrentDirectory(Win3)
     End Sub
 
@@ -38,12 +25,7 @@ Public Class HenreiTests
         Call New Recdn().SetSEMonth(0)
         Directory.SetCurrentDirectory(oldDir)
         System.IO.File.Delete(Path.Combine(exeDir, "position.ini"))
-        For Each name As String In laidOut
-            Dim file As String = Path.Combine(Win3, name)
-            If System.IO.File.Exists(file) Then System.IO.File.Delete(file)
-            If System.IO.File.Exists(Path.Combine(backup, name)) Then System.IO.File.Move(Path.Combine(backup, name), file)
-        Next
-        Directory.Delete(backup, True)
+        folder.Dispose()
     End Sub
 
     ''' <summary>

@@ -15,30 +15,15 @@ Public Class KenshinXmlTests
     Private Const DriveA As String = Win3 & "/A:"
     Private Const Kikan As String = "1312345678"
     Private ReadOnly oldDir As String = Directory.GetCurrentDirectory()
-    Private ReadOnly backup As String = Path.Combine(Path.GetTempPath(), "recdn2kh-tests-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly win3Folder As New Win3Folder
     Private ReadOnly shipped As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "win3")
-    Private ReadOnly laidOut As New List(Of String) From {"recdn2kh.mdb", "kenshin.dbf", "kenshin2004.dbf", "kenmas.dbf",
-        "kusuri.dbf", "ku_idcod.ndx", "seisan.dbf", "SEI9BI.NDX", "syorimae.csv", "syoriato.csv", "kenshin_XMLCheck.log"}
     Private ReadOnly before As New List(Of String)
     Private ReadOnly today As String = Date.Today.ToString("yyyyMMdd")
 
     Public Sub New()
-        Directory.CreateDirectory(Win3)
-        Directory.CreateDirectory(backup)
-        For Each file As String In Directory.GetFiles(shipped)
-            laidOut.Add(Path.GetFileName(file))
-        Next
-        laidOut.Add("MSXML3.dll")
-        For Each name As String In laidOut
-            Dim file As String = Path.Combine(Win3, name)
-            If System.IO.File.Exists(file) Then System.IO.File.Move(file, Path.Combine(backup, name))
-            If System.IO.File.Exists(Path.Combine(shipped, name)) Then System.IO.File.Copy(Path.Combine(shipped, name), file)
-        Next
         ' the system folder (GetSystemDirectoryA) is /drs/win3, where the start command puts MSXML3.dll
         System.IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "MSXML3.dll"), Path.Combine(Win3, "MSXML3.dll"))
         before.AddRange(Directory.GetFileSystemEntries("/drs"))
-        before.AddRange(Directory.GetFileSystemEntries(Win3))
-        If Directory.Exists(DriveA) Then before.AddRange(Directory.GetFileSystemEntries(DriveA))
         Directory.CreateDirectory(DriveA)
         Directory.CreateDirectory(DriveD & "/drs/win3")
         For Each template As String In Directory.GetFiles(shipped, "drs_*.xml")
@@ -53,20 +38,11 @@ Public Class KenshinXmlTests
         Next
         OleDbRecdn2kh.CloseDB()
         Directory.SetCurrentDirectory(oldDir)
-        For Each folder As String In New String() {DriveA, Win3, "/drs"}
-            If Not Directory.Exists(folder) Then Continue For
-            For Each entry As String In Directory.GetFileSystemEntries(folder)
-                If before.Contains(entry) OrElse laidOut.Contains(Path.GetFileName(entry)) AndAlso folder = Win3 Then Continue For
-                If (System.IO.File.GetAttributes(entry) And FileAttributes.ReparsePoint) <> 0 Then Continue For
-                If Directory.Exists(entry) Then Directory.Delete(entry, True) Else System.IO.File.Delete(entry)
-            Next
+        For Each entry As String In Directory.GetFileSystemEntries("/drs")
+            If before.Contains(entry) OrElse (System.IO.File.GetAttributes(entry) And FileAttributes.ReparsePoint) <> 0 Then Continue For
+            If Directory.Exists(entry) Then Directory.Delete(entry, True) Else System.IO.File.Delete(entry)
         Next
-        For Each name As String In laidOut
-            Dim file As String = Path.Combine(Win3, name)
-            If System.IO.File.Exists(file) Then System.IO.File.Delete(file)
-            If System.IO.File.Exists(Path.Combine(backup, name)) Then System.IO.File.Move(Path.Combine(backup, name), file)
-        Next
-        Directory.Delete(backup, True)
+        win3Folder.Dispose()
     End Sub
 
     ''' <summary>A .dbf made through the pantb table engine: field list "NAME T S,...", rows "NAME value,...".</summary>

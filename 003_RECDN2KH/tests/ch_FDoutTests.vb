@@ -10,11 +10,8 @@ Public Class ch_FDoutTests
 
     Private Const Win3 As String = "/drs/win3"
     Private ReadOnly oldDir As String = Directory.GetCurrentDirectory()
-    Private ReadOnly backup As String = Path.Combine(Path.GetTempPath(), "recdn2kh-tests-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly shipped As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "win3")
-    Private ReadOnly laidOut As New List(Of String) From {"recdn2kh.mdb", "report2.csv", "A:/RECEIPTC.UKE"}
+    Private ReadOnly folder As New Win3Folder
     Private ReadOnly driveA As String = Path.Combine(Win3, "A:")
-    Private ReadOnly madeDriveA As Boolean = Not Directory.Exists(Path.Combine(Win3, "A:"))
     Private ReadOnly sjis As Encoding = Encoding.GetEncoding(932)
     ''' <summary>The texts of the message boxes that the program showed, in order.</summary>
     Private ReadOnly messages As New List(Of String)
@@ -23,15 +20,6 @@ Public Class ch_FDoutTests
 
     Public Sub New()
         Directory.CreateDirectory(driveA)
-        Directory.CreateDirectory(backup)
-        For Each file As String In Directory.GetFiles(shipped)
-            laidOut.Add(Path.GetFileName(file))
-        Next
-        For Each name As String In laidOut
-            Dim file As String = Path.Combine(Win3, name)
-            If System.IO.File.Exists(file) Then System.IO.File.Move(file, Path.Combine(backup, name.Replace("/", "_")))
-            If System.IO.File.Exists(Path.Combine(shipped, name)) Then System.IO.File.Copy(Path.Combine(shipped, name), file)
-        Next
         closer.Start()
     End Sub
 
@@ -42,13 +30,7 @@ Public Class ch_FDoutTests
         Next
         OleDbRecdn2kh.CloseDB()
         Directory.SetCurrentDirectory(oldDir)
-        For Each name As String In laidOut
-            Dim file As String = Path.Combine(Win3, name)
-            If System.IO.File.Exists(file) Then System.IO.File.Delete(file)
-            If System.IO.File.Exists(Path.Combine(backup, name.Replace("/", "_"))) Then System.IO.File.Move(Path.Combine(backup, name.Replace("/", "_")), file)
-        Next
-        If madeDriveA Then Directory.Delete(driveA)
-        Directory.Delete(backup, True)
+        folder.Dispose()
     End Sub
 
     ''' <summary>Answers each message box as the user would (answer), keeping its text.</summary>
