@@ -18,6 +18,8 @@ Public Class clsIO
     ''' is absent. strLogKey: when not "", the copy is logged as "strLogKey = src → dst".
     ''' </summary>
     Public Function FileCopy(ByVal strSrc As String, ByVal strDst As String, ByVal strLogKey As String, ByVal blnOverwrite As Boolean) As Boolean
+        strSrc = FindPath(strSrc)
+        strDst = FindPath(strDst)
         If Not File.Exists(strSrc) Then Return False
         If ParentOf(strDst) <> "" Then Directory.CreateDirectory(ParentOf(strDst))
         File.Copy(strSrc, strDst, blnOverwrite)
@@ -27,8 +29,23 @@ Public Class clsIO
 
     '存在チェック（intKind 0：ファイル、1：フォルダ）
     Public Function Exists(ByVal strPath As String, ByVal intKind As Integer) As Boolean
+        strPath = FindPath(strPath)
         If intKind = 1 Then Return Directory.Exists(strPath)
         Return File.Exists(strPath)
+    End Function
+
+    ''' <summary>
+    ''' The path as it stands on the disk, its names matched whatever their case as on Windows
+    ''' ("…\win3\Drs.ini" → "…/win3/drs.ini"); what is not there keeps the code's spelling.
+    ''' </summary>
+    Public Function FindPath(ByVal strPath As String) As String
+        Dim strDir As String = ParentOf(strPath)
+        If strDir = "" OrElse File.Exists(strPath) OrElse Directory.Exists(strPath) Then Return strPath
+        Dim strName As String = strPath.Substring(strDir.Length + 1)
+        strDir = FindPath(strDir)
+        If Not Directory.Exists(strDir) Then Return strPath
+        Dim strFound As String = Array.Find(Directory.GetFileSystemEntries(strDir), Function(s) String.Equals(Path.GetFileName(s), strName, StringComparison.OrdinalIgnoreCase))
+        Return If(strFound, strDir & "\" & strName)
     End Function
 
     'フォルダを削除する（中身ごと）
@@ -71,7 +88,7 @@ Public Class clsIO
     ''' is not, says so (and logs CHECK_HOKEN_INI = NG) and returns False.
     ''' </summary>
     Public Function checkCopyHOKENINI() As Boolean
-        If File.Exists(gstrDrsDir & "\win3\HOKEN.INI") Then Return True
+        If Exists(gstrDrsDir & "\win3\HOKEN.INI", 0) Then Return True
         comfn.MessageBoxShow("HOKEN.INIがありません。" & vbCrLf & "お手数ですが、jaltebexまでご連絡下さい。", gstrAppTitle, _
                              MessageBoxButtons.OK, MessageBoxIcon.Exclamation, "CHECK_HOKEN_INI = NG ", 0, True)
         Return False
@@ -87,7 +104,7 @@ Public Class clsIO
             If drive.DriveType = DriveType.Fixed AndAlso drive.IsReady Then
                 For Each strDir As String In Directory.GetDirectories(drive.RootDirectory.FullName)
                     If String.Equals(Path.GetFileName(strDir), "DRS", StringComparison.OrdinalIgnoreCase) Then
-                        If strFile = "" OrElse File.Exists(strDir & "\" & strFile) Then Return strDir
+                        If strFile = "" OrElse Exists(strDir & "\" & strFile, 0) Then Return strDir
                     End If
                 Next
             End If

@@ -47,7 +47,7 @@ Module mdlCommon
     Public Function getHomedat(ByVal intNo As Integer) As String
         Dim strKey As String = "home_str" & intNo & "="
         Dim strValue As String = ""
-        Dim strPath As String = GetFiletblPath("home", ".dat")
+        Dim strPath As String = io.FindPath(GetFiletblPath("home", ".dat"))
         If strPath = "" OrElse Not File.Exists(strPath) Then Return ""
         Dim blnStart As Boolean = False
         For Each strLine As String In File.ReadAllLines(strPath, Encoding.GetEncoding("shift_jis"))
@@ -74,7 +74,7 @@ Module mdlCommon
     ''' its "*" replaced by the name; a path that starts with one "\" gets the DRS drive.
     ''' </summary>
     Private Function GetFiletblPath(ByVal strName As String, ByVal strExt As String) As String
-        Dim strTbl As String = gstrDrsDir & "\win3\File.tbl"
+        Dim strTbl As String = io.FindPath(gstrDrsDir & "\win3\File.tbl")
         If Not File.Exists(strTbl) Then Return ""
         Dim lines As String() = File.ReadAllLines(strTbl, Encoding.GetEncoding("shift_jis"))
         Dim strLine As String = Array.Find(lines, Function(s) InStr(1, s, strName & strExt, CompareMethod.Text) > 0)

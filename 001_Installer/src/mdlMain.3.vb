@@ -141,7 +141,7 @@ Partial Module mdlMain
             If ToNumber(xml.ReadInstallerXml("EXEC_FILETBL")) = 1 AndAlso io.Exists(strFrom, 0) Then
                 ShowMsg("file.tblを更新中...")
                 Dim enc As Encoding = Encoding.GetEncoding("shift_jis")
-                Dim strTo As String = gstrDrsDir & "\win3\File.tbl"
+                Dim strTo As String = io.FindPath(gstrDrsDir & "\win3\File.tbl")
                 Dim lines As New List(Of String)
                 If io.Exists(strTo, 0) Then lines.AddRange(File.ReadAllLines(strTo, enc))
                 Dim intAdded As Integer = 0
@@ -284,7 +284,7 @@ Partial Module mdlMain
     Private Sub ExecM16uti()
         Try
             If ToNumber(xml.ReadInstallerXml("EXEC_M16UTI")) = 1 AndAlso io.Exists(gstrAppPath & "\M16UTI", 1) Then
-                Dim strExe As String = gstrDrsDir & "\win3\m16uti32.exe"
+                Dim strExe As String = io.FindPath(gstrDrsDir & "\win3\m16uti32.exe")
                 If CInt(ToNumber(ReadIni("dbman", "UseODBC", gstrDrsDir & "\win3\drs.ini"))) <> 0 Then
                     Log.Write("EXEC_M16UTI = SKIP ODBC " & NowDateTime())
                 ElseIf Not io.Exists(strExe, 0) Then
@@ -401,7 +401,7 @@ Partial Module mdlMain
             If ToNumber(xml.ReadInstallerXml("EXEC_UPDATE_RECEDNCHECKERXML")) = 1 AndAlso io.Exists(strFrom, 0) Then
                 ShowMsg("RecednChecker.xmlを更新中...")
                 Dim enc As Encoding = Encoding.GetEncoding("shift_jis")
-                Dim strTo As String = gstrDrsDir & "\win3\RecednChecker.xml"
+                Dim strTo As String = io.FindPath(gstrDrsDir & "\win3\RecednChecker.xml")
                 Dim cdLines As String() = File.ReadAllLines(strFrom, enc)
                 For i As Integer = 0 To cdLines.Length - 1
                     cdLines(i) = cdLines(i).Replace("{drsdir}", gstrDrsDir)
@@ -578,7 +578,7 @@ Partial Module mdlMain
             Dim strDst As String = Path.Combine(strTo, strFile.Substring(strFrom.Length + 1))
             Try
                 If Not Directory.Exists(Path.GetDirectoryName(strDst)) Then AddTo(gCreateDirectory, Path.GetDirectoryName(strDst))
-                Dim blnNew As Boolean = Not File.Exists(strDst)
+                Dim blnNew As Boolean = Not io.Exists(strDst, 0)
                 io.FileCopy(strFile, strDst, strKey, True)
                 If blnNew Then AddTo(newCopied, strDst) Else AddTo(copied, strDst)
                 intCount += 1

@@ -57,7 +57,7 @@ Module xml
 
     'インストール記録を DRSフォルダの Install.xml に追記する
     Public Sub writeInstallXml(ByVal st As install)
-        Dim strPath As String = gstrDrsDir & "\Install.xml"
+        Dim strPath As String = io.FindPath(gstrDrsDir & "\Install.xml")
         Dim doc As Global.System.Xml.XmlDocument
         If File.Exists(strPath) Then
             doc = LoadXml(strPath)

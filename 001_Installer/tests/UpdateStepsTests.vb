@@ -179,4 +179,23 @@ Partial Public Class MainCheckTests
         Assert.Contains("EXEC_BACKUP = SKIP", log)
         Assert.False(Directory.Exists("/win3"))
     End Sub
+
+    <Fact>
+    Public Sub DrsFilesAreFoundWhateverTheCaseOfTheirNames()
+        MakeCd("INSTALLER_VERSION", "7", "EXIST_DRS_DRIVE", "1", "EXEC_BACKUP", "1", "EXEC_FILETBL", "1", "EXEC_COPY_COMMON", "1")
+        WriteSjis(Path.Combine(cdMade, "INI", "File.tbl"), "#define C:\drs\win3\*.xml")
+        WriteSjis(Path.Combine(cdMade, "COMMON", "1312345", "common.txt"), "共通")
+        Directory.CreateDirectory(common)
+        WriteSjis(Path.Combine(drs, "win3", "drs.ini"), "[dbman]", "UseODBC=0")
+        WriteSjis(Path.Combine(drs, "win3", "file.tbl"), "#define " & common.Replace("/", "\") & "\*.dbf", "#define " & drs.Replace("/", "\") & "\win3\*.dat")
+        WriteSjis(Path.Combine(drs, "win3", "home.dat"), "drslicense_start", "home_str5=13-12345")
+
+        Dim log As String = Nothing
+        Assert.Equal(0, RunInstaller("/auto /drsdir=" & drs, log, cdMade))
+
+        Assert.Contains("UseODBC=0", File.ReadAllText(Path.Combine(root, "drs" & Format(Now, "yyyyMMdd"), "win3", "Drs.ini"), sjis))
+        Assert.Equal({"drs.ini", "file.tbl", "home.dat"}, Directory.GetFiles(Path.Combine(drs, "win3")).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(n) n, StringComparer.Ordinal).ToArray())
+        Assert.Contains("#define C:\drs\win3\*.xml", File.ReadAllLines(Path.Combine(drs, "win3", "file.tbl"), sjis))
+        Assert.True(File.Exists(Path.Combine(common, "common.txt")))
+    End Sub
 End Class
