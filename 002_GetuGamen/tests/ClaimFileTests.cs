@@ -101,6 +101,14 @@ namespace GetuGamen.Tests
             db.CreateTable(dbf, layout);
             db.OpenDB(dbf, "");
             db.CreateIndex(ndx, keys);
+            db.CloseDB();
+            AddRows(dbf, rows);
+        }
+
+        static void AddRows(string dbf, params string[] rows)
+        {
+            PantbObject db = new PantbObject();
+            db.OpenDB(dbf, "");
             foreach (string row in rows)
             {
                 db.Add();
@@ -305,23 +313,33 @@ namespace GetuGamen.Tests
         [Fact]
         public void DpcDataRunsGetusbWithItsSwitchAndWritesTheEfFileOfTheMonth()
         {
+            // 1003 佐藤花子 社保家族, on an even paper (4), a visit on the 9th
+            AddRows("person.dbf", "PIDNUM 1003,PNAME \"佐藤花子\"");
+            AddRows("hokname.dbf", "PIDNUM 1003,HO_HDL 1,HO_NO \"06130013\",HO_SHURUI 3,HO_KAISHI 0x000000,HO_SHUURYO 0x000000");
+            AddRows("comeh.dbf", Visit(1003, 9, 640));
             Open(0);
-            string status = null;
-            dialogs["FormDPCData"] = f => {
-                Find<RadioButton>(f, "rbGairai").Checked = true;
-                Find<TextBox>(f, "tbFolder").Text = @"\drs\win3\uke";
-                Click(f, "btnStart");
-                status = Find<Label>(f, "labelStatus").Text;
-                Click(f, "btnClose");
-            };
-            Menu("miDPCData");
+            foreach (string ef in new[] { "EFg", "EFn" })
+            {
+                string status = null;
+                dialogs["FormDPCData"] = f => {
+                    Find<RadioButton>(f, ef == "EFg" ? "rbGairai" : "rbNyuin").Checked = true;
+                    Find<TextBox>(f, "tbFolder").Text = @"\drs\win3\uke";
+                    Click(f, "btnStart");
+                    status = Find<Label>(f, "labelStatus").Text;
+                    Click(f, "btnClose");
+                };
+                Menu("miDPCData");
 
-            Assert.Equal(new[] {
-                "131312345,0000001001,00000000,00000000,,1,0,,,,,,,288,0,288,,288,0,0,1,06130013,1112,20261005,,,,,,0,",
-                "131312345,0000001001,00000000,00000000,,2,0,,,,,,,73,0,73,,73,0,0,1,06130013,1112,20261012,,,,,,0,",
-                "131312345,0000001002,00000000,00000000,,1,0,,,,,,,500,0,500,,500,0,0,1,138016,1112,20261007,,,,,,0," },
-                Uke(Path.Combine(Win3, "uke", "EFg_131312345_2610.txt")));
-            Assert.Equal(@"終了： 2件のデータをファイル「\drs\win3\uke\EFg_131312345_2610.txt」に出力しました。", status);
+                // 入院: the first visit of the month as the day of admission, and the 入院 mark at the end
+                Func<string, string, string> line = (admitted, text) => string.Format(text, ef == "EFn" ? admitted : "00000000", ef == "EFn" ? 1 : 0);
+                Assert.Equal(new[] {
+                    line("20261005", "131312345,0000001001,00000000,{0},,1,0,,,,,,,288,0,288,,288,0,0,1,06130013,1112,20261005,,,,,,{1},"),
+                    line("20261005", "131312345,0000001001,00000000,{0},,2,0,,,,,,,73,0,73,,73,0,0,1,06130013,1112,20261012,,,,,,{1},"),
+                    line("20261007", "131312345,0000001002,00000000,{0},,1,0,,,,,,,500,0,500,,500,0,0,1,138016,1112,20261007,,,,,,{1},"),
+                    line("20261009", "131312345,0000001003,00000000,{0},,1,0,,,,,,,640,0,640,,640,0,0,1,06130013,1116,20261009,,,,,,{1},") },
+                    Uke(Path.Combine(Win3, "uke", ef + "_131312345_2610.txt")));
+                Assert.Equal(@"終了： 3件のデータをファイル「\drs\win3\uke\" + ef + "_131312345_2610.txt」に出力しました。", status);
+            }
             Assert.Contains(@"DPCDataPath=\drs\win3\uke", File.ReadAllText(Path.Combine(exeDir, "position.ini"), sjis));
         }
 

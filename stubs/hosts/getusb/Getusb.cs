@@ -8,7 +8,10 @@
 //   /Z12    マル長 claims only; /Z13  no マル長 claims (the tables have no マル長 mark: /Z12 selects none)
 //   /Z9     仮レセプト and /Fu 複写: output only, the tables are left as they are
 //   /Z3     電算 (レセ電) run: each claim also gets its header row in khhd.dbf and its records in khms.dbf (ClaimLines.cs)
-//   /Z19 /Z33  DPC data run (入院 / 外来): each claim also gets its header row in ddhd.dbf and its EF lines in ddms.dbf
+//   /Z19 /Z33  DPC data run (入院 / 外来): each claim also gets its header row in ddhd.dbf and its EF lines in ddms.dbf.
+//           In the DPC tables an even PAPERID is 入院 and an odd one 外来 (003's MakeRecordSetFromDPCDataDBF keeps only
+//           those of the file's kind), so a claim is calculated on the paper of its pair (SBF_PA_GetSamePaperID: 本人 odd,
+//           家族 the next even id) that has the run's parity: its header, EF lines and receipt (found by SE_KIND) carry it
 //   /Z4     差分 run: the khhd rows get a BATCH_NO
 //   /Z15    件数照合: no calculation; the output lists each paper's sorted and calculated counts
 //   /L      hoken.txt (Claims.WriteHokenTxt)
@@ -99,6 +102,7 @@ namespace GetuHosts
                 var done = new List<Claim>();
                 foreach (Claim c in claims)
                 {
+                    if (ddhd != null && c.PaperId % 2 == (has("/Z33") ? 0 : 1)) c.PaperId += c.PaperId % 2 == 1 ? 1 : -1;
                     bool found = Seek(seisan, "seisan.ndx", new[] { "SE_PIDNUM", "SE_TO" }, new[] { c.Pidnum, Month.EndComeh(t.Year, t.Month) },
                         f => (Convert.ToInt32(PantbObject.GetFieldValue("SE_KIND", f), 16) & 0xff) == c.PaperId
                              && int.Parse(PantbObject.GetFieldValue("SE_ORGSEI9", f)) >> 16 == c.Hdl);
