@@ -17,6 +17,8 @@ Public Class ch_FDoutTests
     Private ReadOnly messages As New List(Of String)
     Private WithEvents closer As New Timer With {.Interval = 50}
     Private answer As DialogResult = DialogResult.OK
+    ''' <summary>What RecednChecker's result window showed (its labels and list), one entry a window.</summary>
+    Private ReadOnly checkerResults As New List(Of String)
 
     Public Sub New()
         Directory.CreateDirectory(driveA)
@@ -43,12 +45,19 @@ Public Class ch_FDoutTests
                 Next
                 messages.Add(text.ToString())
                 f.DialogResult = answer
+            ElseIf f.Visible AndAlso f.Text = "レセ電算データチェック結果" Then
+                checkerResults.Add(String.Join(" ", f.Controls.OfType(Of Label)().Select(Function(l) l.Text).Concat(
+                    f.Controls.OfType(Of ListView)().Single().Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(2).Text))))
+                f.DialogResult = DialogResult.OK
             End If
         Next
     End Sub
 
-    ''' <summary>A claim file (社保, 請求 R6/06) with one patient: IR, RE, HO, SI, SY, GO, in Shift_JIS with CR LF.</summary>
-    Private Sub WriteClaimFile(ByVal name As String, ByVal insurer As String, ByVal siFields As Integer, ByVal disease As String)
+    ''' <summary>
+    ''' A claim file (社保, 請求 R6/06) with one patient: IR, RE, HO, SI, SY, then the lines given (else GO), in Shift_JIS
+    ''' with CR LF.
+    ''' </summary>
+    Private Sub WriteClaimFile(ByVal name As String, ByVal insurer As String, ByVal siFields As Integer, ByVal disease As String, ByVal ParamArray tail() As String)
         Dim re As String = "RE,1,1112,50605," & name & ",1,3450101,,,,,,,0001" & New String(","c, 24)
         Dim si As String = "SI,11,1,111000110,,288,1" & New String(","c, siFields - 7)
         Dim lines() As String = {
@@ -56,17 +65,17 @@ Public Class ch_FDoutTests
             re,
             "HO," & insurer & ",１２３,４５６７,1,288,,,,,,,,,",
             si,
-            "SY,0000999,50605,1,," & disease & ",,",
-            "GO,1,288,99"}
+            "SY,0000999,50605,1,," & disease & ",,"}
+        lines = lines.Concat(If(tail.Length = 0, {"GO,1,288,99"}, tail)).ToArray()
         System.IO.File.WriteAllText(Path.Combine(driveA, "RECEIPTC.UKE"), String.Join(vbCrLf, lines) & vbCrLf, sjis)
     End Sub
 
-    ''' <summary>Drive A typed into the check screen, the master check off, チェック開始 clicked.</summary>
-    Private Function RunCheck() As ch_FDout
+    ''' <summary>Drive A typed into the check screen, the master check (RecednChecker) off unless asked for, チェック開始 clicked.</summary>
+    Private Function RunCheck(Optional ByVal masterCheck As Boolean = False) As ch_FDout
         Dim screen As New ch_FDout
         screen.Show()
         screen.Controls.Find("texboxdrive", True)(0).Text = "A"
-        CType(screen.Controls.Find("CheckBox1", True)(0), CheckBox).Checked = True
+        CType(screen.Controls.Find("CheckBox1", True)(0), CheckBox).Checked = Not masterCheck
         CType(screen.Controls.Find("ch_FDout", True)(0), Button).PerformClick()
         Application.DoEvents()
         Return screen
@@ -103,6 +112,19 @@ Public Class ch_FDoutTests
         Assert.Empty(LoggedRules())
         Assert.Equal("エラーチェックが終了しました。", screen.Controls.Find("label_status", True)(0).Text)
         Assert.Equal(0, Application.OpenForms.OfType(Of ReportViewMakeFD)().Single().GetGrid().Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub TheMasterCheckCountsTheGoTotalByInsuranceShare()
+        ' one claim with its insurance (HO) and a 公費 (KO): 総件数 2, as 003's writer counts it
+        WriteClaimFile("山田　太郎", "06130012", 44, "", "KO,51136018,1234567,,1,288,0,,,,,", "GO,2,288,99")
+        RunCheck(True)
+        WriteClaimFile("山田　太郎", "06130012", 44, "", "KO,51136018,1234567,,1,288,0,,,,,", "GO,1,288,99")
+        RunCheck(True)
+
+        Assert.Equal(2, checkerResults.Count)
+        Assert.EndsWith("エラーはありません。", checkerResults(0))
+        Assert.EndsWith("エラーが1件あります。 総件数「1」がHO・RO・KOレコードの数（2）と合いません。", checkerResults(1))
     End Sub
 
     <Fact>

@@ -5,7 +5,8 @@
 // (RECEIPTC.UKE: Shift_JIS CSV, one record a line) and finds what is wrong in its records: an unknown record
 // identifier, a field count other than the one that 003's writer checks for its type (CsvWriter.vb
 // Check_FieldNum; RE has 38 fields from 請求年月 43005 on, 36 before), no IR record first or no GO record
-// last, a GO 総件数 other than the number of RE records. The callers read nothing back but the return value,
+// last, a GO 総件数 other than the number of HO, RO and KO records (one per insurance share of each claim, as 003's
+// writer counts it, WriteDetailRecord.2.vb, and its multi-volume conversion, ConvFDtoMultiVolume.vb GetReceKensu). The callers read nothing back but the return value,
 // so Check shows what it found in a window of its own; it returns 0 when the user closes it with OK, 1 when
 // the user stops the check there (中止). The master paths are taken as the callers pass them; the codes in
 // the records are not looked up in masters.
@@ -76,10 +77,10 @@ namespace RecednChecker
                 faults.Add(new[] { fields.Length.ToString(), "GO", "末尾にGOレコード（診療報酬請求書）がありません。" });
             if (goAt >= 0)
             {
-                int reCount = fields.Count(f => f[0] == "RE");
+                int shares = fields.Count(f => f[0] == "HO" || f[0] == "RO" || f[0] == "KO");
                 string total = fields[goAt].Length > 1 ? fields[goAt][1] : "";
-                if (!int.TryParse(total, out int count) || count != reCount)
-                    faults.Add(new[] { (goAt + 1).ToString(), "GO", "総件数「" + total + "」がREレコードの数（" + reCount + "）と合いません。" });
+                if (!int.TryParse(total, out int count) || count != shares)
+                    faults.Add(new[] { (goAt + 1).ToString(), "GO", "総件数「" + total + "」がHO・RO・KOレコードの数（" + shares + "）と合いません。" });
             }
             return faults.OrderBy(f => int.Parse(f[0])).ToList();
         }
