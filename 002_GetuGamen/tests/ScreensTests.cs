@@ -455,5 +455,32 @@ namespace GetuGamen.Tests
             Assert.StartsWith("drs.iniの[getu]KaigoRecednGetuGamen=1の設定が無いので", Messages.Single());
             Assert.Contains("KaigoRecednGetuGamen=1", File.ReadAllText(Path.Combine(exeDir, "drs.ini"), Encoding.GetEncoding(932)));
         }
+
+        [Fact]
+        public void DialogsAreDisposedOnceTheyHaveClosed()
+        {
+            Open(2);
+            // every dialog (the common dialogs' own windows among them) is closed as soon as it shows
+            var shown = new List<Form>();
+            Timer closer = new Timer { Interval = 100 };
+            closer.Tick += (sender, e) => {
+                foreach (Form f in Application.OpenForms.Cast<Form>().Where(f => f.Visible && f != window && f.GetType().Name != "MessageBoxForm").ToList())
+                {
+                    shown.Add(f);
+                    f.Close();
+                }
+            };
+            closer.Start();
+            foreach (string item in new[] { "miJouken", "miPrintConfig", "miReadBatchFile", "miErrorCheck", "miMakeFD", "miDPCData", "miPrint31", "miPrint40", "miCheckDeleted" })
+                Menu(item);
+            Click(List("ucKami"), "btnJyoukenShitei");
+            closer.Stop();
+            GC.Collect();
+            GC.WaitForPendingFinalizers();
+
+            // the common dialogs' windows are Mono's own: their dialogs are disposed, and Mono keeps the window, ownerless
+            Assert.Equal(10, shown.Count);
+            Assert.All(shown, f => Assert.True(f.IsDisposed || f.GetType().DeclaringType == typeof(CommonDialog) && f.Owner == null, f.GetType().Name + " is not disposed"));
+        }
     }
 }

@@ -219,6 +219,7 @@ L0:
 
             TextBox1.Text = OpenFileDialog1.FileName
         End If
+        OpenFileDialog1.Dispose()
 
         Directory.SetCurrentDirectory(Current)
     End Sub

@@ -26,6 +26,7 @@ Public Class InputBoxForm
         fd.ShowDialog()
         Dim path As String
         path = fd.SelectedPath
+        fd.Dispose()
 
         ' A new dialog's SelectedPath starts empty, so cancelling keeps the typed text.
         If path = "" Then

@@ -1082,6 +1082,7 @@ end_of_function:
         Dim n As New HenreiForm
         n.SetSEMonth(seMonth)
         n.ShowDialog()
+        n.Dispose()
     End Function
 
     ''' <summary>

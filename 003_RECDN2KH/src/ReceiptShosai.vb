@@ -40,7 +40,7 @@ Module ReceiptShosai
             End If
 
             GetFileName = FileName
-
+            .Dispose()
         End With
 
     End Function

@@ -179,7 +179,9 @@ namespace GetuGamen.Forms
             OpenFileDialog d = new OpenFileDialog();
             d.FileName = "RECEIPTC.UKE";
             d.Title = "エラーチェックを行う電算ファイルを指定して下さい";
-            if (d.ShowDialog() != DialogResult.OK)
+            DialogResult answer = d.ShowDialog();
+            d.Dispose();
+            if (answer != DialogResult.OK)
                 return;
 
             cbUkeFileName.Text = d.FileName;

@@ -46,6 +46,7 @@ namespace GetuGamen.Forms
             FormOutRecdn fo = new FormOutRecdn(null, new DRSTsuki(year, month), null, kinds[cbKind.SelectedIndex], null, false);
             fo.SetParentForm(main);
             fo.ShowDialog();
+            fo.Dispose();
         }
 
         private void btnClose_Click(object sender, EventArgs e)

@@ -164,6 +164,7 @@ namespace GetuGamen.Forms
                {
                   DrsIni.Settings.NoShowSeikyuMsg = 1;
                }
+               fm.Dispose();
             }
          }
          LogOut("GetuMain() 14");
@@ -185,6 +186,7 @@ namespace GetuGamen.Forms
                {
                   DrsIni.Settings.NoShowSeikyuMsg2 = 1;
                }
+               fm2.Dispose();
             }
          }
 
@@ -495,6 +497,7 @@ namespace GetuGamen.Forms
             pd.ShowDialog();
             DrsIni.Settings.WinAPIPrinterName = pd.PrinterSettings.PrinterName;
          }
+         pd.Dispose();
       }
 
       private void OutShuukeisakiMsg()
@@ -574,6 +577,7 @@ namespace GetuGamen.Forms
             sr.Close();
             this.validList.ucKanjaKobetu.PopupKanjaBatch(list);
          }
+         of.Dispose();
       }
 
       private void miCopyBatchList_Click(object sender, System.EventArgs e)
@@ -628,6 +632,7 @@ namespace GetuGamen.Forms
          FormInsatsuJouken jouken = new FormInsatsuJouken(IJ);
          jouken.ShowDialog();
          IJ = jouken.GetSettings();
+         jouken.Dispose();
          // The new print conditions are passed to both lists, so the electronic and paper tabs
          // stay in step.
          ucKami.SetInsatsuJouken(IJ);
@@ -704,6 +709,7 @@ namespace GetuGamen.Forms
       {
          FormMakeFD fm = new FormMakeFD(this, validList.SeikyuNengetsu);
          fm.ShowDialog();
+         fm.Dispose();
       }
 
       private void miViewEachYoushi_Click(object sender, EventArgs e)
@@ -745,6 +751,7 @@ namespace GetuGamen.Forms
                this.tbHenrei.Text = openFileDialog1.FileName;
             }
             System.IO.Directory.SetCurrentDirectory(curDir);
+            openFileDialog1.Dispose();
          }
 
          if (this.tbHenrei.Text != null && this.tbHenrei.Text != "")
@@ -846,6 +853,7 @@ namespace GetuGamen.Forms
       {
          FormErrorCheck feChk = new FormErrorCheck();
          feChk.ShowDialog();
+         feChk.Dispose();
       }
 
       private void miDeleteKhms_Click(object sender, EventArgs e)
@@ -949,12 +957,14 @@ namespace GetuGamen.Forms
             FormPrintKouseishinH28 fmKs = new FormPrintKouseishinH28(
                   validList.SeikyuNengetsu.Year, validList.SeikyuNengetsu.Month, this.HokenTxt);
             fmKs.ShowDialog();
+            fmKs.Dispose();
          }
          else
          {
             FormPrintKouseishin2 fmKs = new FormPrintKouseishin2(
                validList.SeikyuNengetsu.Year, this.HokenTxt);
             fmKs.ShowDialog();
+            fmKs.Dispose();
          }
 
       }
@@ -963,6 +973,7 @@ namespace GetuGamen.Forms
       {
          var frmDPC = new FormDPCData(this.validList.SeikyuNengetsu, this.HokenTxt);
          frmDPC.ShowDialog();
+         frmDPC.Dispose();
       }
 
       /// <summary>
@@ -979,6 +990,7 @@ namespace GetuGamen.Forms
       {
          var form = new FormPrintSeishinDayCare(this.validList.SeikyuNengetsu.Year, this.validList.SeikyuNengetsu.Month, this.HokenTxt);
          form.ShowDialog();
+         form.Dispose();
       }
 
       private void miCheckDeleted_Click(object sender, EventArgs e)
@@ -991,6 +1003,7 @@ namespace GetuGamen.Forms
          {
             this.validList.Shiwake();
          }
+         form.Dispose();
       }
 
       private void dgvHenrei_Sorted(object sender, EventArgs e)

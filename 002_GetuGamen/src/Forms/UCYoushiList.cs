@@ -1007,6 +1007,7 @@ namespace GetuGamen.Forms
                     {
                         FormRenkiMsg msg = new FormRenkiMsg();
                         msg.ShowDialog();
+                        msg.Dispose();
                         break;
                     }
                 }
@@ -1643,12 +1644,14 @@ namespace GetuGamen.Forms
                     fo = new FormOutRecdn(aTsuki, this.SeikyuNengetsu.NextMonth(), null, youshiSet.Kind, null, false);
                     fo.SetParentForm(this.mainWindow);
                     fo.ShowDialog();
+                    fo.Dispose();
                 }
                 else
                 {
                     fo = new FormOutRecdn(null, this.SeikyuNengetsu.NextMonth(), null, youshiSet.Kind, null, false);
                     fo.SetParentForm(this.mainWindow);
                     fo.ShowDialog();
+                    fo.Dispose();
                 }
             }
             if (reSabun.Length > 0 && youshiSet.KeisanzumiKensuuDensan == 0)
@@ -1656,6 +1659,7 @@ namespace GetuGamen.Forms
                 FormOutRecdn fosabun = new FormOutRecdn(null, this.SeikyuNengetsu.NextMonth(), reSabun, youshiSet.Kind, null, true);
                 fosabun.SetParentForm(this.mainWindow);
                 fosabun.ShowDialog();
+                fosabun.Dispose();
             }
         }
 
@@ -1947,6 +1951,7 @@ namespace GetuGamen.Forms
             FormJoukenShitei fjs = new FormJoukenShitei(SeikyuNengetsu.YYYYMM, jouken);
             fjs.ShowDialog();
             jouken = fjs.Jouken;
+            fjs.Dispose();
             Funcs.WriteDrsDiag(DRSDIAG.CONDITION_SELECT_END);
         }
 
