@@ -85,10 +85,28 @@ Public Module CommonAccessClass
                 f.Close()
             Else
                 f.Hide()
-                f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+                f.BeginInvoke(New Action(Of Form)(AddressOf CloseWhenEnabled), f)
             End If
             f = FindOpenForm(FormName, formType)
         Loop
+    End Sub
+
+    ''' <summary>
+    ''' 閉じる。メッセージ（次に開くフォームの Load から出たものなど）のモーダル表示中は他のフォームが
+    ''' 無効にされていて Close が無視されるので、有効に戻ってから閉じる。
+    ''' </summary>
+    Private Sub CloseWhenEnabled(ByVal f As Form)
+        If f.Enabled Then
+            f.Close()
+        Else
+            AddHandler f.EnabledChanged, AddressOf ClosingFormEnabled
+        End If
+    End Sub
+
+    Private Sub ClosingFormEnabled(ByVal sender As Object, ByVal e As EventArgs)
+        Dim f As Form = CType(sender, Form)
+        RemoveHandler f.EnabledChanged, AddressOf ClosingFormEnabled
+        f.BeginInvoke(New Action(Of Form)(AddressOf CloseWhenEnabled), f)
     End Sub
 
     Private Sub ClosingFormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)

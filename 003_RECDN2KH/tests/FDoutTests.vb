@@ -157,25 +157,29 @@ Public Class FDoutTests
         Assert.Equal({"GO,1,560,99", "GO,1,320,99"}, lines.Where(Function(l) l.StartsWith("GO")))
     End Sub
 
-    <Fact>
-    Public Sub SabunSeikyuWritesOnlyTheChosenBatch()
+    ''' <summary>差分請求 on the months screen (計算年月 2024/kmonth, 請求年月 2024/smonth): the batch screen it opens.</summary>
+    Private Function OpenBatches(ByVal kmonth As String, ByVal smonth As String) As batchNo
         SetSetting("ReceDn_Output1Disk", 1)
         SetDrsIni("Use_recedn_sabun", 1)
+        Click(menu, "GoFDoutForm")
+        Dim months As FDoutMonths = Opened(Of FDoutMonths)()
+        Find(Of TextBox)(months, "Kyear").Text = "2024"
+        Find(Of TextBox)(months, "Kmonth").Text = kmonth
+        Find(Of TextBox)(months, "Syear").Text = "2024"
+        Find(Of TextBox)(months, "Smonth").Text = smonth
+        Click(months, "btnSabun")
+        Return Opened(Of batchNo)()
+    End Function
+
+    <Fact>
+    Public Sub SabunSeikyuWritesOnlyTheChosenBatch()
         Dim p1 = Taro(), p2 = Hanako()
         p1.BatchNo = "B1"
         p2.BatchNo = "B2"
         WriteClaims("2405", 50606, 50605, 1, {p1, p2})
         WriteSeisan(50606, 50605, {p1, p2})
 
-        Click(menu, "GoFDoutForm")
-        Dim months As FDoutMonths = Opened(Of FDoutMonths)()
-        Find(Of TextBox)(months, "Kyear").Text = "2024"
-        Find(Of TextBox)(months, "Kmonth").Text = "5"
-        Find(Of TextBox)(months, "Syear").Text = "2024"
-        Find(Of TextBox)(months, "Smonth").Text = "6"
-        Click(months, "btnSabun")
-
-        Dim batches As batchNo = Opened(Of batchNo)()
+        Dim batches As batchNo = OpenBatches("5", "6")
         Dim list As ListBox = Find(Of ListBox)(batches, "bnoList")
         Assert.Equal({"B1", "B2"}, list.Items.Cast(Of ItemListData).Select(Function(i) CStr(i.ListData1)).OrderBy(Function(b) b))
         list.SelectedIndex = list.Items.Cast(Of ItemListData).ToList().FindIndex(Function(i) CStr(i.ListData1) = "B2")
@@ -184,7 +188,7 @@ Public Class FDoutTests
         Click(batches, "AddMonth")
         Click(batches, "Close")
 
-        months = Opened(Of FDoutMonths)()
+        Dim months As FDoutMonths = Opened(Of FDoutMonths)()
         Assert.Equal(1, Find(Of ListBox)(months, "lstMonths").Items.Count)
         Pick(months)
         Click(months, "FDout")
@@ -192,5 +196,20 @@ Public Class FDoutTests
         Dim file As String = Path.Combine(Win3, "A:", "RECEIPTC.UKE")
         Assert.Equal({"試験　花子"}, ReNames(file))
         Assert.Equal("GO,1,560,99", ReadUke(file).Last())
+    End Sub
+    <Fact>
+    Public Sub SabunForAMonthWithoutItsTableSaysSoAndTheProgramGoesOn()
+        Click(OpenBatches("3", "4"), "Close")
+        Application.DoEvents()
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+        Using nextMenu As New FDmenu
+            nextMenu.Show()
+            Application.DoEvents()
+        End Using
+
+        Assert.Contains("khhd2403.dbfがオープンできません。", Messages)
+        ' the months screen that 差分請求 closed is gone, not left open and hidden behind the message
+        Assert.Equal({"FDmenu", "FDoutMonths"}, Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Name).OrderBy(Function(n) n).ToArray())
     End Sub
 End Class
