@@ -237,9 +237,12 @@ namespace GetuGamen.Tests
 
             List<string> listed = null;
             string result = null;
+            Exception emptyBox = null;
             dialogs["FormErrorCheck"] = f => {
                 ComboBox files = Find<ComboBox>(f, "cbUkeFileName");
                 listed = files.Items.Cast<string>().ToList();
+                files.Text = "";
+                emptyBox = Record.Exception(() => Click(f, "btnErrorCheck"));
                 files.Text = listed[0];
                 dialogs["Form"] = checker => {
                     result = string.Join(" ", checker.Controls.OfType<Label>().Select(l => l.Text));
@@ -250,6 +253,8 @@ namespace GetuGamen.Tests
             Menu("miErrorCheck");
 
             Assert.Equal(new[] { "RECEIPTC.UKE" }, listed.Select(Path.GetFileName).ToArray());
+            Assert.Null(emptyBox);
+            Assert.Equal(new[] { "ファイルが存在しません" }, Messages);
             Assert.EndsWith("エラーはありません。", result);
         }
 

@@ -191,9 +191,9 @@ namespace GetuGamen.Forms
         {
             // The combo text is used as it stands, so a listed, browsed or typed path all work. A
             // missing file stops here with a message.
-            FileInfo info = new FileInfo(cbUkeFileName.Text);
+            FileInfo info = cbUkeFileName.Text.Trim() == "" ? null : new FileInfo(cbUkeFileName.Text);
 
-            if (!info.Exists)
+            if (info == null || !info.Exists)
             {
                 MessageBox.Show("ファイルが存在しません");
                 return;
