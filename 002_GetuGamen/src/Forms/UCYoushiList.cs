@@ -563,6 +563,10 @@ namespace GetuGamen.Forms
                         if (yiDpc == null)
                         {
                             yiDpc = new YoushiItem("DPC出来高算定");
+                            aYoushiItem.Add(yiDpc);
+                            yiDpc.AddRecept(re);
+                            yset.AddYoushiItem(new List<YoushiItem> { yiDpc });
+                            break;
                         }
                         yiDpc.AddRecept(re);
                         break;
