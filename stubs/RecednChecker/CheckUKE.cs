@@ -6,7 +6,7 @@
 // identifier, a field count other than the one that 003's writer checks for its type (CsvWriter.vb
 // Check_FieldNum; RE has 38 fields from 請求年月 43005 on, 36 before), no IR record first or no GO record
 // last, a GO 総件数 other than the number of HO, RO and KO records (one per insurance share of each claim, as 003's
-// writer counts it, WriteDetailRecord.2.vb, and its multi-volume conversion, ConvFDtoMultiVolume.vb GetReceKensu). The callers read nothing back but the return value,
+// writer counts it, WriteDetailRecord.SougouOld.vb, and its multi-volume conversion, ConvFDtoMultiVolume.vb GetReceKensu). The callers read nothing back but the return value,
 // so Check shows what it found in a window of its own; it returns 0 when the user closes it with OK, 1 when
 // the user stops the check there (中止). The master paths are taken as the callers pass them; the codes in
 // the records are not looked up in masters.
