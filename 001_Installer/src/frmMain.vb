@@ -9,7 +9,7 @@ Public Class frmMain
     Private Sub frmMain_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         ' The program's folder is the CD: Installer.xml and the files to install sit there.
         gstrAppPath = My.Application.Info.DirectoryPath
-        gstrInstallerIniPath = gstrAppPath & "\Installer.xml"
+        gstrInstallerXmlPath = gstrAppPath & "\Installer.xml"
         gstrAppTitle = Me.Text
         lblMsg.Text = ""
 

@@ -17,7 +17,7 @@ Module mdlGlobal
 
     Public gstrAppPath As String = ""               'Installer.exe のフォルダ（CD）
     Public gstrAppTitle As String = ""              'ダイアログのタイトル
-    Public gstrInstallerIniPath As String = ""      'Installer.xml のパス
+    Public gstrInstallerXmlPath As String = ""      'Installer.xml のパス
     Public gstrCdDrive As String = ""               'CDドライブ（例. Q:\）
     Public gstrBackupDir As String = ""             'バックアップ先フォルダ
     Public gstrHospCode As String = ""              '医療機関番号（更新用コードファイル）

@@ -22,7 +22,7 @@ Partial Module mdlMain
         Log.Write("--- ↓KUSURI_DBFのカラム型調整 ---")
         Try
 
-            Dim blnExecAlterNumberToBinary_Float As Boolean = False
+            Dim blnExecAlterBinary_FloatToNumber As Boolean = False
             Dim sb As New StringBuilder()
             '------------------------------------
             '調整済みかチェック
@@ -43,7 +43,7 @@ Partial Module mdlMain
                         ' already converted, and nothing is rebuilt.
                         If dr.Read Then
                             If dr("DATA_TYPE").ToString.ToUpper = "BINARY_FLOAT" Then
-                                blnExecAlterNumberToBinary_Float = True
+                                blnExecAlterBinary_FloatToNumber = True
                             End If
                         End If
                     End Using
@@ -51,7 +51,7 @@ Partial Module mdlMain
             End Using
             ' KU_TEN0F4 is the probe column. After a rebuild it reports NUMBER, so later runs end
             ' here.
-            If blnExecAlterNumberToBinary_Float = False Then
+            If blnExecAlterBinary_FloatToNumber = False Then
                 Log.Write("調整済みのためスキップ")
                 blnRet = True
                 Exit Try
@@ -345,7 +345,7 @@ Partial Module mdlMain
                     Dim brainsFolderName As String = "BRAINS20"
                     Dim user As String = System.Environment.UserName
                     Dim allUsersFolderName As String = "C:\ProgramData\Microsoft\Windows\Start Menu\Programs"
-                    Dim startberedahBrainsFolderName As String = ""
+                    Dim startMenuBrainsFolderName As String = ""
 
                     Dim os = getOSver()
                     Log.Write("os = " + os)
@@ -363,19 +363,19 @@ Partial Module mdlMain
                         ' no shortcut is added.
                         For Each findStartMenu In Directory.GetFileSystemEntries(allUsersFolderName, brainsFolderName & "*")
                             If Directory.Exists(findStartMenu) Then
-                                startberedahBrainsFolderName = findStartMenu
+                                startMenuBrainsFolderName = findStartMenu
                                 Exit For
                             End If
                         Next
 
-                        Log.Write("BrainsFolderName = " & startberedahBrainsFolderName)
+                        Log.Write("BrainsFolderName = " & startMenuBrainsFolderName)
                     End If
 
-                    If startberedahBrainsFolderName <> "" Then
+                    If startMenuBrainsFolderName <> "" Then
                         Dim strBrainsUpdDirLnkToDrs = brainsUpdDirAtDrs & "\BRAINSファイル更新ダウンローダ.lnk"
                         ' An existing shortcut in the Start menu is left as it is.
-                        If File.Exists(startberedahBrainsFolderName & "\" & Path.GetFileName(strBrainsUpdDirLnkToDrs)) Then
-                            Log.Write("ファイルあり : " & startberedahBrainsFolderName & "\" & Path.GetFileName(strBrainsUpdDirLnkToDrs))
+                        If File.Exists(startMenuBrainsFolderName & "\" & Path.GetFileName(strBrainsUpdDirLnkToDrs)) Then
+                            Log.Write("ファイルあり : " & startMenuBrainsFolderName & "\" & Path.GetFileName(strBrainsUpdDirLnkToDrs))
                         Else
                             'DRSがC:ドライブにない環境(既にBRAINS、DOSDRS環境でc:以外のドライブに入っている環境etcへの対応)
                             If MidB(gstrDrsDir.ToLower, 1, 2) <> "c:" Then
@@ -393,10 +393,10 @@ Partial Module mdlMain
                             End If
 
                             Try
-                                File.Copy(strBrainsUpdDirLnkToDrs, startberedahBrainsFolderName & "\" & Path.GetFileName(strBrainsUpdDirLnkToDrs), True)
-                                Log.Write("コピー : " & strBrainsUpdDirLnkToDrs & " → " & startberedahBrainsFolderName & "\" & Path.GetFileName(strBrainsUpdDirLnkToDrs))
+                                File.Copy(strBrainsUpdDirLnkToDrs, startMenuBrainsFolderName & "\" & Path.GetFileName(strBrainsUpdDirLnkToDrs), True)
+                                Log.Write("コピー : " & strBrainsUpdDirLnkToDrs & " → " & startMenuBrainsFolderName & "\" & Path.GetFileName(strBrainsUpdDirLnkToDrs))
                             Catch ex As Exception
-                                Log.Write("コピー失敗 : " & ex.Message & " " & strBrainsUpdDirLnkToDrs & " → " & startberedahBrainsFolderName & "\" & Path.GetFileName(strBrainsUpdDirLnkToDrs))
+                                Log.Write("コピー失敗 : " & ex.Message & " " & strBrainsUpdDirLnkToDrs & " → " & startMenuBrainsFolderName & "\" & Path.GetFileName(strBrainsUpdDirLnkToDrs))
                             End Try
 
                         End If
@@ -562,30 +562,30 @@ Partial Module mdlMain
             Dim strServer As String = Trim(GetFiletblCommonName())
             ' For phase 2 the marker name is "EXEC_SQL_2_" followed by the INSTALLER_VERSION value
             ' and ".log".
-            Dim strApp = String.Format("EXEC_SQL_{0}_", intBeforeAfter) & ReadInstallerXml("INSTALLER_VERSION") & ".log"
+            Dim strMarkerFile = String.Format("EXEC_SQL_{0}_", intBeforeAfter) & ReadInstallerXml("INSTALLER_VERSION") & ".log"
             If strServer = "" Or Directory.Exists(strServer) = False Then
                 Log.Write(String.Format("サーバ{0}が見つからないのでスキップ", strServer))
                 blnRet = True
                 Exit Try
             End If
-            strApp = strServer & "\" & strApp
+            strMarkerFile = strServer & "\" & strMarkerFile
 
             '事前に1度実行済みならスキップ
-            If File.Exists(strApp) Then
+            If File.Exists(strMarkerFile) Then
                 Log.Write("実行済みなのでスキップ")
                 blnRet = True
                 Exit Try
             End If
 
             'ログファイルを実行開始時に作る(1度このProgramが動くと決定)
-            Using sw As New StreamWriter(strApp, False, Encoding.GetEncoding("shift_jis"))
+            Using sw As New StreamWriter(strMarkerFile, False, Encoding.GetEncoding("shift_jis"))
                 ' The marker is written before any script runs and holds the host name of the
                 ' machine that ran it. A later run of the same phase and version on any machine
                 ' sharing the server folder skips, even if statements here failed.
                 sw.WriteLine(Dns.GetHostName())
                 sw.Close()
             End Using
-            Log.Write("作成 : " & strApp & NowDateTime)
+            Log.Write("作成 : " & strMarkerFile & NowDateTime)
 
             Using cn As OleDb.OleDbConnection = clsUpdateServer.CreateOraOleDbConnection
                 Try

@@ -299,7 +299,7 @@ Partial Module mdlMain
             ShowMsg("設定ファイルを取得中...")
 
             '1-1. Installer.xml がなかったらエラー終了
-            If io.Exists(gstrInstallerIniPath, 0) = False Then
+            If io.Exists(gstrInstallerXmlPath, 0) = False Then
                 ' If io.OpenLogFile(1) returns, execution goes on and the OK line below is still
                 ' written.
                 Call comfn.MessageBoxShow("Installer.xmlが存在しません。", gstrAppTitle, _
@@ -460,15 +460,15 @@ Partial Module mdlMain
 
                 'インストーラーログフォルダの中から最新のインストーラーログファイル名を返す
                 'ない場合、空白
-                Dim strReceiptLogFileDate As String = io.CheckLastInstallerLogFile(gstrDrsDir)
-                If strReceiptLogFileDate = "" Then
+                Dim strLastInstallerLogFile As String = io.CheckLastInstallerLogFile(gstrDrsDir)
+                If strLastInstallerLogFile = "" Then
                     Call comfn.MessageBoxShow("このＰＣは前回の更新が完了していません。" & vbCrLf & _
                                               "前回送付したCDを使用し、前回の更新作業が完了してから、今回の更新作業を行って下さい。", gstrAppTitle, _
                                               MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                                               "CHECK_LAST_INSTALLER = NG ", 0, True)
                     io.OpenLogFile(1)
                 End If
-                Log.Write("CHECK_LAST_INSTALLER = " & strReceiptLogFileDate & " " & NowDateTime())
+                Log.Write("CHECK_LAST_INSTALLER = " & strLastInstallerLogFile & " " & NowDateTime())
             Else
                 Log.Write("CHECK_LAST_INSTALLER = SKIP " & NowDateTime())
             End If

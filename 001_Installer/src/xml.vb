@@ -4,7 +4,7 @@ Imports System.IO
 
 '------------------------------------------------------------------------------------------
 ' XMLファイル
-'  Installer.xml（gstrInstallerIniPath）：CDの設定。ルート要素の下にキーごとの要素
+'  Installer.xml（gstrInstallerXmlPath）：CDの設定。ルート要素の下にキーごとの要素
 '      <Installer><INSTALLER_VERSION>5</INSTALLER_VERSION><EXEC_BACKUP>1</EXEC_BACKUP>...</Installer>
 '  BrainsUpdate.xml（CD）：今回の更新の年月とコメント  <BrainsUpdate><YM>202506</YM><Comment>...</Comment></BrainsUpdate>
 '  Install.xml（DRSフォルダ）：インストール記録。1回の更新ごとに <Install> を追記する
@@ -38,7 +38,7 @@ Module xml
 
     'Installer.xml のキーの値（ない場合は ""）
     Public Function ReadInstallerXml(ByVal strKey As String) As String
-        Dim node As Global.System.Xml.XmlNode = LoadXml(gstrInstallerIniPath).DocumentElement.SelectSingleNode(strKey)
+        Dim node As Global.System.Xml.XmlNode = LoadXml(gstrInstallerXmlPath).DocumentElement.SelectSingleNode(strKey)
         If node Is Nothing Then Return ""
         Return node.InnerText.Trim()
     End Function
