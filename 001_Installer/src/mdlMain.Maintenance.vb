@@ -343,7 +343,6 @@ Partial Module mdlMain
                 Log.Write("  ----- ↓ ショートカットをメニューに追加  -----")
                 Try
                     Dim brainsFolderName As String = "BRAINS20"
-                    Dim user As String = System.Environment.UserName
                     Dim allUsersFolderName As String = "C:\ProgramData\Microsoft\Windows\Start Menu\Programs"
                     Dim startMenuBrainsFolderName As String = ""
 
@@ -351,7 +350,6 @@ Partial Module mdlMain
                     Log.Write("os = " + os)
 
                     If os <> "7" Then
-                        allUsersFolderName = Replace(allUsersFolderName, user, "All Users")
 
                         Dim di As New IO.DirectoryInfo(System.Environment.GetFolderPath(System.Environment.SpecialFolder.System))
                         allUsersFolderName = di.Root.FullName + "Documents and Settings\All Users\スタート メニュー\プログラム"
