@@ -33,8 +33,8 @@ namespace GetuHosts
             return Getusb.Open(name + ".dbf", MsLayout, new[] { name + ".ndx KANJA PAPERID HOHDL SIMONTH" });
         }
 
-        /// <summary>Replaces the claim's rows with its records: the claim file's (efGairai null) or the EF lines ("0" 外来, "1" 入院).</summary>
-        public static void Store(PantbObject ms, GetuTmpFile t, Claim c, int kikan, string efGairai)
+        /// <summary>Replaces the claim's rows with its records: the claim file's (nyugaiKubun null) or the EF lines ("0" 外来, "1" 入院).</summary>
+        public static void Store(PantbObject ms, GetuTmpFile t, Claim c, int kikan, string nyugaiKubun)
         {
             int year, month;
             Getusb.BillingMonth(t, out year, out month);
@@ -47,7 +47,7 @@ namespace GetuHosts
                 ms.MoveTop();
                 for (int i = 0; i < n; i++, ms.MoveNext()) ms.RemoveFromDB();
             }
-            List<string[]> records = efGairai == null ? Records(c, kikan, semonth, simonth) : EfLines(t, c, efGairai);
+            List<string[]> records = nyugaiKubun == null ? Records(c, kikan, semonth, simonth) : EfLines(t, c, nyugaiKubun);
             for (int i = 0; i < records.Count; i++)
             {
                 ms.Add();
@@ -80,7 +80,7 @@ namespace GetuHosts
         }
 
         /// <summary>One EF line per visit day (施設コード, データ識別番号, 退院・入院年月日, 順序番号, the day's points, 保険者番号, 種別, 実施年月日, 入外区分).</summary>
-        static List<string[]> EfLines(GetuTmpFile t, Claim c, string nyuin)
+        static List<string[]> EfLines(GetuTmpFile t, Claim c, string nyugaiKubun)
         {
             string facility = Home("home_str9").PadLeft(2, '0') + new string(Home("home_str5").Where(char.IsDigit).ToArray());
             string shubetsu = Shubetsu(Insurance(c.Pidnum, c.Hdl), c.Sitei != 0);
@@ -91,9 +91,9 @@ namespace GetuHosts
             {
                 int points = visits.Where(v => Tables.Int(v, "PIDNUM") == c.Pidnum && Tables.Int(v, "CVISIT") >= from && Tables.Int(v, "CVISIT") <= to
                                                && (Tables.Int(v, "CVISIT") & 0xff) >> 3 == day).Sum(v => Tables.Int(v, "TENSU"));
-                string line = Fields(31, facility, c.Pidnum.ToString("D10"), "00000000", nyuin == "1" ? first : "00000000", "", ++order, 0,
+                string line = Fields(31, facility, c.Pidnum.ToString("D10"), "00000000", nyugaiKubun == "1" ? first : "00000000", "", ++order, 0,
                     "", "", "", "", "", "", points, 0, points, "", points, 0, 0, 1, c.HoNo, shubetsu, new DateTime(t.Year, t.Month, day).ToString("yyyyMMdd"),
-                    "", "", "", "", "", nyuin, "");
+                    "", "", "", "", "", nyugaiKubun, "");
                 return new[] { "EF", "WRT", line, "" };
             }).ToList();
         }
