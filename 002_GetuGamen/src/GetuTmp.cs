@@ -585,8 +585,8 @@ namespace GetuGamen
             {
                 // Uses the same six-digit format as above. For example, pidnum 1234 becomes
                 // 0x0004d2.
-                comehStr = string.Format("0x{0:x6}", v);
-                se_pidnumKeys.Add(comehStr);
+                string pidnumKey = string.Format("0x{0:x6}", v);
+                se_pidnumKeys.Add(pidnumKey);
             }
 
             ExtractMain("comeh.dbf", "cnum.ndx", se_pidnumKeys.ToArray(), 3, outFolder, ref se_pidnum);
@@ -644,9 +644,9 @@ namespace GetuGamen
                     {
                         // Without KEY1, the key is eight uppercase hex digits with key length 4.
                         // For example, 1234 becomes 0x000004D2.
-                        string comehStr = string.Format("0x{0:X8}", v);
+                        string pidnumKey = string.Format("0x{0:X8}", v);
                         keylen = 4;
-                        tmpkeys.Add(comehStr);
+                        tmpkeys.Add(pidnumKey);
                     }
                 }
                 keys = tmpkeys.ToArray();

@@ -147,17 +147,17 @@ namespace GetuGamen
         /// </summary>
         public DateTime GetLastCalcDate(bool isFDMO)
         {
-            DateTime ymdmax = new DateTime();
+            DateTime ymdmin = new DateTime();
             foreach (YoushiItem yi in aItem) {
                 DateTime ymd = yi.GetLastCalcDate(isFDMO);
                 if (ymd.Ticks != 0) {
-                    if (ymdmax.Ticks == 0 ||
-                        ymdmax > ymd) {
-                        ymdmax = ymd;
+                    if (ymdmin.Ticks == 0 ||
+                        ymdmin > ymd) {
+                        ymdmin = ymd;
                     }
                 }
             }
-            return ymdmax;
+            return ymdmin;
         }
 
         public YoushiItem[] YoushiItems

@@ -328,11 +328,11 @@ namespace GetuGamen
                                                 DateTime lastTime = foundElement.LastCalcDate;
                                                 if (lastTime.Equals(new DateTime(1970, 1, 1)))
                                                 {
-                                                    DateTime time999999999 = new DateTime(1970, 1, 1);
+                                                    DateTime calcDate = new DateTime(1970, 1, 1);
                                                     // SE_TIME is Unix seconds in UTC, converted to local
                                                     // time for display.
-                                                    time999999999 = time999999999.AddSeconds(iCalcTime).ToLocalTime();
-                                                    foundElement.LastCalcDate = time999999999;
+                                                    calcDate = calcDate.AddSeconds(iCalcTime).ToLocalTime();
+                                                    foundElement.LastCalcDate = calcDate;
                                                 }
                                             }
 
@@ -572,9 +572,9 @@ namespace GetuGamen
                                                 // order.
                                                 if (first)
                                                 {
-                                                    DateTime time999999999 = new DateTime(1970, 1, 1);
-                                                    time999999999 = time999999999.AddSeconds(iCalcTime).ToLocalTime();
-                                                    element.LastCalcDate = time999999999;
+                                                    DateTime calcDate = new DateTime(1970, 1, 1);
+                                                    calcDate = calcDate.AddSeconds(iCalcTime).ToLocalTime();
+                                                    element.LastCalcDate = calcDate;
                                                 }
                                             }
 
@@ -636,14 +636,14 @@ namespace GetuGamen
         public static bool IsTsukiokuriData(string fields)
         {
             {
-                string nextpid_z = PantbObject.GetFieldValue("SE_DATA2", fields);
+                string data2_z = PantbObject.GetFieldValue("SE_DATA2", fields);
                 // 3 and 4 mean carried over; 1 and 2 mean deferred; 0 means same month; 2 also
                 // means returned, so a returned row is deferred as well.
-                string nextPid_zz = nextpid_z.Substring(72, 2);
-                int nextPid;
-                if (!int.TryParse(nextPid_zz, out nextPid)) { return false; }
+                string methodCode_zz = data2_z.Substring(72, 2);
+                int methodCode;
+                if (!int.TryParse(methodCode_zz, out methodCode)) { return false; }
 
-                if (nextPid != 3 && nextPid != 4) { return false; }
+                if (methodCode != 3 && methodCode != 4) { return false; }
             }
 
             return true;
@@ -652,12 +652,12 @@ namespace GetuGamen
         public static bool IsTsukiokureData(string fields)
         {
             {
-                string nextpid_z = PantbObject.GetFieldValue("SE_DATA2", fields);
-                string nextPid_zz = nextpid_z.Substring(72, 2);
-                int nextPid;
-                if (!int.TryParse(nextPid_zz, out nextPid)) { return false; }
+                string data2_z = PantbObject.GetFieldValue("SE_DATA2", fields);
+                string methodCode_zz = data2_z.Substring(72, 2);
+                int methodCode;
+                if (!int.TryParse(methodCode_zz, out methodCode)) { return false; }
 
-                if (nextPid != 1 && nextPid != 2) { return false; }
+                if (methodCode != 1 && methodCode != 2) { return false; }
             }
 
             return true;
@@ -666,12 +666,12 @@ namespace GetuGamen
         public static bool IsTougetsuData(string fields)
         {
             {
-                string nextpid_z = PantbObject.GetFieldValue("SE_DATA2", fields);
-                string nextPid_zz = nextpid_z.Substring(72, 2);
-                int nextPid;
-                if (!int.TryParse(nextPid_zz, out nextPid)) { return false; }
+                string data2_z = PantbObject.GetFieldValue("SE_DATA2", fields);
+                string methodCode_zz = data2_z.Substring(72, 2);
+                int methodCode;
+                if (!int.TryParse(methodCode_zz, out methodCode)) { return false; }
 
-                if (nextPid != 0) { return false; }
+                if (methodCode != 0) { return false; }
             }
 
             return true;
@@ -680,12 +680,12 @@ namespace GetuGamen
         public static bool IsHenreiData(string fields)
         {
             {
-                string nextpid_z = PantbObject.GetFieldValue("SE_DATA2", fields);
-                string nextPid_zz = nextpid_z.Substring(72, 2);
-                int nextPid;
-                if (!int.TryParse(nextPid_zz, out nextPid)) { return false; }
+                string data2_z = PantbObject.GetFieldValue("SE_DATA2", fields);
+                string methodCode_zz = data2_z.Substring(72, 2);
+                int methodCode;
+                if (!int.TryParse(methodCode_zz, out methodCode)) { return false; }
 
-                if (nextPid != 2) { return false; }
+                if (methodCode != 2) { return false; }
             }
 
             return true;
@@ -697,16 +697,16 @@ namespace GetuGamen
         /// </summary>
         public static ReceptOutMethod GetSeikyuMethod(string fields)
         {
-            string nextpid_z = PantbObject.GetFieldValue("SE_DATA2", fields);
-            string nextPid_zz = nextpid_z.Substring(72, 2);
-            int nextPid;
-            if (!int.TryParse(nextPid_zz, out nextPid))
+            string data2_z = PantbObject.GetFieldValue("SE_DATA2", fields);
+            string methodCode_zz = data2_z.Substring(72, 2);
+            int methodCode;
+            if (!int.TryParse(methodCode_zz, out methodCode))
             {
                 return ReceptOutMethod.TOUGETSU;
             }
 
             ReceptOutMethod outMethod;
-            switch (nextPid)
+            switch (methodCode)
             {
                 case 0:
                     outMethod = ReceptOutMethod.TOUGETSU; break;
@@ -837,9 +837,9 @@ namespace GetuGamen
                                         int iCalcTime;
                                         if (int.TryParse(calcTime, out iCalcTime))
                                         {
-                                            DateTime time999999999 = new DateTime(1970, 1, 1);
-                                            time999999999 = time999999999.AddSeconds(iCalcTime).ToLocalTime();
-                                            element.LastCalcDate = time999999999;
+                                            DateTime calcDate = new DateTime(1970, 1, 1);
+                                            calcDate = calcDate.AddSeconds(iCalcTime).ToLocalTime();
+                                            element.LastCalcDate = calcDate;
                                         }
 
                                         string orgSeikyuHdl = PantbObject.GetFieldValue("SE_ORGSEI9", fields);
@@ -923,9 +923,9 @@ namespace GetuGamen
                                             int iCalcTime;
                                             if (int.TryParse(calcTime, out iCalcTime))
                                             {
-                                                DateTime time999999999 = new DateTime(1970, 1, 1);
-                                                time999999999 = time999999999.AddSeconds(iCalcTime).ToLocalTime();
-                                                element.LastCalcDate = time999999999;
+                                                DateTime calcDate = new DateTime(1970, 1, 1);
+                                                calcDate = calcDate.AddSeconds(iCalcTime).ToLocalTime();
+                                                element.LastCalcDate = calcDate;
                                             }
 
                                             string orgSeikyuHdl = PantbObject.GetFieldValue("SE_ORGSEI9", fields);
@@ -1016,9 +1016,9 @@ namespace GetuGamen
                                             int iCalcTime;
                                             if (int.TryParse(calcTime, out iCalcTime))
                                             {
-                                                DateTime time999999999 = new DateTime(1970, 1, 1);
-                                                time999999999 = time999999999.AddSeconds(iCalcTime).ToLocalTime();
-                                                element.LastCalcDate = time999999999;
+                                                DateTime calcDate = new DateTime(1970, 1, 1);
+                                                calcDate = calcDate.AddSeconds(iCalcTime).ToLocalTime();
+                                                element.LastCalcDate = calcDate;
                                             }
 
                                             string orgSeikyuHdl = PantbObject.GetFieldValue("SE_ORGSEI9", fields);
@@ -1204,8 +1204,8 @@ namespace GetuGamen
                                 uint syokei;
                                 if (uint.TryParse(syokei_z, out syokei))
                                 {
-                                    string seikyu_z = PantbObject.GetFieldValue("SE_KIND", fields);
-                                    int kind = Convert.ToInt32(seikyu_z, 16);
+                                    string kind_z = PantbObject.GetFieldValue("SE_KIND", fields);
+                                    int kind = Convert.ToInt32(kind_z, 16);
                                     int paperid = (kind & 0xff);
 
                                     string orgSeikyuHdl = PantbObject.GetFieldValue("SE_ORGSEI9", fields);
@@ -1225,9 +1225,9 @@ namespace GetuGamen
                                         int iCalcTime;
                                         if (int.TryParse(calcTime, out iCalcTime))
                                         {
-                                            DateTime time999999999 = new DateTime(1970, 1, 1);
-                                            time999999999 = time999999999.AddSeconds(iCalcTime).ToLocalTime();
-                                            element.LastCalcDate = time999999999;
+                                            DateTime calcDate = new DateTime(1970, 1, 1);
+                                            calcDate = calcDate.AddSeconds(iCalcTime).ToLocalTime();
+                                            element.LastCalcDate = calcDate;
                                         }
 
                                         element.ShuhoHdl = rawhdl >> 16;
@@ -1347,8 +1347,8 @@ namespace GetuGamen
                                     uint syokei;
                                     if (uint.TryParse(syokei_z, out syokei))
                                     {
-                                        string seikyu_z = PantbObject.GetFieldValue("SE_KIND", fields);
-                                        int kind = Convert.ToInt32(seikyu_z, 16);
+                                        string kind_z = PantbObject.GetFieldValue("SE_KIND", fields);
+                                        int kind = Convert.ToInt32(kind_z, 16);
                                         int paperid = (kind & 0xff);
 
                                         if (Funcs.IsTsukiokuriData(fields))
@@ -1365,9 +1365,9 @@ namespace GetuGamen
                                             int iCalcTime;
                                             if (int.TryParse(calcTime, out iCalcTime))
                                             {
-                                                DateTime time999999999 = new DateTime(1970, 1, 1);
-                                                time999999999 = time999999999.AddSeconds(iCalcTime).ToLocalTime();
-                                                element.LastCalcDate = time999999999;
+                                                DateTime calcDate = new DateTime(1970, 1, 1);
+                                                calcDate = calcDate.AddSeconds(iCalcTime).ToLocalTime();
+                                                element.LastCalcDate = calcDate;
                                             }
 
                                             aElement.Add(element);
@@ -1775,9 +1775,9 @@ namespace GetuGamen
                     {
                         string fields = pantb.GetFields();
                         string simonth_z = PantbObject.GetFieldValue("SIMONTH", fields);
-                        int simpnth;
-                        int.TryParse(simonth_z, out simpnth);
-                        if (simpnth == re.ShinryoTsuki.KHHDMonth)
+                        int simonth;
+                        int.TryParse(simonth_z, out simonth);
+                        if (simonth == re.ShinryoTsuki.KHHDMonth)
                         {
                             string semonth_z = PantbObject.GetFieldValue("SEMONTH", fields);
                             int semonth;

@@ -445,7 +445,7 @@ namespace GetuGamen.Forms
             FormWaitProgress.Stop();
         }
 
-        private ReceptElement[] CheckToutetsuKamiOnlyList()
+        private ReceptElement[] CheckTougetsuKamiOnlyList()
         {
             YoushiItem[] aYoushi = GetPaperList3();
             List<ReceptElement> aR = new List<ReceptElement>();
@@ -909,9 +909,9 @@ namespace GetuGamen.Forms
             int[] aRecekubun_yama;
             GetPaperList(out aPaperId_yama, out aRecekubun_yama, true);
 
-            IEnumerable<ReceptElement> selectedList = this.ucKanjaKobetu.GetKanjaListNotSelected();
+            IEnumerable<ReceptElement> notSelectedList = this.ucKanjaKobetu.GetKanjaListNotSelected();
             List<int> aNotSelectedPid = new List<int>();
-            foreach (ReceptElement re in selectedList)
+            foreach (ReceptElement re in notSelectedList)
             {
                 if (re.ShinryoTsuki != this.SeikyuNengetsu)
                 {
@@ -2005,11 +2005,11 @@ namespace GetuGamen.Forms
 
                         if (yi.Kind != yset.Kind && yi.CheckPidnum(re.Pidnum))
                         {
-                            int hokenCombiNum;
-                            int hokenKumiawaseBango;
-                            Funcs.GetHokenKaishibi(re.Pidnum, re.ShinryoTsuki, bKokuho, out hokenCombiNum, out hokenKumiawaseBango);
+                            int startDay;
+                            int endDay;
+                            Funcs.GetHokenKaishibi(re.Pidnum, re.ShinryoTsuki, bKokuho, out startDay, out endDay);
 
-                            int iCalc = hs.OutputHoumonShinryoKirokushoWithDate(re.Pidnum, SeikyuNengetsu.YYYYMM, hokenCombiNum, hokenKumiawaseBango);
+                            int iCalc = hs.OutputHoumonShinryoKirokushoWithDate(re.Pidnum, SeikyuNengetsu.YYYYMM, startDay, endDay);
                             count += iCalc;
                             bFind = true;
                             break;
