@@ -45,7 +45,7 @@ namespace Excel
 
         internal Workbook(string path)
         {
-            Rows = File.ReadAllLines(path, Encoding.GetEncoding(932)).Select(line => line.Split(',')).ToList();
+            Rows = File.ReadAllLines(path, Scripting.FileSystemObject.Ansi).Select(line => line.Split(',')).ToList();
         }
     }
 

@@ -26,7 +26,7 @@ namespace kenshin
         public bool DoValidation()
         {
             bool valid = true;
-            using (StreamWriter log = new StreamWriter(Scripting.FileSystemObject.Local(OutputPath), true, Encoding.GetEncoding(932)))
+            using (StreamWriter log = new StreamWriter(Scripting.FileSystemObject.Local(OutputPath), true, Scripting.FileSystemObject.Ansi))
             {
                 try
                 {
