@@ -1503,7 +1503,7 @@ namespace GetuGamen
                                             }
                                             else
                                             {
-                                                simonthTsuki = new DRSTsuki((simonth - 40000) / 100 + 1988, simonth % 100);
+                                                simonthTsuki = new DRSTsuki((simonth - 40000) / 100 + DRSTsuki.HEISEI_OFFSET, simonth % 100);
                                             }
 
                                             ReceptElement element = new ReceptElement(kanja, null,
@@ -1910,7 +1910,7 @@ namespace GetuGamen
                             string key = string.Format("0x{0:x8}", syokei.NextMonth().Year*100+syokei.NextMonth().Month);
                             if (syokei.IsMitei())
                             {
-                                key = string.Format("0x{0:x8}", 198502);
+                                key = string.Format("0x{0:x8}", DRSTsuki.MITEI_TSUKI_KAIGO.YYYYMM);
                             }
                             pantb.SetKeyValueAndKeyLength(key, 4);
                         }

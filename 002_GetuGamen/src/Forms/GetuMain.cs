@@ -419,7 +419,7 @@ namespace GetuGamen.Forms
       public void EnableControls(bool b)
       {
          this.miStartCalc.Enabled = b;
-         if (tabMain.SelectedIndex == 0)
+         if (tabMain.SelectedIndex == TABIDX_FDMO)
             this.miFDMO.Enabled = b;
          this.miKanjaList.Enabled = b;
          this.miKensuuCheck.Enabled = b;
@@ -438,19 +438,19 @@ namespace GetuGamen.Forms
       private void tabMain_SelectedIndexChanged(object sender, System.EventArgs e)
       {
          // The FDMO item is shown only after sorting has run and the electronic tab is active.
-         this.miFDMO.Visible = (this.bAfterShiwake && this.tabMain.SelectedIndex == 0);
-         this.miStartCalc.Text = this.tabMain.SelectedIndex == 0 ? "レセプト計算" : "レセプト印刷";
-         if (this.tabMain.SelectedIndex == 0)
+         this.miFDMO.Visible = (this.bAfterShiwake && this.tabMain.SelectedIndex == TABIDX_FDMO);
+         this.miStartCalc.Text = this.tabMain.SelectedIndex == TABIDX_FDMO ? "レセプト計算" : "レセプト印刷";
+         if (this.tabMain.SelectedIndex == TABIDX_FDMO)
          {
             // validList follows the electronic or paper tab. On any other tab it keeps the last
             // list chosen, and menu actions apply to that list.
             this.validList = ucFDMO;
          }
-         if (this.tabMain.SelectedIndex == 2)
+         if (this.tabMain.SelectedIndex == TABIDX_KAMI)
          {
             this.validList = ucKami;
          }
-         if (this.tabMain.SelectedIndex == 1)
+         if (this.tabMain.SelectedIndex == TABIDX_HENREI)
          {
             InitHenrei();
          }
@@ -528,7 +528,7 @@ namespace GetuGamen.Forms
             DrsIni.Settings.PrintRecept = this.miEnablePrint.Checked ? 1 : 0;
             DrsIni.Settings.OutputPrintJobToPDF = 0;
             // The destination notice is shown only on the electronic or paper tab.
-            if (this.tabMain.SelectedIndex == 0 || this.tabMain.SelectedIndex == 2)
+            if (this.tabMain.SelectedIndex == TABIDX_FDMO || this.tabMain.SelectedIndex == TABIDX_KAMI)
             {
                OutShuukeisakiMsg();
             }

@@ -148,9 +148,9 @@ namespace GetuGamen.Forms
             for (int i = 0; i < dgvInput.Rows.Count; ++i)
             {
                 bool bSelect = false;
-                if (dgvInput[0, i].Value != null)
+                if (dgvInput[COL_YOUSHI_SELECT, i].Value != null)
                 {
-                    bSelect = (bool)dgvInput[0, i].Value;
+                    bSelect = (bool)dgvInput[COL_YOUSHI_SELECT, i].Value;
                 }
                 bSelectArr[i] = bSelect;
             }
@@ -195,10 +195,10 @@ namespace GetuGamen.Forms
                 dgvInput.Rows.Add(index - dgvInput.Rows.Count + 1);
             }
             dgvInput.Rows[index].Tag = yi;
-            dgvInput.Rows[index].Cells[1].Value = yi.PaperName;
+            dgvInput.Rows[index].Cells[COL_YOUSHI_NAME].Value = yi.PaperName;
             if (this.bAfterShiwake)
             {
-                dgvInput.Rows[index].Cells[2].Value = yi.Kensuu.ToString();
+                dgvInput.Rows[index].Cells[COL_YOUSHI_KENSUU].Value = yi.Kensuu.ToString();
 
                 if (this.mode == Mode.FDMO)
                 {
@@ -257,10 +257,10 @@ namespace GetuGamen.Forms
                 dgvInput.Rows.Add(index - dgvInput.Rows.Count + 1);
             }
             dgvInput.Rows[index].Tag = yset;
-            dgvInput.Rows[index].Cells[1].Value = yset.SetName;
+            dgvInput.Rows[index].Cells[COL_YOUSHI_NAME].Value = yset.SetName;
             if (this.bAfterShiwake)
             {
-                dgvInput.Rows[index].Cells[2].Value = yset.Kensuu.ToString();
+                dgvInput.Rows[index].Cells[COL_YOUSHI_KENSUU].Value = yset.Kensuu.ToString();
 
                 int kensuu = yset.KeisanzumiKensuuDensan;
                 string strKensuu = kensuu.ToString();
@@ -425,7 +425,7 @@ namespace GetuGamen.Forms
             // すべて選択
             foreach (DataGridViewRow row in this.dgvInput.Rows)
             {
-                row.Cells[0].Value = true;
+                row.Cells[COL_YOUSHI_SELECT].Value = true;
             }
 
             EnableControls(true);
@@ -756,9 +756,9 @@ namespace GetuGamen.Forms
             for (int i = 0; i < dgvInput.Rows.Count; ++i)
             {
                 bool bSelect = false;
-                if (dgvInput[0, i].Value != null)
+                if (dgvInput[COL_YOUSHI_SELECT, i].Value != null)
                 {
-                    bSelect = (bool)dgvInput[0, i].Value;
+                    bSelect = (bool)dgvInput[COL_YOUSHI_SELECT, i].Value;
                 }
                 if (!bSelect)
                 {
@@ -822,9 +822,9 @@ namespace GetuGamen.Forms
             List<YoushiItem> aYoushiItem = new List<YoushiItem>();
             for (int i = 0; i < dgvInput.Rows.Count; ++i)
             {
-                if (dgvInput[0, i].Value != null)
+                if (dgvInput[COL_YOUSHI_SELECT, i].Value != null)
                 {
-                    bool bSelect = (bool)dgvInput[0, i].Value;
+                    bool bSelect = (bool)dgvInput[COL_YOUSHI_SELECT, i].Value;
                 }
                 SeikyuItem paperSout = (SeikyuItem)dgvInput.Rows[i].Tag;
                 aYoushiItem.AddRange(paperSout.YoushiItems);
@@ -868,9 +868,9 @@ namespace GetuGamen.Forms
             for (int i = 0; i < dgvInput.Rows.Count; ++i)
             {
                 bool bSelect = false;
-                if (dgvInput[0, i].Value != null)
+                if (dgvInput[COL_YOUSHI_SELECT, i].Value != null)
                 {
-                    bSelect = (bool)dgvInput[0, i].Value;
+                    bSelect = (bool)dgvInput[COL_YOUSHI_SELECT, i].Value;
                 }
                 if (!bSelect)
                 {
@@ -921,7 +921,7 @@ namespace GetuGamen.Forms
                 {
                     for (int i = 0; i < dgvInput.Rows.Count; ++i)
                     {
-                        if (dgvInput[0, i].Value != null && (bool)dgvInput[0, i].Value)
+                        if (dgvInput[COL_YOUSHI_SELECT, i].Value != null && (bool)dgvInput[COL_YOUSHI_SELECT, i].Value)
                         {
                             SeikyuItem si = (SeikyuItem)dgvInput.Rows[i].Tag;
                             if (si.CheckOverWrite(re))
@@ -1232,9 +1232,9 @@ namespace GetuGamen.Forms
             for (int i = 0; i < dgvInput.Rows.Count; ++i)
             {
                 bool bSelect = false;
-                if (dgvInput[0, i].Value != null)
+                if (dgvInput[COL_YOUSHI_SELECT, i].Value != null)
                 {
-                    bSelect = (bool)dgvInput[0, i].Value;
+                    bSelect = (bool)dgvInput[COL_YOUSHI_SELECT, i].Value;
                 }
                 if (!bSelect)
                 {
@@ -1493,9 +1493,9 @@ namespace GetuGamen.Forms
                     for (int i = 0; i < dgvInput.Rows.Count; ++i)
                     {
                         bool bSelect = false;
-                        if (dgvInput[0, i].Value != null)
+                        if (dgvInput[COL_YOUSHI_SELECT, i].Value != null)
                         {
-                            bSelect = (bool)dgvInput[0, i].Value;
+                            bSelect = (bool)dgvInput[COL_YOUSHI_SELECT, i].Value;
                         }
                         if (!bSelect)
                         {
@@ -1809,7 +1809,7 @@ namespace GetuGamen.Forms
             // すべて選択
             for (int i = 0; i < dgvInput.Rows.Count; ++i)
             {
-                dgvInput[0, i].Value = true;
+                dgvInput[COL_YOUSHI_SELECT, i].Value = true;
             }
         }
 
@@ -1837,9 +1837,9 @@ namespace GetuGamen.Forms
 
         private void dgvInput_CellValueChanged(object sender, DataGridViewCellEventArgs e)
         {
-            if (e.ColumnIndex == 0 && e.RowIndex >= 0)
+            if (e.ColumnIndex == COL_YOUSHI_SELECT && e.RowIndex >= 0)
             {
-                bool bSelect = (bool)dgvInput[0, e.RowIndex].Value;
+                bool bSelect = (bool)dgvInput[COL_YOUSHI_SELECT, e.RowIndex].Value;
                 if (this.mode == Mode.FDMO && !bYoushiShiteiMode)
                 {
                     YoushiSet yset = (YoushiSet)dgvInput.Rows[e.RowIndex].Tag;
@@ -1850,7 +1850,7 @@ namespace GetuGamen.Forms
 
         private void dgvInput_CellContentClick(object sender, DataGridViewCellEventArgs e)
         {
-            if (e.ColumnIndex == 0 && e.RowIndex >= 0)
+            if (e.ColumnIndex == COL_YOUSHI_SELECT && e.RowIndex >= 0)
             {
                 dgvInput.EndEdit();
             }
@@ -1868,7 +1868,7 @@ namespace GetuGamen.Forms
             // すべて非選択
             for (int i = 0; i < dgvInput.Rows.Count; ++i)
             {
-                dgvInput[0, i].Value = false;
+                dgvInput[COL_YOUSHI_SELECT, i].Value = false;
             }
         }
 
@@ -1918,7 +1918,7 @@ namespace GetuGamen.Forms
 
             foreach (DataGridViewRow dvr in this.dgvInput.Rows)
             {
-                dvr.Cells[0].Value = true;
+                dvr.Cells[COL_YOUSHI_SELECT].Value = true;
             }
         }
 
