@@ -170,10 +170,8 @@ namespace GetuGamen
         {
             get
             {
-                int eh = EndComeh;
                 // Integer division drops the low 8 bits of EndComeh.
-                int rdt_tuki = eh / 256;
-                return rdt_tuki;
+                return EndComeh / 256;
             }
         }
 

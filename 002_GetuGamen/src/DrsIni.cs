@@ -70,32 +70,28 @@ namespace GetuGamen
         {
             get
             {
-                int val = DRSGetProfileInt("drs.ini", "getu", "UseReceDNShahoChokusetsu", 0);
-                return val;
+                return DRSGetProfileInt("drs.ini", "getu", "UseReceDNShahoChokusetsu", 0);
             }
         }
         public int UseRousaiRecedn
         {
             get
             {
-                int val = DRSGetProfileInt("drs.ini", "getu", "UseRousaiReceDN", 0);
-                return val;
+                return DRSGetProfileInt("drs.ini", "getu", "UseRousaiReceDN", 0);
             }
         }
         public int UseRousaiAfterRecedn
         {
             get
             {
-                int val = DRSGetProfileInt("drs.ini", "getu", "UseRousaiAfterRecedn", 0);
-                return val;
+                return DRSGetProfileInt("drs.ini", "getu", "UseRousaiAfterRecedn", 0);
             }
         }
         public int ReceDN_format_dbase3
         {
             get
             {
-                int val = DRSGetProfileInt("drs.ini", "getu", "ReceDN_format_dbase3", 1);
-                return val;
+                return DRSGetProfileInt("drs.ini", "getu", "ReceDN_format_dbase3", 1);
             }
         }
         public int UseMngRdt { get { return DRSGetProfileInt("drs.ini", "nb1", "UseMngRdt", 1); } }

@@ -90,9 +90,7 @@ namespace GetuGamen
         {
             using (StreamWriter sw = new StreamWriter(GETU_TMP_FILENAME, false, Encoding.Default))
             {
-                int mode_ = (int)mode;
-
-                sw.WriteLine(mode_.ToString());                         //1: shori_kijyun
+                sw.WriteLine(((int)mode).ToString());                         //1: shori_kijyun
                 sw.WriteLine(shinryoTsuki.YearFrom1900.ToString());                //2: ryou_year
                 sw.WriteLine(shinryoTsuki.Month.ToString());                       //3: ryou_month
                 sw.WriteLine("1");                      //4: ryou_nyuu
@@ -529,10 +527,8 @@ namespace GetuGamen
         {
             // The year takes four digits, month and day two each, and the counter three. For
             // example, counter 12 gives a name ending in 012; past 999 the counter simply widens.
-            string rv = Directory.GetCurrentDirectory() + string.Format("\\RECERESULT{0:D4}{1:D2}{2:D2}{3:D3}",
+            return Directory.GetCurrentDirectory() + string.Format("\\RECERESULT{0:D4}{1:D2}{2:D2}{3:D3}",
                 dt.Year, dt.Month, dt.Day, ct);
-
-            return rv;
         }
 
         /// <summary>

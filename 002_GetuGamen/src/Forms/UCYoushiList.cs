@@ -2009,8 +2009,7 @@ namespace GetuGamen.Forms
                             int endDay;
                             Funcs.GetHokenKaishibi(re.Pidnum, re.ShinryoTsuki, bKokuho, out startDay, out endDay);
 
-                            int iCalc = hs.OutputHoumonShinryoKirokushoWithDate(re.Pidnum, SeikyuNengetsu.YYYYMM, startDay, endDay);
-                            count += iCalc;
+                            count += hs.OutputHoumonShinryoKirokushoWithDate(re.Pidnum, SeikyuNengetsu.YYYYMM, startDay, endDay);
                             bFind = true;
                             break;
                         }
