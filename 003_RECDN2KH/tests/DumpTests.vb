@@ -3,7 +3,7 @@ Imports System.Reflection
 ''' <summary>
 ''' The jobs that read a claim file back: マルチボリューム化 (FDConvMV), レセプト内容表示 (FDdump, its 国保 and
 ''' 社保 condition screens and the detail report) and 未入力箇所表示 (ReseShosaiOut), on claim files, masters and a
-''' database that the tests make in /drs/win3. Drive A is the folder /drs/win3/A: (DESIGN.md "Drive letters").
+''' database that the tests make in /drs/win3. Drive A is the folder /drs/win3/A:.
 ''' The program's message boxes are answered as a user would.
 ''' </summary>
 Public Class DumpTests

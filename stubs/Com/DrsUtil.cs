@@ -1,5 +1,5 @@
 /*
- * Stand-in for the maker's utility COM object "DrsUtilCom.DrsUtil" (DESIGN.md stand-in 4) as 003 calls it
+ * Stand-in for the maker's utility COM object "DrsUtilCom.DrsUtil" as 003 calls it
  * (ReceiptShosai.vb DRSGetTanniChar / DRSGetTanniCode, used by ReseShosaiOut): the unit table of the claim
  * file (レセプト電算処理システム) specification's 単位コード, indexed by the code itself (the drug master's
  * KU_TANNI byte). DRSGetTanniCount gives the number of indexes (the highest code + 1); DRSGetTanniChar(i, n)

@@ -1,5 +1,5 @@
 /*
- * Stand-in for Microsoft Excel's COM object "Excel.Application" (DESIGN.md stand-in 4) as 003 uses it to
+ * Stand-in for Microsoft Excel's COM object "Excel.Application" as 003 uses it to
  * open the detail CSV that it has written (ReseShosaiOut.vb openexcel): Workbooks.Open(file) reads the file
  * (code page 932 CSV) into the workbook's rows, and fails as Excel does when it can't; Columns("A:A")
  * .ColumnWidth sets the width of the columns named; Visible is kept. Nothing is shown and no process stays

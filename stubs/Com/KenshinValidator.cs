@@ -1,6 +1,6 @@
 /*
  * Stand-in for the maker's schema checker of the 特定健診 / 特定保健指導 XML files, COM
- * "kenshin.CKenshinValidator" (DESIGN.md stand-in 4), as 003 calls it (kenshin_xmlcheck.vb DoXmlCheck):
+ * "kenshin.CKenshinValidator", as 003 calls it (kenshin_xmlcheck.vb DoXmlCheck):
  * set NameSpaceURI, OutputPath (the log), xmlpath and XSDPath, then DoValidation checks the XML file against
  * the schema (with the schemas it includes or imports, found beside it) through System.Xml's XmlSchemaSet.
  * Each error and warning, and a schema or XML file that can't be read, is appended to the log as a line

@@ -1,6 +1,6 @@
 /*
- * Stand-in for the maker's calculation-results manager MngRdt.exe, the COM server "MngRdt.MngRdt" (DESIGN.md
- * stand-in 4) as GetuGamen calls it through MngRdtObject (002_GetuGamen/src/MngRdtObject.cs; 計算結果削除,
+ * Stand-in for the maker's calculation-results manager MngRdt.exe, the COM server "MngRdt.MngRdt"
+ * as GetuGamen calls it through MngRdtObject (002_GetuGamen/src/MngRdtObject.cs; 計算結果削除,
  * UCYoushiList.DeleteKeisanKekka, and 計算結果削除もれ確認, FormCheckDeleted). It removes a patient's results of a
  * treatment month from the tables in the current folder, through the pantb stand-in (removed rows are marked *):
  *   DeleteKHDBFWPaperId(pidnum, month, paperId)   the electronic claim headers (khhd.dbf: KANJA, PAPERID, SIMONTH)

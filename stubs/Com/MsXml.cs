@@ -1,6 +1,6 @@
 /*
- * Stand-in for the MSXML DOM document that 003 creates as COM "Microsoft.XMLDOM" (msxml3.dll; DESIGN.md
- * stand-in 4), over System.Xml, with the members that 003 calls late-bound (kenshin_xml.vb and the kenshin
+ * Stand-in for the MSXML DOM document that 003 creates as COM "Microsoft.XMLDOM" (msxml3.dll),
+ * over System.Xml, with the members that 003 calls late-bound (kenshin_xml.vb and the kenshin
  * files that use its nodes, kenshin.section7.vb CalcTotalAmount): load, save, selectNodes,
  * selectSingleNode, createNode, createTextNode, createAttribute; on nodes text, value, baseName, tagName,
  * namespaceURI, parentNode, nextSibling, firstChild, childNodes, attributes.setNamedItem, appendChild,

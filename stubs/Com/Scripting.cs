@@ -1,12 +1,12 @@
 /*
- * Stand-in for the Scripting runtime's FileSystemObject (COM "Scripting.FileSystemObject", scrrun.dll;
- * DESIGN.md stand-in 4), with the members that 003 calls (kenshin2.vb, kenshin.section7.vb, kenshin_zip.vb,
+ * Stand-in for the Scripting runtime's FileSystemObject (COM "Scripting.FileSystemObject", scrrun.dll),
+ * with the members that 003 calls (kenshin2.vb, kenshin.section7.vb, kenshin_zip.vb,
  * kenshin_xmlcheck.vb, kenshinMessage.vb, kenshin_util.vb, Henrei.vb, Recdn.vb OutputFukuhon, the 副本 step of
  * FDoutSeikyuMonth.vb and FDoutMonths.vb).
  * Paths are Windows paths: backslashes, drive letters and names in any case. Mono's File.Exists,
  * Directory.Exists and Directory.GetFiles take neither backslashes nor other cases, so each path is turned
  * into its Linux form first; a drive letter is a folder "X:" in the current folder, and C: may be a link
- * to / (DESIGN.md "Drive letters").
+ * to /.
  * Text files are written in code page 932, the ANSI code page of Japanese Windows.
  */
 using System;

@@ -1,5 +1,5 @@
 /*
- * Stand-in for the Windows shell's COM object "Shell.Application" (shell32.dll; DESIGN.md stand-in 4) as
+ * Stand-in for the Windows shell's COM object "Shell.Application" (shell32.dll) as
  * 003 uses it to zip a folder (kenshin_zip.vb MakeKenshinZipArchive): NameSpace(path) gives the folder, or
  * the zip file as a folder (Nothing when neither exists); Items.Count counts what the zip holds; CopyHere puts
  * a folder (with everything in it, under its own name) into the zip. A zip file is read and written

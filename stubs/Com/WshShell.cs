@@ -1,6 +1,6 @@
 /*
  * Stand-in for the Windows Script Host shell object (COM "WScript.Shell", wshom.ocx, used through the
- * IWshRuntimeLibrary interop as WshShellClass / WshShortcut; DESIGN.md stand-in 4). Called members only:
+ * IWshRuntimeLibrary interop as WshShellClass / WshShortcut). Called members only:
  * CreateShortcut(path) gives the shortcut (.lnk) at that path, read when the file exists, with TargetPath and
  * WorkingDirectory to read and set, and Save to write it back.
  * The .lnk is the Shell Link binary format (MS-SHLLINK): the target comes from its LinkInfo (local base path,

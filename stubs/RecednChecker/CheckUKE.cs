@@ -1,5 +1,5 @@
-// Stand-in for RecednChecker.CheckUKE of the maker's claim-file checker library (RecednChecker.dll; DESIGN.md
-// stand-in 6), as its callers use it: GetuGamen's new CheckUKE().Check(path) (002_GetuGamen/src/Forms/
+// Stand-in for RecednChecker.CheckUKE of the maker's claim-file checker library (RecednChecker.dll),
+// as its callers use it: GetuGamen's new CheckUKE().Check(path) (002_GetuGamen/src/Forms/
 // FormErrorCheck.cs:200-201) and 003's CreateObject("RecednChecker.CheckUKE").Check(path, nine master
 // paths from RecednChecker.xml) (003_RECDN2KH/src/ch_FDout.vb:181-182). Check reads the claim file
 // (RECEIPTC.UKE: Shift_JIS CSV, one record a line) and finds what is wrong in its records: an unknown record

@@ -1,5 +1,5 @@
-// Stand-in for RecednChecker.SetMaster of the maker's claim-file checker library (RecednChecker.dll; DESIGN.md
-// stand-in 6): CreateObject("RecednChecker.SetMaster").DispWindow() (003_RECDN2KH/src/ch_FDout.vb:30-31,
+// Stand-in for RecednChecker.SetMaster of the maker's claim-file checker library (RecednChecker.dll):
+// CreateObject("RecednChecker.SetMaster").DispWindow() (003_RECDN2KH/src/ch_FDout.vb:30-31,
 // マスタ位置変更) shows a dialog that edits the nine master paths in RecednChecker.xml in the current folder,
 // the file that ch_FDout reads before it calls CheckUKE.Check: one tag a line, <s> <m> <b> <y> <t> <z> <c> <h>
 // <i>, in code page 932. OK writes the file; キャンセル leaves it as it was.

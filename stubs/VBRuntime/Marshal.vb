@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-' Stand-in for Marshal.ReleaseComObject / FinalReleaseComObject (DESIGN.md stand-in 7). The objects that 003
+' Stand-in for Marshal.ReleaseComObject / FinalReleaseComObject. The objects that 003
 ' releases (ImportFromDB.vb:551,566; WriteDetailRecord.SougouDao.vb:464, .MSDao.vb:336, .IrGoDao.vb:101) are the Jet stand-in's
 ' plain objects, which Mono's Marshal rejects (ArgumentException "Value must be a Com object"); they hold no
 ' COM reference, so there is nothing to release and the count left is 0. A type declared in the project's

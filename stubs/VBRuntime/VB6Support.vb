@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-' Stand-in for Microsoft.VisualBasic.Compatibility.dll, which Mono lacks (DESIGN.md stand-in 7): VB6.Format,
+' Stand-in for Microsoft.VisualBasic.Compatibility.dll, which Mono lacks: VB6.Format,
 ' called as VB6.Format (003 kenshin2.Observations.vb:242, a file that imports Microsoft.VisualBasic.Compatibility) and as
 ' VB.Compatibility.VB6.Support.Format (kenshin2.ObservationValues.vb:90, VB = Microsoft.VisualBasic); both name the standard
 ' module Support of namespace Microsoft.VisualBasic.Compatibility.VB6. As in VB6, a string that holds a number

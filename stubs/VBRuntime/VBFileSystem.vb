@@ -2,8 +2,8 @@ Option Strict On
 Option Explicit On
 
 ' Stand-in for the VB runtime's numbered-file functions (Microsoft.VisualBasic.FileSystem: FileOpen,
-' FileClose, FreeFile, Print, PrintLine, LineInput, Input, EOF, LOF, Seek) and for ChDrive (DESIGN.md
-' stand-in 7). Mono's runtime reads and writes these files as UTF-8 whatever the code page, while on
+' FileClose, FreeFile, Print, PrintLine, LineInput, Input, EOF, LOF, Seek) and for ChDrive.
+' Mono's runtime reads and writes these files as UTF-8 whatever the code page, while on
 ' Japanese Windows they are in the ANSI code page 932 (Shift_JIS): RECEIPTC.UKE and the other claim files,
 ' .HEN/.SAH, file.tbl, home.dat, the logs. Names are matched whatever their case, as on Windows (Mono
 ' does not fold case). ChDrive throws for a Linux path, and MkDir makes one folder named "X:\a\b\" for a
@@ -143,7 +143,7 @@ Module VBFileSystem
     End Sub
 
     ''' <summary>
-    ''' A Linux path is on the one tree that holds every drive (DESIGN.md "Drive letters"), the current
+    ''' A Linux path is on the one tree that holds every drive, the current
     ''' drive, so ChDrive of a path that starts with "/" (ImportFromDB.ChangeDirToWin3 passes the first
     ''' three characters of the current folder) changes nothing. Other names go to the runtime.
     ''' </summary>

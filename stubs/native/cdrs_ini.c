@@ -1,5 +1,5 @@
 /*
- * Stand-in for cdrs_ini.dll (the maker's ini-file library; DESIGN.md stand-in 3).
+ * Stand-in for cdrs_ini.dll (the maker's ini-file library).
  * DRS_GetProfileInt, DRS_GetProfileString and DRS_WriteProfileString as the callers use them:
  * the ini file is found relative to the current folder (its name matched whatever its case),
  * sections and keys match case-insensitively, the default comes back when the file or the key is

@@ -1,5 +1,5 @@
 /*
- * Stand-in for drsutil.dll (the maker's utility library; DESIGN.md stand-in 3): fromKIGEN.
+ * Stand-in for drsutil.dll (the maker's utility library): fromKIGEN.
  * Caller: 003_RECDN2KH/src/WriteDetailRecord.HenreiAndHaisiByoumei.vb:358-374 (HaisiByoumei). by_maste.dbf's I field BY_KIGEN
  * holds two dates of a disease code: its low 16 bits the date it was abolished, its high 16 bits the date
  * it starts; 0 is "no date" (a BY_KIGEN of 0 means the code never expires). The caller splits the field

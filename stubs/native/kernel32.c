@@ -1,5 +1,5 @@
 /*
- * Stand-in for the kernel32.dll functions that the jobs reach (DESIGN.md stand-in 3):
+ * Stand-in for the kernel32.dll functions that the jobs reach:
  * - GetTickCount: milliseconds since the system started (003 TimeCounter.vb, before every claim file).
  * - Sleep (003 kenshin_zip.vb).
  * - GetTempFileNameA / DeleteFileA: the write test of the output drive (003 FDoutMonths.vb:609-617,
@@ -10,7 +10,7 @@
  * Mono passes strings as UTF-8; a VB "ByVal s As String" buffer comes back to VB whole (its length in
  * bytes), so what is written here ends with a NUL and leaves the rest of the buffer as it was, as on
  * Windows. Paths may hold backslashes and drive letters (a drive letter is a folder "X:" in the current
- * folder, DESIGN.md "Drive letters"); they are opened with '/' for '\'.
+ * folder); they are opened with '/' for '\'.
  */
 #define _GNU_SOURCE
 #include <errno.h>

@@ -1,5 +1,5 @@
 /*
- * Stand-in for RECEPT32.DLL (the maker's claim library; DESIGN.md stand-in 3): SM_GetMatomeNo.
+ * Stand-in for RECEPT32.DLL (the maker's claim library): SM_GetMatomeNo.
  * Caller: 003_RECDN2KH/src/Dump_Meisai.vb:546,551 (CheckDumpRecordForMeisai_k, the 国保 detail report of
  * レセプト内容表示), which passes page 1 and the last six digits of a 国保 insurer number when the number's
  * digits 3-4 are not the hospital's prefecture, and counts the insurer as 都道府県内 when the result is 999

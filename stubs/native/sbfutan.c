@@ -1,5 +1,5 @@
 /*
- * Stand-in for SBFutan.dll (the maker's co-payment library; DESIGN.md stand-in 3): SBF_PA_GetSamePaperID.
+ * Stand-in for SBFutan.dll (the maker's co-payment library): SBF_PA_GetSamePaperID.
  * Callers: 003_RECDN2KH/src/MakeRecordSet.vb:181,467 and WriteDetailRecord.IrGoDao.vb:229,234 (a paper or its
  * partner is taken as the same paper), 002_GetuGamen/src/funcs.cs:2697 (the kind of a paper).
  * Paper ids come in pairs printed on one form, 本人 (odd id) and 家族 (the next even id), as the lists in

@@ -1,5 +1,5 @@
 /*
- * Stand-in for version.dll (DESIGN.md stand-in 3): GetFileVersionInfoSizeA, as 003
+ * Stand-in for version.dll: GetFileVersionInfoSizeA, as 003
  * kenshin_xml.vb GetMSXMLMajorVersionNumber calls it on the MSXML dll of the system folder: the size in
  * bytes of the file's version resource (RT_VERSION, read from the PE file's resource directory), 0 when
  * the file is missing or has none. The path may hold backslashes.
