@@ -883,7 +883,6 @@ SetReturnValue:
                                  ByVal Du_rst As DataRow) As Integer
         'キーは２つ（ボリューム通し番号、レコード識別情報）
         Dim sql As String
-        Dim ibjinki01 As String
         Dim dt_ir As DataTable
         Dim SQLFromIR As String     '仮変数
         Dim cnt_rst As Integer
@@ -925,7 +924,6 @@ RecordIRReturn:
 
         Dim i As Integer
         Dim sql As String
-        Dim ibjinki01 As String
         Dim dt_ir As DataTable
         Dim SQLFromIR As String     '仮変数
         Dim cnt_rst As Integer
@@ -978,7 +976,6 @@ RecordREReturn:
                                 ByVal Du_rst As DataRow, ByVal mode As Integer, ByVal counter As Integer) As Integer
         Dim i As Integer
         Dim sql As String
-        Dim ibjinki01 As String
         Dim dbr As OleDbRecdn2kh
         Dim SQLFromIR As String     '仮変数
         Dim cnt_rst As Integer
@@ -1055,7 +1052,6 @@ RecordRE_AllReceReturn:
         'Cacheした値を使う上記関数の高速版。
         Dim i As Integer
         Dim sql As String
-        Dim ibjinki01 As String
         Dim SQLFromIR As String     '仮変数
         Dim cnt_rst As Integer
 
@@ -1093,7 +1089,6 @@ RecordRE_AllReceReturn:
                                 ByVal Du_rst As DataRow) As Integer
         Dim i As Integer
         Dim sql As String
-        Dim ibjinki01 As String
         Dim dr As OleDbDataReader
         Dim SQLFromIR As String     '仮変数
         Dim cnt_rst As Integer
@@ -1165,7 +1160,6 @@ RecordHOReturn:
         'キーは２つ（ボリューム通し番号、レコード識別情報）
         Dim i As Integer
         Dim sql As String
-        Dim ibjinki01 As String
         Dim dr As OleDbDataReader
         Dim SQLFromIR As String     '仮変数
         Dim cnt_rst As Integer
@@ -1238,7 +1232,6 @@ RecordROReturn:
         Dim i As Integer
         Dim sql As String
         Dim sql1 As String = ""
-        Dim ibjinki01 As String
         Dim dt_ir As DataTable
         Dim SQLFromIR As String     '仮変数
         Dim cnt_rst As Integer
@@ -1309,7 +1302,6 @@ ReturnKO:
         Dim sql As String
         Dim sql1 As String = ""
         Dim sql2 As String = ""
-        Dim ibjinki01 As String
         Dim dt_ir As DataTable
         Dim SQLFromIR As String     '仮変数
         Dim cnt_rst As Integer

@@ -139,8 +139,8 @@ L1:
             Me.label_status.Text = "XMLファイルに出力中…"
             System.Windows.Forms.Application.DoEvents()
 
-            Dim syoriDate, sousinsaki As String
-            Dim zensokubi As Integer
+            Dim syoriDate, sendCountStr As String
+            Dim sendCount As Integer
             If Me.date_check.Checked = True Then
                 ' When the box is checked, the user is asked for the submission date, prefilled
                 ' with today's date in yyyyMMdd form, for example 20080401.
@@ -157,8 +157,8 @@ L1:
                 Exit Sub
             End If
 
-            sousinsaki = InputBox("本日何回目の送信かを指定して下さい" & Chr(13) & "(例：　1）", "送信回数の指定", "1")
-            If sousinsaki = "" Then
+            sendCountStr = InputBox("本日何回目の送信かを指定して下さい" & Chr(13) & "(例：　1）", "送信回数の指定", "1")
+            If sendCountStr = "" Then
                 MsgBox("処理を中止します。")
                 flag_Chudan = 1
                 flag_FDout_Clicked = 0
@@ -167,11 +167,11 @@ L1:
             Else
                 ' The transfer sequence number is zero-based: "1" becomes 0. Non-numeric input
                 ' becomes 0 through Val, which gives -1.
-                zensokubi = CInt(Val(sousinsaki) - 1)
+                sendCount = CInt(Val(sendCountStr) - 1)
             End If
             Dim outpCount As Integer
             ' Only a drive letter is entered; "C" becomes "C:\".
-            outpCount = CreateXMLFiles(MsDBname, drive_name & ":\", syoriDate, zensokubi, "", 1)
+            outpCount = CreateXMLFiles(MsDBname, drive_name & ":\", syoriDate, sendCount, "", 1)
             ' -1 is the error result; any other value is the number of people written.
             If outpCount = -1 Then
                 MsgBox("特定健診XMLファイルを作成中にエラーが発生したので処理を中断します")

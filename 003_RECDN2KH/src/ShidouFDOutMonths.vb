@@ -13,7 +13,7 @@ Public Class ShidouFDOutMonths
     Dim flag_FDout_Clicked As Integer
 #End Region
 
-    Private Declare Function TORVILIOGetProfileInt Lib "cdrs_ini.dll" Alias _
+    Private Declare Function DRSGetProfileInt Lib "cdrs_ini.dll" Alias _
                 "DRS_GetProfileInt" _
                 (ByVal FileName As String, ByVal AppName As String, _
                 ByVal KeyName As String, ByVal Def As Integer) As Integer

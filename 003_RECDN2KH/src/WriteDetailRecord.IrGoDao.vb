@@ -20,7 +20,7 @@ Partial Module WriteDetailRecord
         Dim i, temnum As Integer
         Dim YkData As String
 
-        Dim MinSImonth As String
+        Dim MaxSImonth As String
 
 
         If rs_hdr.RecordCount <> 0 Then
@@ -29,14 +29,14 @@ Partial Module WriteDetailRecord
             If KokuhoShahoRousai = enumRousaiYoushiShurui.IS_ROUSAI Then
                 ' 開始請求年月の最も大きいレコードを探してそこからスタートする
 
-                MinSImonth = rs_hdr.Fields("SIMONTH").Value
+                MaxSImonth = rs_hdr.Fields("SIMONTH").Value
                 i = 0
                 temnum = 0
                 ' Finds the header row with the largest numeric SIMONTH. The strict "<" keeps the
                 ' earliest row on ties: for SIMONTH 202, 205, 205, temnum ends at 1.
                 Do Until rs_hdr.EOF
-                    If Val(MinSImonth) < Val(rs_hdr.Fields("SIMONTH").Value) Then
-                        MinSImonth = rs_hdr.Fields("SIMONTH").Value
+                    If Val(MaxSImonth) < Val(rs_hdr.Fields("SIMONTH").Value) Then
+                        MaxSImonth = rs_hdr.Fields("SIMONTH").Value
                         temnum = i
                     End If
                     i = i + 1

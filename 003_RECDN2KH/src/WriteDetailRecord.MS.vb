@@ -22,7 +22,7 @@ Partial Module WriteDetailRecord
         Dim kanjaHenrei As String
         Dim MonthHenrei As String
         Dim paperidHexstr As String
-        Dim byoumeiHaisi As String
+        Dim kanjaName As String
         Dim rs_henrei As ADODB.Recordset
         Dim dr As DataRow
         Dim jobstr, KO1th As String
@@ -211,9 +211,9 @@ Partial Module WriteDetailRecord
                                     ReadSettionStr = ReadSetting("ReplaceHaisiByoumei")
                                     If ReadSettionStr > 0 Then
                                         If fBY_KIGEN Then
-                                            LastWriteRcd = HaisiByoumei(LastWriteRcd, byoumeiHaisi, Trim(ord("EXTRA")), ord("SIMONTH"))
+                                            LastWriteRcd = HaisiByoumei(LastWriteRcd, kanjaName, Trim(ord("EXTRA")), ord("SIMONTH"))
                                         Else
-                                            LastWriteRcd = HaisiByoumeiFromHB(LastWriteRcd, byoumeiHaisi, Trim(ord("EXTRA")), ord("SIMONTH"))
+                                            LastWriteRcd = HaisiByoumeiFromHB(LastWriteRcd, kanjaName, Trim(ord("EXTRA")), ord("SIMONTH"))
 
                                         End If
                                     End If
@@ -262,10 +262,10 @@ Partial Module WriteDetailRecord
 
                                 comma1st = CommaInstr(4, LastWriteRcd)
                                 comma2nd = CommaInstr(5, LastWriteRcd)
-                                ' byoumeiHaisi is taken from between the CommaInstr positions for
+                                ' kanjaName is taken from between the CommaInstr positions for
                                 ' 4 and 5. Later SY records in this loop pass it to HaisiByoumei
                                 ' or HaisiByoumeiFromHB.
-                                byoumeiHaisi = Mid(LastWriteRcd, comma1st + 1, comma2nd - comma1st - 1)
+                                kanjaName = Mid(LastWriteRcd, comma1st + 1, comma2nd - comma1st - 1)
                                 ' The status label is refreshed every 10 records (cnt 10, 20, …).
                                 ' DoEvents lets the form repaint during the run.
                                 If cnt Mod 10 = 0 Then

@@ -18,7 +18,7 @@ Partial Module WriteDetailRecord
         Dim npat As Integer
 
         Dim Byoumei As String
-        Dim HanNum As String
+        Dim kanjaName As String
         Dim KO1TEN As Integer
         Dim hr As Integer
         Dim hrcode As Integer
@@ -318,9 +318,9 @@ Partial Module WriteDetailRecord
                                                 ' handles SY lines. Neither runs unless the
                                                 ' ReplaceHaisiByoumei setting is above 0.
                                                 If fBY_KIGEN = True Then
-                                                    ByoumeiCodeInKoui = HaisiByoumei(ByoumeiCodeInKoui, HanNum, Trim(rs_rec.Fields("EXTRA").Value), rs_rec.Fields("SIMONTH").Value)
+                                                    ByoumeiCodeInKoui = HaisiByoumei(ByoumeiCodeInKoui, kanjaName, Trim(rs_rec.Fields("EXTRA").Value), rs_rec.Fields("SIMONTH").Value)
                                                 Else
-                                                    ByoumeiCodeInKoui = HaisiByoumeiFromHB(ByoumeiCodeInKoui, HanNum, Trim(rs_rec.Fields("EXTRA").Value), rs_rec.Fields("SIMONTH").Value)
+                                                    ByoumeiCodeInKoui = HaisiByoumeiFromHB(ByoumeiCodeInKoui, kanjaName, Trim(rs_rec.Fields("EXTRA").Value), rs_rec.Fields("SIMONTH").Value)
                                                 End If
                                             End If
                                         End If
@@ -372,10 +372,10 @@ Partial Module WriteDetailRecord
                                             End Try
                                         End If
 
-                                        ' 半角数字部分を特定する
+                                        ' 氏名部分を特定する
                                         tmp_charBidx = CommaInstr(4, ByoumeiCodeInKoui)
                                         tmp_charEidx = CommaInstr(5, ByoumeiCodeInKoui)
-                                        HanNum = Mid(ByoumeiCodeInKoui, tmp_charBidx + 1, tmp_charEidx - tmp_charBidx - 1)
+                                        kanjaName = Mid(ByoumeiCodeInKoui, tmp_charBidx + 1, tmp_charEidx - tmp_charBidx - 1)
 
                                         ' The status label is refreshed every 10 lines, and
                                         ' DoEvents keeps the form responsive during long exports.

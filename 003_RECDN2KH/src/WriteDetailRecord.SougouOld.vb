@@ -9,7 +9,7 @@ Partial Module WriteDetailRecord
         Dim TotalRowCount As Integer
         Dim sel_command As String
 
-        Dim Beger As Boolean = True
+        Dim firstLoop As Boolean = True
 
         Dim henreiStr As String = ""
         Dim rec_str As String
@@ -17,7 +17,7 @@ Partial Module WriteDetailRecord
         Dim rs_mult As OleDbDataReader
         Dim rs_Kanja As ADODB.Recordset
         Dim sel_mult_command As String
-        Dim ASIYAC5 As String
+        Dim kanjaName As String
         Dim strKarimonth As String
 
         TotalRowCount = 0
@@ -87,9 +87,9 @@ Partial Module WriteDetailRecord
                 ' Jet binds the ? placeholders by position, not by name, so the column order
                 ' passed to AddReaderParameters must follow the placeholder order in this text.
                 sel_command = "SELECT * FROM " & MsDBName & " WHERE (SEMONTH = ? AND SIMONTH = ? AND KIKAN = ? AND PAPERID = ? AND SHINRYOCODE = ? AND (RECORD = ""IR"" OR RECORD = ""YK"")) ORDER BY KANJA;"
-                ' Beger starts True and is only cleared after a first match, so the first header
+                ' firstLoop starts True and is only cleared after a first match, so the first header
                 ' always queries the prescription-source record, whatever its semonth.
-                If rs_hdr("semonth") < 42205 Or Beger = True Then
+                If rs_hdr("semonth") < 42205 Or firstLoop = True Then
                     Dim sel_comm As OleDbCommand
                     sel_comm = cnn.CreateCommand
                     sel_comm.CommandText = sel_command
@@ -98,7 +98,7 @@ Partial Module WriteDetailRecord
                     sel_comm.Dispose()
                     ' Only the first matching IR or YK row is written for each billing code.
                     If rs_mult_shohou.Read() Then
-                        Beger = False
+                        firstLoop = False
                         csv_Tmpstr(0) = Trim(rs_mult_shohou("data0"))
                         csv_Tmpstr(1) = Trim(rs_mult_shohou("Data1"))
                         csv_Tmpstr(2) = Trim(rs_mult_shohou("Data2"))
@@ -208,11 +208,11 @@ Partial Module WriteDetailRecord
                                     'ReplaceHaisiByoumei
                                     If Left(rec_str, 2) = "SY" AndAlso OperationOfSetting.ReadSetting("ReplaceHaisiByoumei") > 0 Then
                                         If fBY_KIGEN Then
-                                            ' ASIYAC5 comes from the most recent NUM record, so
+                                            ' kanjaName comes from the most recent NUM record, so
                                             ' that record must come before the patient's SY rows.
-                                            rec_str = HaisiByoumei(rec_str, ASIYAC5, Trim(rs_mult("EXTRA")), CStr(rs_mult("SIMONTH")))
+                                            rec_str = HaisiByoumei(rec_str, kanjaName, Trim(rs_mult("EXTRA")), CStr(rs_mult("SIMONTH")))
                                         Else
-                                            rec_str = HaisiByoumeiFromHB(rec_str, ASIYAC5, Trim(rs_mult("EXTRA")), CStr(rs_mult("SIMONTH")))
+                                            rec_str = HaisiByoumeiFromHB(rec_str, kanjaName, Trim(rs_mult("EXTRA")), CStr(rs_mult("SIMONTH")))
                                         End If
                                     End If
                                     If Left(rec_str, 2) = "HO" Then
@@ -245,12 +245,12 @@ Partial Module WriteDetailRecord
                                     End Try
                                     Dim bnc As Integer
                                     Dim com As Integer
-                                    ' ASIYAC5 is the text between the two comma positions that are
+                                    ' kanjaName is the text between the two comma positions that are
                                     ' returned. For example, with commas at 8 and 11 it is
                                     ' Mid(rec_str, 9, 2).
                                     bnc = CsvWriter.CommaInstr(4, rec_str)
                                     com = CsvWriter.CommaInstr(5, rec_str)
-                                    ASIYAC5 = Mid(rec_str, bnc + 1, com - bnc - 1)
+                                    kanjaName = Mid(rec_str, bnc + 1, com - bnc - 1)
                                     ' The status text is refreshed every 10 records. DoEvents lets
                                     ' the form repaint during a long export.
                                     If iNumber Mod 10 = 0 Then

@@ -209,7 +209,7 @@ Module WriteHeaderAndEndRecord
             SQL_STRING = "SELECT SEMONTH, DATA0, DATA1, DATA2, DATA3 FROM " & khmsName & " WHERE (RECORD = ""RS"") AND (SEMONTH = " & rs_hdr("semonth").Value & " AND SIMONTH = " & rs_hdr("SIMONTH").Value & " AND KIKAN = " & rs_hdr("kikan").Value & " AND KANJA = " & rs_hdr("kanja").Value & " AND PAPERID = " & rs_hdr("paperid").Value & " AND HOHDL = " & rs_hdr("hohdl").Value & " AND ROHDL = " & rs_hdr("ROHDL").Value & " AND KO1HDL = " & rs_hdr("ko1hdl").Value & " AND KO2HDL = " & rs_hdr("ko2hdl").Value & " ) ORDER BY NUM;"
         End If
 
-        Dim rirekismitibunnwaken As Integer = DRSGetProfileInt("drs.ini", "getu", "RecednSeirekiRousai", 1)
+        Dim seirekiRousai As Integer = DRSGetProfileInt("drs.ini", "getu", "RecednSeirekiRousai", 1)
         '読み込み
         Using Conn As New OleDbConnection(MsDBName)
             Try
@@ -237,7 +237,7 @@ Module WriteHeaderAndEndRecord
 
                 ' SEMONTH is read from the row still current after Exit While. The date style
                 ' depends on both this value and the drs.ini flag.
-                If Integer.Parse(dr("SEMONTH").ToString) >= 50205 And rirekismitibunnwaken = 1 Then
+                If Integer.Parse(dr("SEMONTH").ToString) >= 50205 And seirekiRousai = 1 Then
                     '行での施術にする場合(2005/2から)
                     orgStr(2) = MakeRecordSet.MakeYYYYMMStr(DateAndTime.Today.Year, DateAndTime.Today.Month) & DateAndTime.Today.ToString("dd")
                 Else

@@ -239,7 +239,7 @@ Partial Module kenshin2
         Dim recordFound As Boolean
 
         Dim kensakekkaTable As DataTable
-        Dim mfaR1 As System.Data.DataRow
+        Dim kensaRow As System.Data.DataRow
 
         Dim hitXmltest As Integer = 0
 
@@ -258,13 +258,13 @@ Partial Module kenshin2
                 CheckHissuKensa(kanjanum, SIMONTH)
 
                 '第二段階：実体の作成。検診データにあり、かつ記録すべき項目を、一件ずつ検査
-                For Each mfaR1 In kensakekkaTable.Rows
+                For Each kensaRow In kensakekkaTable.Rows
 
                     '検診結果に意義コードが登録されていないときは、記録の対象外とする
-                    If GetKensaType(mfaR1("data0"), kanjanum, SIMONTH, mfaR1("extra")) <> "0" Then
+                    If GetKensaType(kensaRow("data0"), kanjanum, SIMONTH, kensaRow("extra")) <> "0" Then
 
                         '継続条件の共通部分（recdn2kh.mdbにレコードが存在すること）を検査
-                        id3ncode = mfaR1("data0")
+                        id3ncode = kensaRow("data0")
                         ' An empty code is reported but not skipped, and the search below still
                         ' runs with it.
                         jlac10code = kenshin_util.GetJLAC10codeFromKusuridbf(id3ncode)
@@ -291,7 +291,7 @@ Partial Module kenshin2
 
                         If Not recordFound Then
                             '見つからないものは処理をスキップする
-                            kenshin_PrintErrorRecord("検査項目「" & mfaR1(NAME_FIELD) & "」(id3ncode = " & id3ncode & ")は特定健診用の項目ではありません。", _
+                            kenshin_PrintErrorRecord("検査項目「" & kensaRow(NAME_FIELD) & "」(id3ncode = " & id3ncode & ")は特定健診用の項目ではありません。", _
                                     "カルテを見直してください。", kanjanum, SIMONTH)
                         Else
                             With recordsChk
@@ -303,7 +303,7 @@ Partial Module kenshin2
                                         'entryの作成
                                         outNode = CreateNode(entryNode, "entry")
                                         'entryの下にobservationノードを作成し、情報を書き込む
-                                        AddObservation(outNode, mfaR1, kanjanum, SIMONTH, recordsChk)
+                                        AddObservation(outNode, kensaRow, kanjanum, SIMONTH, recordsChk)
                                     Else
                                         ' A row whose own 17-digit code differs from its group id
                                         ' is a member, not the group head. It produces no entry
@@ -313,7 +313,7 @@ Partial Module kenshin2
                                         If IsDBNull(.Item("一連検査グループ識別")) Or .Item("XML用項目コード17桁") <> .Item("一連検査グループ識別") Then
                                             '一連検査欠損を入力の時にメッセージを出力する
                                             If Not IsKensaExist(kanjanum, SIMONTH, .Item("一連検査グループ識別")) Then
-                                                kenshin_PrintErrorRecord("「" & mfaR1(NAME_FIELD) & "」を請求するには検査項目「" & GetKensaName(.Item("一連検査グループ識別")) & "」をカルテ記入してください。" & vbCrLf & "「" & mfaR1(NAME_FIELD) & "」を特定健診XMLファイルに出力しません。", "検査項目「" & GetKensaName(.Item("一連検査グループ識別")) & "」をカルテ記入してください。", kanjanum, SIMONTH)
+                                                kenshin_PrintErrorRecord("「" & kensaRow(NAME_FIELD) & "」を請求するには検査項目「" & GetKensaName(.Item("一連検査グループ識別")) & "」をカルテ記入してください。" & vbCrLf & "「" & kensaRow(NAME_FIELD) & "」を特定健診XMLファイルに出力しません。", "検査項目「" & GetKensaName(.Item("一連検査グループ識別")) & "」をカルテ記入してください。", kanjanum, SIMONTH)
                                             End If
                                         Else
                                             'observationノードの作成
@@ -388,7 +388,7 @@ Partial Module kenshin2
         Dim recordFound As Boolean
 
         Dim kensakekkaTable As DataTable
-        Dim mfaR1 As System.Data.DataRow
+        Dim kensaRow As System.Data.DataRow
 
         Dim hitXmltest As Integer = 0
 
@@ -436,14 +436,14 @@ Partial Module kenshin2
                 reader = recdn2kh.OpenRecordSet(kenshinTableName)
 
                 '第二段階：実体の作成。検診データにあり、かつ記録すべき項目を、一件ずつ検査
-                For Each mfaR1 In kensakekkaTable.Rows
+                For Each kensaRow In kensakekkaTable.Rows
 
                     '検診結果に意義コードが登録されているもの ? 0' をAddEntryBlocks_Tuikaで盛り込む
-                    If GetKensaType(mfaR1("data0"), kanjanum, SIMONTH, mfaR1("extra")) = "0" Then
+                    If GetKensaType(kensaRow("data0"), kanjanum, SIMONTH, kensaRow("extra")) = "0" Then
 
 
                         '継続条件の共通部分（recdn2kh.mdbにレコードが存在すること）を検査
-                        id3ncode = mfaR1("data0")
+                        id3ncode = kensaRow("data0")
                         jlac10code = kenshin_util.GetJLAC10codeFromKusuridbf(id3ncode)
 
                         If jlac10code = "" Then
@@ -465,7 +465,7 @@ Partial Module kenshin2
                         If Not recordFound Then
 
                             '見つからないものは処理をスキップする
-                            kenshin_PrintErrorRecord("検査項目「" & mfaR1(NAME_FIELD) & "」(id3ncode = " & id3ncode & ")は特定健診用の項目ではありません。", _
+                            kenshin_PrintErrorRecord("検査項目「" & kensaRow(NAME_FIELD) & "」(id3ncode = " & id3ncode & ")は特定健診用の項目ではありません。", _
                                     "カルテを見直してください。", kanjanum, SIMONTH)
                         Else
 
@@ -478,7 +478,7 @@ Partial Module kenshin2
                                         'entryの作成
                                         outNode = CreateNode(entryNode, "entry")
                                         'entryの下にobservationノードを作成し、情報を書き込む
-                                        AddObservation(outNode, mfaR1, kanjanum, SIMONTH, reader)
+                                        AddObservation(outNode, kensaRow, kanjanum, SIMONTH, reader)
 
                                     Else
 

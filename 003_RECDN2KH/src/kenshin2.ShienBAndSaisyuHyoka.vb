@@ -23,7 +23,7 @@ Partial Module kenshin2
         Dim r As Object
         Dim s As Object
         Dim t As Object
-        Dim xxx As Object
+        Dim idNode As Object
 
         Dim rel As Object
         Dim obs As Object
@@ -48,9 +48,9 @@ Partial Module kenshin2
         kenshin_xml.SetNodeAttribute(n, "codeSystem", "1.2.392.200119.6.3020")
 
         r = kenshin_xml.CreateNode(s, "representedOrganization")
-        xxx = kenshin_xml.CreateNode(r, "id")
+        idNode = kenshin_xml.CreateNode(r, "id")
         W = kenshin_xml.CreateNode(r, "name")
-        kenshin_xml.SetNodeAttribute(xxx, "root", "1.2.392.200119.6.102")
+        kenshin_xml.SetNodeAttribute(idNode, "root", "1.2.392.200119.6.102")
 
         'entryRelationship
         rel = kenshin_xml.CreateNode(p, "entryRelationship")
@@ -165,7 +165,7 @@ Partial Module kenshin2
                 End If
 
                 If code = "1042000081" Then
-                    kenshin_xml.SetNodeAttribute(xxx, "extension", sShukei)
+                    kenshin_xml.SetNodeAttribute(idNode, "extension", sShukei)
                 End If
                 If code = "1042000082" Then
                     kenshin_xml.SetNodeText(W, sShukei)
@@ -246,7 +246,7 @@ Partial Module kenshin2
         v = kenshin_xml.CreateNode(u, "name")
         kenshin_xml.SetNodeAttribute(q, "root", "1.2.392.200119.6.102")
 
-        Dim xxx As Object
+        Dim valueNode As Object
         Dim cmd1 As OleDbRecdn2kh
         Dim rs As System.Data.OleDb.OleDbDataReader
         Dim dt As DataTable
@@ -320,22 +320,22 @@ Partial Module kenshin2
                     kenshin_xml.SetNodeAttribute(b, "code", code)
 
                     'value
-                    xxx = kenshin_xml.CreateNode(t, "value")
+                    valueNode = kenshin_xml.CreateNode(t, "value")
                     rs.Read()
                     ' The table's data type decides the value shape. INT and PQ write value, PQ
                     ' also writes a unit, and CD writes code plus its code-system OID. Any other
                     ' type leaves value without attributes.
                     If rs.Item("XMLデータ型") = "INT" Then
-                        kenshin_xml.SetNodeAttribute(xxx, "xsi:type", "INT")
-                        kenshin_xml.SetNodeAttribute(xxx, "value", sShukei)
+                        kenshin_xml.SetNodeAttribute(valueNode, "xsi:type", "INT")
+                        kenshin_xml.SetNodeAttribute(valueNode, "value", sShukei)
                     ElseIf rs.Item("XMLデータ型") = "PQ" Then
-                        kenshin_xml.SetNodeAttribute(xxx, "xsi:type", "PQ")
-                        kenshin_xml.SetNodeAttribute(xxx, "value", sShukei)
-                        kenshin_xml.SetNodeAttribute(xxx, "unit", CStr(rs.Item("XML単位")))
+                        kenshin_xml.SetNodeAttribute(valueNode, "xsi:type", "PQ")
+                        kenshin_xml.SetNodeAttribute(valueNode, "value", sShukei)
+                        kenshin_xml.SetNodeAttribute(valueNode, "unit", CStr(rs.Item("XML単位")))
                     ElseIf rs.Item("XMLデータ型") = "CD" Then
-                        kenshin_xml.SetNodeAttribute(xxx, "xsi:type", "CD")
-                        kenshin_xml.SetNodeAttribute(xxx, "code", sShukei)
-                        kenshin_xml.SetNodeAttribute(xxx, "codeSystem", CStr(rs.Item("コード表OID")))
+                        kenshin_xml.SetNodeAttribute(valueNode, "xsi:type", "CD")
+                        kenshin_xml.SetNodeAttribute(valueNode, "code", sShukei)
+                        kenshin_xml.SetNodeAttribute(valueNode, "codeSystem", CStr(rs.Item("コード表OID")))
                     End If
 
                 End If

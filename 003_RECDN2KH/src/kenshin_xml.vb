@@ -210,34 +210,34 @@ ErrorHandle:
 
     Function CreateNodeBefore(ByVal trgt As Object, ByVal name As String)
         Dim obj, Node
-        Dim ptte
+        Dim parentNode
 
-        ptte = trgt.parentNode
+        parentNode = trgt.parentNode
 
-        Node = gXMLDoc.CreateNode(1, name, ptte.NameSpaceURI)
+        Node = gXMLDoc.CreateNode(1, name, parentNode.NameSpaceURI)
 
-        ptte.InsertBefore(gXMLDoc.CreateTextNode(vbCrLf), trgt)
-        CreateNodeBefore = ptte.InsertBefore(Node, trgt)
-        ptte.InsertBefore(gXMLDoc.CreateTextNode(vbCrLf), trgt)
+        parentNode.InsertBefore(gXMLDoc.CreateTextNode(vbCrLf), trgt)
+        CreateNodeBefore = parentNode.InsertBefore(Node, trgt)
+        parentNode.InsertBefore(gXMLDoc.CreateTextNode(vbCrLf), trgt)
 
     End Function
 
     Function CreateNodeAfter(ByVal trgt As Object, ByVal name As String)
         Dim obj, Node
-        Dim ptte
+        Dim parentNode
 
-        ptte = trgt.parentNode
+        parentNode = trgt.parentNode
         ' When trgt is the last child, NextSibling is Nothing, and InsertBefore with Nothing
-        ' appends at the end of ptte.
+        ' appends at the end of parentNode.
         trgt = trgt.NextSibling
 
-        Node = gXMLDoc.CreateNode(1, name, ptte.NameSpaceURI)
+        Node = gXMLDoc.CreateNode(1, name, parentNode.NameSpaceURI)
 
         ' All three inserts use the same reference node, so they land in order: line break, new
         ' element, line break.
-        ptte.InsertBefore(gXMLDoc.CreateTextNode(vbCrLf), trgt)
-        CreateNodeAfter = ptte.InsertBefore(Node, trgt)
-        ptte.InsertBefore(gXMLDoc.CreateTextNode(vbCrLf), trgt)
+        parentNode.InsertBefore(gXMLDoc.CreateTextNode(vbCrLf), trgt)
+        CreateNodeAfter = parentNode.InsertBefore(Node, trgt)
+        parentNode.InsertBefore(gXMLDoc.CreateTextNode(vbCrLf), trgt)
 
     End Function
 

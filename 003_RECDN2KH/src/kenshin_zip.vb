@@ -32,7 +32,7 @@ Module kenshin_zip
         Dim ZipFile As Object
         Dim ReturnGetAbsolutePathName As String
 
-        Dim Res2013 As Integer
+        Dim answer As Integer
         Dim shellframe As Object
 
         fs = CreateObject("Scripting.FileSystemObject")
@@ -44,9 +44,9 @@ Module kenshin_zip
         ZipFileName = zipRootPath & fs.GetFileName(FolderPath) & ".zip"
 
         If fs.FileExists(ZipFileName) Then
-            Res2013 = MsgBox("アーカイブファイル(" & ZipFileName & ")が既に存在しています。上書きしてよろしいですか？", _
+            answer = MsgBox("アーカイブファイル(" & ZipFileName & ")が既に存在しています。上書きしてよろしいですか？", _
                              vbYesNo)
-            If Res2013 = vbNo Then
+            If answer = vbNo Then
                 ' Declining keeps the existing archive and returns 0.
                 Exit Function
             Else
