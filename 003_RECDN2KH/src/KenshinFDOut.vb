@@ -171,7 +171,7 @@ L1:
             End If
             Dim outpCount As Integer
             ' Only a drive letter is entered; "C" becomes "C:\".
-            outpCount = CreateXMLFiles(MsDBname, drive_name & ":\", syoriDate, sendCount, "", 1)
+            outpCount = CreateXMLFiles(MsDBname, drive_name & ":\", syoriDate, sendCount, "", RECDN2KH.Master.HS_OR_SK.KENSHIN)
             ' -1 is the error result; any other value is the number of people written.
             If outpCount = -1 Then
                 MsgBox("特定健診XMLファイルを作成中にエラーが発生したので処理を中断します")

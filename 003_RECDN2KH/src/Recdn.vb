@@ -1010,7 +1010,7 @@ end_of_function:
         ' input gives Val 0 and so -1.
         sendCount = CInt(Val(sendCountStr) - 1)
         ' Only the drive letter of Folder_Path is used. The XML goes to the root of that drive.
-        xmlKensuu = kenshin2.CreateXMLFiles(strKenShinDbName, ret_drive_name + ":\", tmp_time, sendCount, shinryoYYMMStr, 1)
+        xmlKensuu = kenshin2.CreateXMLFiles(strKenShinDbName, ret_drive_name + ":\", tmp_time, sendCount, shinryoYYMMStr, RECDN2KH.Master.HS_OR_SK.KENSHIN)
 
         If xmlKensuu = -1 Then
             MsgBox("特定健診XMLファイルを作成中にエラーが発生したので処理を中断します")

@@ -218,9 +218,9 @@ Partial Module kenshin2
         ' Only receiver types 1 and 2 map to a code. The receiver must also be a key in
         ' receiverTypes.
         Select Case receiverTypes(receiver)
-            Case 1
+            Case TypeDaikoukikan
                 receiverCode = "1"
-            Case 2
+            Case TypeHokensha
                 receiverCode = "6"
         End Select
 
@@ -230,9 +230,9 @@ Partial Module kenshin2
         kenshin_xml.SetXmlTextData("index/sender/id/@extension", sender)
 
         Select Case receiverTypes(receiver)
-            Case 1
+            Case TypeDaikoukikan
                 receiverTypeStr = "1.2.392.200119.6.103"
-            Case 2
+            Case TypeHokensha
                 receiverTypeStr = "1.2.392.200119.6.101"
         End Select
 
@@ -311,7 +311,7 @@ Partial Module kenshin2
             XmlDoc.Load(file.path)
 
             ' kubun 1 reads checkup claims, and any other value reads health guidance claims.
-            If kubun = 1 Then
+            If kubun = RECDN2KH.Master.HS_OR_SK.KENSHIN Then
                 XmlNode = XmlDoc.selectSingleNode("/checkupClaim/settlement/unitAmount/@value")
             Else
                 XmlNode = XmlDoc.selectSingleNode("/healthGuidanceClaim/settlement/calculatedAmount/@value")
@@ -320,14 +320,14 @@ Partial Module kenshin2
             ' overflow.
             cost += CLng(XmlNode.text)
 
-            If kubun = 1 Then
+            If kubun = RECDN2KH.Master.HS_OR_SK.KENSHIN Then
                 XmlNode = XmlDoc.selectSingleNode("/checkupClaim/settlement/paymentAmount/@value")
             Else
                 XmlNode = XmlDoc.selectSingleNode("/healthGuidanceClaim/settlement/payment/amount/@value")
             End If
             payment += CLng(XmlNode.text)
 
-            If kubun = 1 Then
+            If kubun = RECDN2KH.Master.HS_OR_SK.KENSHIN Then
                 XmlNode = XmlDoc.selectSingleNode("/checkupClaim/settlement/claimAmount/@value")
             Else
                 XmlNode = XmlDoc.selectSingleNode("/healthGuidanceClaim/settlement/claimAmount/@value")

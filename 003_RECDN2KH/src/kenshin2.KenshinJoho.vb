@@ -20,8 +20,8 @@ Partial Module kenshin2
 
             ' Only gMSXMLVersion 2 fills the insurer id nodes. For any other value the ids keep
             ' the template content.
-            Case 1
-            Case 2 '3.0
+            Case IE4
+            Case IE5 '3.0
                 Dim nCNode, nNode, nRoot
                 ' 被保険者証記号
                 nCNode = GetNodes("/ClinicalDocument/recordTarget/patientRole/id/@extension")

@@ -177,8 +177,8 @@ Partial Module kenshin2
         ' template ids as they are.
         Select Case gMSXMLVersion
 
-            Case 1
-            Case 2
+            Case IE4
+            Case IE5
 
                 idNodes = GetNodes("/ClinicalDocument/recordTarget/patientRole/id/@extension")
                 idNodes.item(0).text = GetDataExceptKensaFromChuukanTable(kanjanum, SIMONTH, "0")

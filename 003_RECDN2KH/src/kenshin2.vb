@@ -264,7 +264,7 @@ Partial Module kenshin2
         xmlfilename = GetDataExceptKensaFromChuukanTable(kanjanum, SIMONTH, KIBAN) & "_" & teishutubi & "_" & sousinkaisuu & "_" & kubun & "_" & Right("000000" & count, 6) & ".xml"
         ' kubun 1 writes checkup data and its billing file. Any other value writes guidance data
         ' and its billing file.
-        If kubun = 1 Then
+        If kubun = RECDN2KH.Master.HS_OR_SK.KENSHIN Then
             xmlRecord = absoluteKenshinFolderpath & "DATA\" & "h" & xmlfilename
             CreateKenshinJohoXMLFile(kanjanum, SIMONTH, xmlRecord)
 
