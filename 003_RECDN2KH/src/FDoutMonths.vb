@@ -62,7 +62,7 @@ Public Class FDoutMonths
             End If
         Finally
             If cnRece IsNot Nothing Then
-                CType(cnRece, IDisposable).Dispose()
+                cnRece.Dispose()
             End If
         End Try
 
@@ -235,7 +235,7 @@ Public Class FDoutMonths
             lstMonths.DataSource = CommonAccessClass.DBItemListCreate("QrySIMONTHandSEMONTH", {86, 96, 37})
         Finally
             If cmDiag IsNot Nothing Then
-                CType(cmDiag, IDisposable).Dispose()
+                cmDiag.Dispose()
             End If
         End Try
 
@@ -324,9 +324,8 @@ Public Class FDoutMonths
             OperationOfSetting.WriteStrSetting("RecentSavePath", strDriveName)
 
         End If
-        Dim fm1 As FDoutMonths = Me
         'ステータスバーとステータスバーのテキストを表示する
-        fm1.label_status.ForeColor = Color.FromArgb(0, 0, 0)
+        Me.label_status.ForeColor = Color.FromArgb(0, 0, 0)
         Me.label_status.Text = "データベースをインポートしています…"
         System.Windows.Forms.Application.DoEvents()
 
@@ -756,7 +755,7 @@ Err_Form_Load:
             End If
         Finally
             If cmDiag IsNot Nothing Then
-                CType(cmDiag, IDisposable).Dispose()
+                cmDiag.Dispose()
             End If
         End Try
 

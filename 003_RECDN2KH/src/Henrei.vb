@@ -176,7 +176,7 @@ Module Henrei
                         ' the return month. The length argument counts bytes, so 22 hex digits
                         ' give 11.
                         UniqKey = "0x" & HexIndex(CLng(OldRCKey), 4) & HexIndex(CLng(OldSHKEY), 6) & Right("0000" & OldHRKey, 4) & _
-                                    HexIndex(CInt(0), 2) & HexIndex(hrmonth, 6)
+                                    HexIndex(0, 2) & HexIndex(hrmonth, 6)
                     End If
                     ret = hdtbl.ResetSelectCondition()
                     ret = hdtbl.SetKeyValueAndKeyLength(UniqKey, (Len(UniqKey) - 2) / 2)
@@ -219,7 +219,7 @@ Module Henrei
                     ' The same claim is looked up a second time with flag 1, so a billed header
                     ' and its details are also replaced, not only an unbilled one.
                     UniqKey = "0x" & HexIndex(CLng(OldRCKey), 4) & HexIndex(CLng(OldSHKEY), 6) & Right("0000" & OldHRKey, 4) & _
-                                                        HexIndex(CInt(1), 2) & HexIndex(CInt(hrmonth), 6)
+                                                        HexIndex(1, 2) & HexIndex(hrmonth, 6)
                     ret = hdtbl.ResetSelectCondition()
                     ret = hdtbl.SetKeyValueAndKeyLength(UniqKey, (Len(UniqKey) - 2) / 2)
                     ret = hdtbl.Select(1)
@@ -530,7 +530,7 @@ ImportCsvError:
                         GoTo ImportCsvError
                     Else
                         UniqKey = "0x" & HexIndex(CLng(OldRCKey), 4) & HexIndex(CLng(OldSHKEY), 6) & Right("0000" & OldHRKey, 4) & _
-                                    HexIndex(CInt(0), 2) & HexIndex(hrmonth, 6)
+                                    HexIndex(0, 2) & HexIndex(hrmonth, 6)
                     End If
                     ret = tbl.ResetSelectCondition()
                     ret = tbl.SetKeyValueAndKeyLength(UniqKey, (Len(UniqKey) - 2) / 2)
@@ -564,7 +564,7 @@ ImportCsvError:
                         End If
                     End If
                     UniqKey = "0x" & HexIndex(CLng(OldRCKey), 4) & HexIndex(CLng(OldSHKEY), 6) & Right("0000" & OldHRKey, 4) & _
-                                                        HexIndex(CInt(1), 2) & HexIndex(CInt(hrmonth), 6)
+                                                        HexIndex(1, 2) & HexIndex(hrmonth, 6)
                     ret = tbl.ResetSelectCondition()
                     ret = tbl.SetKeyValueAndKeyLength(UniqKey, (Len(UniqKey) - 2) / 2)
                     ret = tbl.Select(1)

@@ -48,8 +48,7 @@ Public Class OleDbRecdn2kh
     Public Function GetConnection() As OleDbConnection
         CheckConnection()
         ' Returns the shared object itself, so closing it affects every instance.
-        Dim cn As OleDbConnection = conn
-        Return cn
+        Return conn
     End Function
 
     ' SQL文を実行
@@ -195,8 +194,7 @@ Public Class OleDbRecdn2kh
         Dim ds As New DataSet()
         da.Fill(ds, tableName)
         Dim dt As DataTable = ds.Tables(0)
-        Dim drc As DataRowCollection = dt.Rows
-        Return drc
+        Return dt.Rows
     End Function
 
     ' クエリーの結果をDataTableにする

@@ -745,7 +745,7 @@ end_of_function:
         Dim fileNameFormat As String = "{0}_{1:D2}{2:7}_{3:D2}{4:D2}.txt"
         Dim ret As String
         ' For example, code 1 with home_str9 "1" gives "Dn_01" + hospCode + "_2312.txt".
-        ret = String.Format(fileNameFormat, CObj(strDPCFileId), CInt(hospCodeVal), CStr(hospCode), CInt(seikyuYear - 2000), CObj(seikyuMonth))
+        ret = String.Format(fileNameFormat, strDPCFileId, hospCodeVal, hospCode, seikyuYear - 2000, seikyuMonth)
         Return ret
     End Function
 

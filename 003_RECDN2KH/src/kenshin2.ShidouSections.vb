@@ -144,7 +144,7 @@ Partial Module kenshin2
         Finally
             ' The database is released even when a query or the XML work throws.
             If Not DB Is Nothing Then
-                CType(DB, IDisposable).Dispose()
+                DB.Dispose()
             End If
         End Try
     End Sub
@@ -258,7 +258,7 @@ Partial Module kenshin2
 
         Finally
             If Not DB Is Nothing Then
-                CType(DB, IDisposable).Dispose()
+                DB.Dispose()
             End If
         End Try
 
@@ -347,7 +347,7 @@ Partial Module kenshin2
             Next
         Finally
             If Not DB Is Nothing Then
-                CType(DB, IDisposable).Dispose()
+                DB.Dispose()
             End If
         End Try
 

@@ -362,7 +362,7 @@ ErrExit:
                 ' With semonth 0 every month is merged. Otherwise only KK rows whose SEMONTH text
                 ' equals the month are merged; a stored 5 matches semonth 5. Rows of other months
                 ' are passed over unchanged.
-                If semonth = 0 Or (CType(rs.Fields("SEMONTH").Value, System.Object)).ToString = semonth.ToString Then
+                If semonth = 0 Or rs.Fields("SEMONTH").Value.ToString = semonth.ToString Then
                     item1 = rs.Fields("data0").Value
                     item2 = rs.Fields("Data1").Value
                     cnt2 = 0
@@ -371,7 +371,7 @@ ErrExit:
                         ' A group also ends at a row of a different month, so rows of another
                         ' month with the same data0 are never merged in.
                         Do While rs.Fields("data0").Value = item1 _
-                                And (semonth = 0 Or (CType(rs.Fields("SEMONTH").Value, System.Object)).ToString = semonth.ToString)
+                                And (semonth = 0 Or rs.Fields("SEMONTH").Value.ToString = semonth.ToString)
                             item2 &= rs.Fields("Data1").Value
                             item2 &= rs.Fields("Data2").Value
                             item2 &= rs.Fields("Data3").Value
@@ -1110,7 +1110,7 @@ ErrExit:
         cnt = matchDrs.Length
         For i = 0 To cnt - 1
             dr = matchDrs(i)
-            If semonth = 0 Or (CType(dr.Item("SEMONTH"), System.Object)).ToString = semonth.ToString Then
+            If semonth = 0 Or dr.Item("SEMONTH").ToString = semonth.ToString Then
                 item1 = dr.Item("data0")
                 item2 = dr.Item("data1")
                 ' Every later KK row with the same data0 and month is appended, not only adjacent
@@ -1122,7 +1122,7 @@ ErrExit:
                     End If
                     drin = matchDrs(i + j)
                     If drin.Item("data0") = item1 And drin.Item("KANJA") = dr.Item("KANJA") And drin.Item("SIMONTH") = dr.Item("SIMONTH") _
-                            And (semonth = 0 Or (CType(drin.Item("SEMONTH"), System.Object)).ToString = semonth.ToString) Then
+                            And (semonth = 0 Or drin.Item("SEMONTH").ToString = semonth.ToString) Then
                         item2 = item2 & drin.Item("Data1")
                         item2 = item2 & drin.Item("Data2")
                         item2 = item2 & drin.Item("Data3")
