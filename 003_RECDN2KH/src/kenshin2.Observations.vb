@@ -233,7 +233,7 @@ loop_Next_kekka:
 
     Public Function FormatKensaKekka(ByVal value As String, ByVal FormatString As String) As String
         Dim res As String
-        ' オーバーフロー発生、FP#22104
+        ' オーバーフロー発生
         Dim posPoint1, posPoint2 As Integer
 
         res = value
