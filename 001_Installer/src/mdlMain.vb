@@ -332,7 +332,7 @@ Partial Module mdlMain
                 If ToNumber(xml.ReadInstallerXml("EXIST_DRS_DRIVE")) = 1 Then
                     ShowMsg("DRSインストールパスを取得中...")
                     ' The search tries no marker file first, then WIN3\SB.DLL, and finally asks
-                    ' the user. The typed path is trimmed and used as entered.
+                    ' the user. The typed path is trimmed and used as entered if the folder exists.
                     gstrDrsDir = io.CheckDrsDrive("")
                     If gstrDrsDir = "" Then
                         gstrDrsDir = io.CheckDrsDrive("WIN3\SB.DLL")
@@ -341,7 +341,7 @@ Partial Module mdlMain
                             '見つからない場合、DRSディレクトリの入力を求める
                             gstrDrsDir = Trim(InputBox("DRSフォルダが見つかりません。" & vbCrLf & _
                                                         "DRSフォルダを指定して下さい。（例. C:\DRS）", "", "", -1, -1))
-                            If gstrDrsDir = "" Then
+                            If gstrDrsDir = "" OrElse Not System.IO.Directory.Exists(gstrDrsDir) Then
                                 Call comfn.MessageBoxShow("DRSフォルダが存在しません。", gstrAppTitle, _
                                                           MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                                                           "EXIST_DRS_DRIVE = NG ", 0, True)
@@ -636,6 +636,7 @@ Partial Module mdlMain
                         End If
                     Next
                     Log.Write("CHECK_OFFICE = " & objKey.Name & "\" & strSubKey & " " & NowDateTime())
+                    objKey.Close()
                 End If
             Else
                 Log.Write("CHECK_OFFICE = SKIP " & NowDateTime())
@@ -671,13 +672,17 @@ Partial Module mdlMain
                 ' root. If that name is taken, suffixes "_01" to "_99" are tried in order.
                 If io.Exists(strBackupPath, 1) = True Then
                     Dim intCount As Integer
-                    ' When "_01" through "_99" all exist, the loop ends with intCount at 100 and
-                    ' strBackupPath still holding the "_99" path, which exists.
+                    ' When "_01" through "_99" all exist, the update is stopped once intCount
+                    ' reaches 100.
                     Do Until io.Exists(strBackupPath, 1) = False
                         intCount += 1
                         '99までの採番（IOのエラーチェックOK）なら問題なし。それ以上採番してもいいのかもしれないが、99超えの場合、エラー終了
                         If intCount > 99 Then
-                            Exit Do
+                            Call comfn.MessageBoxShow("バックアップが完了していません。更新を中止します。", gstrAppTitle, _
+                                        MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                                        "EXEC_BACKUP = NG ", 0, True)
+                            io.OpenLogFile(1)
+                            Exit Sub
                         End If
                         strBackupPath = strBackupDir & Mid(gstrDrsDir, 4) & Format(Now, ("yyyyMMdd")) & "_" & Format(intCount, "00")
                     Loop
