@@ -152,6 +152,7 @@ next_disk:
 
             'CSVファイル「RECEIPTC.UKE」をOpen
             FileOpen(File_No, sFd, OpenMode.Input)
+            Try
 
             '最初（１つ目）のレコード取得（ＩＲレコード）
             IRrec = LineInput(File_No)
@@ -233,6 +234,10 @@ next_disk:
                 End If
                 GoTo next_disk
             End If
+            Catch
+                FileClose(File_No)
+                Throw
+            End Try
             'ＣＳＶ内容をIMPORT
             Using DB As New OleDbRecdn2kh("\drs\win3\recdn2kh.mdb")
                 ' The import runs before the operator confirms. The returned iVolume is shown as
@@ -286,7 +291,7 @@ next_disk:
             End If
 
             '一時ファイルにマルチボリューム識別情報を書き入れる
-            FileOpen(filenumber, "tempRECEIPTC.UKE", OpenMode.Append)
+            FileOpen(filenumber, "tempRECEIPTC.UKE", OpenMode.Output)
 
             '１つ目のレコードから順番にチェックする
             Seek(File_No, 1)
