@@ -248,19 +248,19 @@ Module Dump_Meisai
         Dim i As Integer
         Dim numlen As Integer
 
-        If IsDBNull(var5) Or var5 = "" Then    '20041203 Null名チェック
+        If IsDBNull(var5) OrElse var5 = "" Then    '20041203 Null名チェック
             var5 = 0
         Else
             var5 = Val(var5)
         End If
 
-        If IsDBNull(var9) Or var9 = "" Then    '20041203 Null名チェック
+        If IsDBNull(var9) OrElse var9 = "" Then    '20041203 Null名チェック
             var9 = 0
         Else
             var9 = Val(var9)
         End If
 
-        If IsDBNull(var11) Or var11 = "" Then    '20041203 Null名チェック
+        If IsDBNull(var11) OrElse var11 = "" Then    '20041203 Null名チェック
             var11 = 0
         Else
             var11 = Val(var11)
@@ -270,12 +270,12 @@ Module Dump_Meisai
         Dim hokenno As Object = Nothing
         ' var13 may hold two numbers: the leading number goes to hobetu1, and the text after the
         ' number's length plus one separator character goes to hobetu2.
-        If IsDBNull(var13) Or var13 = "" Then    '20041203 Null名チェック
+        If IsDBNull(var13) OrElse var13 = "" Then    '20041203 Null名チェック
             var13 = 0
         Else
             orgno = var13
             var13 = Val(var13)
-            numlen = Len(var13)
+            numlen = Len(CStr(var13))
             i = Len(orgno)
             If i - numlen > 0 Then
                 hokenno = Val(Right$(orgno, i - numlen - 1))
@@ -480,17 +480,17 @@ Module Dump_Meisai
                                   ByVal var10 As Integer, _
                                   ByVal var11 As Integer) As Integer '20041203 明細用
 
-        If IsDBNull(var2) Or var2 = "" Then
+        If IsDBNull(var2) OrElse var2 = "" Then
             var2 = "0"
         End If
 
-        If IsDBNull(var5) Or var5 = "" Then    '20041203 Null名チェック
+        If IsDBNull(var5) OrElse var5 = "" Then    '20041203 Null名チェック
             var5 = 0
         Else
             var5 = Val(var5)
         End If
 
-        If IsDBNull(var9) Or var9 = "" Then    '20041203 Null名チェック
+        If IsDBNull(var9) OrElse var9 = "" Then    '20041203 Null名チェック
             var9 = 0
         Else
             var9 = Val(var9)
