@@ -124,6 +124,7 @@ receipt_shosai_ClickErr:
     '　戻り値：　なし
     '*****************************************************************************
     Private Sub コマンド32_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles コマンド32.Click
+        On Error GoTo ErrHandler
         Dim doCmdName As String
 
         ' Formの作成
@@ -198,6 +199,7 @@ ErrHandlerExit:
     End Sub
 
     Private Sub コマンド36_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles コマンド36.Click
+        On Error GoTo ErrHandler
 
         Dim doCmdName As String
 
