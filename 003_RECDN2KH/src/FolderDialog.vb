@@ -39,7 +39,7 @@ Module FolderDialog
     <System.Runtime.InteropServices.DllImport("shell32.dll", EntryPoint:="SHBrowseForFolderA", _
     CharSet:=System.Runtime.InteropServices.CharSet.Ansi, _
     ExactSpelling:=True, SetLastError:=True)> _
-    Public Function SHBrowseForFolder(ByVal lpBrowseInfo As BROWSEINFO) As Integer
+    Public Function SHBrowseForFolder(ByRef lpBrowseInfo As BROWSEINFO) As Integer
     End Function
     <System.Runtime.InteropServices.DllImport("ole32.dll", EntryPoint:="CoTaskMemFree", _
     CharSet:=System.Runtime.InteropServices.CharSet.Ansi, _
@@ -50,6 +50,11 @@ Module FolderDialog
     CharSet:=System.Runtime.InteropServices.CharSet.Ansi, _
     ExactSpelling:=True, SetLastError:=True)> _
     Public Function SendMessage(ByVal hWnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)> ByRef lParam As String) As Integer
+    End Function
+    <System.Runtime.InteropServices.DllImport("user32", EntryPoint:="SendMessageA", _
+    CharSet:=System.Runtime.InteropServices.CharSet.Ansi, _
+    ExactSpelling:=True, SetLastError:=True)> _
+    Private Function SendMessagePtr(ByVal hWnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
     End Function
 
     Public Function GetDirectory(Optional ByVal Msg As Object = Nothing, Optional ByVal UserPath As Object = Nothing) As String
@@ -107,7 +112,7 @@ Module FolderDialog
         Dim lpOld As Integer
         ' wParam 1 tells the dialog that the message's lParam is a path string, not an ID list.
         If uMsg = BFFM_INITIALIZED Then
-            lpOld = SendMessage(hWnd, BFFM_SETSELECTIONA, 1, lpData)
+            lpOld = SendMessagePtr(hWnd, BFFM_SETSELECTIONA, 1, lpData)
         End If
     End Function
 
