@@ -104,8 +104,8 @@ Module GetCurrentDate
         '月をとる
         start_pos = end_pos + 1
         end_pos = InStr(start_pos, SeirekiStr, "月", CompareMethod.Binary)
-        If end_pos = -1 Then
-            end_pos = Len(SeirekiStr)
+        If end_pos = 0 Then
+            end_pos = Len(SeirekiStr) + 1
         End If
         seireki_mm = Mid(SeirekiStr, start_pos, end_pos - start_pos)
 
