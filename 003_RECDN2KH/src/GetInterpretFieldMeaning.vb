@@ -148,8 +148,10 @@ Public Class GetInterpretFieldMeaning
                         dt.Rows.Add(dr) 'データセットに加える（データを挿入）
 
                         ' Checked from highest to lowest so each row moves exactly one step along
-                        ' 11, 12, 13, 14, 21 to 28, 31, 32, 33, 39, 40, 50, 54, 60, 70, 90, 92.
+                        ' 11, 12, 13, 14, 21 to 28, 31, 32, 33, 39, 40, 50, 54, 60, 70, 90, 92, 97.
                         ' Checking upward would cascade several steps within one row.
+                        If val = 92 Then _
+                            val = 97
                         If val = 90 Then _
                             val = 92
                         If val = 70 Then _
