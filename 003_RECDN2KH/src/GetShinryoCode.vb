@@ -66,8 +66,8 @@ Module GetShinryoCode
                 End While
             Catch e As Exception
                 ' Every failure in this block, including a failed open, gives this same message,
-                ' and the original exception is dropped.
-                Throw New Exception("TEISHUTUフィールドがkhhd.dbfに存在しません。")
+                ' with the original exception kept as the inner exception.
+                Throw New Exception("TEISHUTUフィールドがkhhd.dbfに存在しません。", e)
             Finally
                 Conn.Close()
             End Try
