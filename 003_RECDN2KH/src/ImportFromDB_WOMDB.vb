@@ -85,7 +85,7 @@ Module ImportFromDB_WOMDB
             End If
         ElseIf strTblName.IndexOf("khms") >= 0 And dbaseFormat = 0 Then
             Dim indexName As String
-            indexName = strTblName.Replace(".dbf", ".ndx")
+            indexName = dbfName.Replace(".dbf", ".ndx")
             i = pantb.opendb(dbfName, indexName)
             If i = 0 Then
                 pantb.AttachIndex(indexName)
@@ -132,8 +132,8 @@ Module ImportFromDB_WOMDB
             If strTblName = "khms" Or strTblName = "dpckhms" Then
                 If dtKhms Is Nothing = False Then
                     dtKhms.Clear()
-                    ImportFromDB.bKhmsMake = True
                 End If
+                ImportFromDB.bKhmsMake = True
             End If
             Dim fieldStr As String
             fieldStr = pantb.GetFieldInfo
@@ -142,6 +142,8 @@ Module ImportFromDB_WOMDB
             If sogoubyouin = 1 And fieldStr.Contains("SHINRYOKA") = False Then
                 MessageBox.Show("旧総合病院ですがSHINRYOKAフィールドが存在しません。処理を中止します。")
                 ch_ErrorCheckMain.flag_Chudan = 1
+                pantb.closedb()
+                pantb = Nothing
                 Exit Function
             End If
 
@@ -179,6 +181,8 @@ Module ImportFromDB_WOMDB
         ' khms.
         If strTblName = "khms" And dbaseFormat = 0 Then
             ImportDbf_WOMDB = ImportDbfKhmsByKhhd_WOMDB(strTblName, semonthTaisho, "khhd", pantb, dt)
+            pantb.closedb()
+            pantb = Nothing
             Exit Function
         End If
 
