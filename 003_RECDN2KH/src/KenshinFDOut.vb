@@ -60,11 +60,11 @@ Public Class KenshinFDOut
         End If
 
         Msgbox_done_New = 1
+L0:
         dr.Close()
         cmd.Dispose()
         cnn.Close()                             'データベース接続解除
         cnn.Dispose()                           'オブジェクト破棄
-L0:
         Exit Function
 L1:
         MsgBox(Err.Description)
@@ -104,7 +104,8 @@ L1:
         System.Windows.Forms.Application.DoEvents()
 
         Dim MsDBname As String
-        MsDBname = KhmsName()
+        Try
+            MsDBname = KhmsName()
 
         ' The database path has no drive letter, so it resolves against the current drive.
         Dim cnnStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=\drs\win3\recdn2kh.mdb"
@@ -128,11 +129,20 @@ L1:
         cmd = cnn.CreateCommand()               '[C]Commandオブジェクト生成
 
         cnn.Dispose()
+        Catch
+            flag_FDout_Clicked = 0
+            Throw
+        End Try
 
         InitXMLDoc()
 
         Dim ret As Integer
-        ret = kenshin_ImportDbf(MsDBname)
+        Try
+            ret = kenshin_ImportDbf(MsDBname)
+        Catch
+            flag_FDout_Clicked = 0
+            Throw
+        End Try
         If ret = 0 Then
             kenshin_MsgBox("中間ファイルを開けません。MsDBname = " & MsDBname & ", ret = " & ret)
         Else
@@ -296,7 +306,7 @@ L1:
             cnn.Open()
 
             Dim str_SQL As String                   '[C]SQL
-            str_SQL = "DROP * FROM " & MsDBname
+            str_SQL = "DROP TABLE " & MsDBname
             cmd = cnn.CreateCommand()               '[C]Commandオブジェクト生成
             cmd.CommandText = str_SQL               '[C]Command設定
             cmd.ExecuteNonQuery()                   '[C]SQL実行
