@@ -150,7 +150,7 @@ Module MakeErrorLog
                 errorlog3 = "フリガナに変換しましたのでそのままご提出いただけます。"
             Case 15
                 errorlog1 = "患者番号：" & numstr & Space(1) & "の患者氏名「" & targetstr & "」が40バイトを超えていました。"
-                errorlog2 = "41バイト目以降を削除いたしましたので、そのままご提出いただけます。"
+                errorlog3 = "41バイト目以降を削除いたしましたので、そのままご提出いただけます。"
             Case 16
                 ' Codes 16 and 17 store caller-built text as it is. For code 16, hitstr becomes
                 ' the action text.
