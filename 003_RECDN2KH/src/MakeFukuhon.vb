@@ -20,7 +20,7 @@ App:
         ' insert-disk prompt.
         Select Case SearchDisk(driveletter)
             Case 0
-                If Dir(driveletter & ":\" & "*", vbNormal) <> "" Then
+                If Dir(driveletter & ":\" & "*", vbNormal Or vbDirectory) <> "" Then
                     MsgBox("このディスクには既にファイル又はフォルダが存在します。", MsgBoxStyle.Exclamation)
                 Else
                     GoTo FDisk
@@ -65,10 +65,12 @@ Retry:
         Select Case dlgbox.FolderPath
             Case "Nothing"
                 MsgBox("副本の出力を取りやめました")
+                dlgbox.Dispose()
                 Return 0
         End Select
 
         newpath = dlgbox.FolderPath
+        dlgbox.Dispose()
         If (Dir(newpath & "\" & FileName, vbNormal) <> "") Then
             i = MsgBox(newpath & "\" & FileName & "には既にRECEIPTC.UKEが存在します。上書きしてもよろしいですか？" & vbCrLf & "再度出力先を選択する場合は「いいえ」を押してください。", MsgBoxStyle.YesNo)
 
