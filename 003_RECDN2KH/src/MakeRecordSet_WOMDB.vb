@@ -150,10 +150,10 @@ Module MakeRecordSet_WOMDB
                             If targOut.ShinryoYear = 0 Then
                                 tagetSIMonth = "40000"
                             Else
-                                If targOut.ShintyoMonth >= 10 Then
-                                    tagetSIMonth = 4 & (targOut.ShinryoYear - 1988).ToString & targOut.ShintyoMonth.ToString
+                                If targOut.ShinryoYear * 100 + targOut.ShintyoMonth >= 201905 Then
+                                    tagetSIMonth = 5 & (targOut.ShinryoYear - 2018).ToString("00") & targOut.ShintyoMonth.ToString("00")
                                 Else
-                                    tagetSIMonth = 4 & (targOut.ShinryoYear - 1988).ToString & "0" & targOut.ShintyoMonth.ToString
+                                    tagetSIMonth = 4 & (targOut.ShinryoYear - 1988).ToString("00") & targOut.ShintyoMonth.ToString("00")
                                 End If
                             End If
 
