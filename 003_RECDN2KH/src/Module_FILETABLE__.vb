@@ -13,8 +13,8 @@ Module FILETABLE関係
         Dim strFullPath_FromFileTable As String
         Dim nRtn As Integer
         nRtn = GetFileTablePath(strFullPath_FromFileTable)
-        ' 0 means file.tbl is missing. The whole program ends here instead of returning.
-        If nRtn = 0 Then
+        ' 0 means file.tbl is missing and -1 means it could not be read. The whole program ends here instead of returning.
+        If nRtn < 1 Then
             MsgBox(strFullPath_FromFileTable & " がありません。終了します。")
             End
         End If
@@ -63,6 +63,7 @@ Module FILETABLE関係
         Return 1
 
 SFTERR:
+        FileClose(20)
         Return -1
 
     End Function
@@ -128,8 +129,8 @@ GEFPERR:
         LineInLines = ""
 
         j = UBound(m_strFileTableLines)
-        ' Lines are scanned in order and the first hit on either pattern wins, so a "*.csv" line
-        ' above a "rece.csv" line is the one used for rece.csv.
+        ' Lines are scanned in order. The first pattern1 hit wins; the first pattern2 hit is used
+        ' only when no line matches pattern1.
         For i = 0 To j
             ' Text compare ignores case and matches anywhere in the line, so "a.csv" also hits a
             ' line holding "data.csv".
@@ -138,11 +139,10 @@ GEFPERR:
                 nstatus = True
                 LineInLines = m_strFileTableLines(i)
                 Exit For
-            ElseIf (InStr(1, m_strFileTableLines(i), pattern2, CompareMethod.Text) > 0) Then
+            ElseIf m = 0 And (InStr(1, m_strFileTableLines(i), pattern2, CompareMethod.Text) > 0) Then
                 m = 2
                 nstatus = True
                 LineInLines = m_strFileTableLines(i)
-                Exit For
             End If
         Next i
         Return m
