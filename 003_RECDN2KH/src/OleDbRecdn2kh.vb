@@ -226,10 +226,15 @@ Public Class OleDbRecdn2kh
         da.SelectCommand.Transaction = tran
         ' OleDbCommandBuilderの作成
         Dim cb As OleDbCommandBuilder = New OleDbCommandBuilder(da)
-        ' テーブルの内容更新
-        da.Update(dt)
-        ' コミット
-        tran.Commit()
+        Try
+            ' テーブルの内容更新
+            da.Update(dt)
+            ' コミット
+            tran.Commit()
+        Catch
+            tran.Rollback()
+            Throw
+        End Try
     End Function
 
     ' レコードの更新

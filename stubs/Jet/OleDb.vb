@@ -71,6 +71,10 @@ Namespace Global.System.Data.OleDb
         Public Sub Commit()
             Connection.Db.Execute("COMMIT", Nothing)
         End Sub
+
+        Public Sub Rollback()
+            Connection.Db.Execute("ROLLBACK", Nothing)
+        End Sub
     End Class
 
     ''' <summary>Values for the ? marks, in order; the names are not used, as in OLE DB.</summary>
