@@ -72,7 +72,7 @@ Module OperationOfSetting
 
             If dtrd.HasRows = True Then
                 dtrd.Read()
-                intRet1 = dtrd.Item("Value")
+                intRet1 = dtrd.Item("keyvalue")
             End If
 
             dtrd.Close()
@@ -231,6 +231,8 @@ Module OperationOfSetting
         End If
         Exit Function
 Cancel:
+        If Not cmd Is Nothing Then cmd.Dispose()
+        If Not cnn Is Nothing Then cnn.Dispose()
         CreateStrSettingTable = 2
     End Function
 End Module

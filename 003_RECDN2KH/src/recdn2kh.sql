@@ -2,10 +2,10 @@
 -- Setting rows that the menu reads. The Jet stand-in (stubs/Jet) runs this script, with SQLite, when it has to create
 -- the database; the column types are Jet's names (TEXT, LONG, SHORT, DOUBLE, DATETIME), which it maps back to them.
 
-CREATE TABLE [Setting] ([NAME] TEXT(50), [Value] LONG, [keyvalue] LONG);
-INSERT INTO [Setting] ([NAME], [Value]) VALUES ('ReplaceHaisiByoumei', 0);
-INSERT INTO [Setting] ([NAME], [Value]) VALUES ('ReceDn_Output1Disk', 0);
-INSERT INTO [Setting] ([NAME], [Value]) VALUES ('UseResednViewer', 0);
+CREATE TABLE [Setting] ([NAME] TEXT(50), [keyvalue] LONG);
+INSERT INTO [Setting] ([NAME], [keyvalue]) VALUES ('ReplaceHaisiByoumei', 0);
+INSERT INTO [Setting] ([NAME], [keyvalue]) VALUES ('ReceDn_Output1Disk', 0);
+INSERT INTO [Setting] ([NAME], [keyvalue]) VALUES ('UseResednViewer', 0);
 
 CREATE TABLE [strSettings2] ([Name] TEXT(50), [KeyValue] TEXT(200));
 

@@ -26,7 +26,7 @@ Public Class FDmenuTests
         Using db As New OleDbRecdn2kh("\drs\win3\recdn2kh.mdb")
             Dim dt As DataTable = db.OpenDataTable("Setting")
             For Each row As DataRow In dt.Rows
-                If CStr(row("NAME")) = name Then row("Value") = value
+                If CStr(row("NAME")) = name Then row("keyvalue") = value
             Next
             db.UpdateDataTable(dt)
         End Using

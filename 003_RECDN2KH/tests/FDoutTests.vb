@@ -36,7 +36,7 @@ Public Class FDoutTests
     Private Sub SetSetting(ByVal name As String, ByVal value As Integer)
         Using db As New OleDbRecdn2kh("\drs\win3\recdn2kh.mdb")
             Dim dt As DataTable = db.OpenDataTable("Setting")
-            dt.Select("NAME = '" & name & "'")(0)("Value") = value
+            dt.Select("NAME = '" & name & "'")(0)("keyvalue") = value
             db.UpdateDataTable(dt)
         End Using
     End Sub
