@@ -573,7 +573,7 @@ end_of_function:
             ImportFromDB.MakeKhhdKhmsPastDbfArray(shinryoYYMMStr, pastKhhdDbf, pastKhmsDbf)
             '過去dbfを取得,ないときは要素数1の配列がセットされる
 
-            Dim pastDdhd As String = DdhdName(shinryoYear, seikyuMonthMinus1, 0, DFileOrEFFile)
+            Dim pastDdhd As String = KhhdName(shinryoYear, seikyuMonthMinus1, 0, False)
             If Not pastKhhdDbf Is Nothing And pastKhhdDbf.Length > 0 Then
                 If (pastKhhdDbf(0) = pastDdhd) And ImportFromDB.ExistKhhdDbf() Then
                     '両方存在するとき
