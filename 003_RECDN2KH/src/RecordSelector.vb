@@ -188,6 +188,7 @@ Public Class RecordSelector
                 BindingContext(ds, TableNameString).EndCurrentEdit()
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Information, "エラー")
+                Exit Sub
             End Try
 
             ' The event is raised only after the new row exists, so the host sees and may veto the
@@ -225,6 +226,7 @@ Public Class RecordSelector
             ' A row added with New is not in the database yet, so it is only dropped from the
             ' DataSet.
             ds.RejectChanges()
+            IsNew = False
             If BindingContext(ds, TableNameString).Count > 0 Then
                 Call PositionChanged()
             End If
@@ -248,7 +250,7 @@ Public Class RecordSelector
         ' After undoing the edit the current row is sent again so the host can redisplay its
         ' restored values.
         BindingContext(ds, TableNameString).CancelCurrentEdit()
-        drTemp = ds.Tables(TableNameString).Rows(BindingContext(ds, TableNameString).Position)
+        If BindingContext(ds, TableNameString).Position >= 0 Then drTemp = CType(BindingContext(ds, TableNameString).Current, DataRowView).Row
 
         RaiseEvent AfterPositionChange(Me, drTemp)
     End Sub
@@ -261,7 +263,7 @@ Public Class RecordSelector
             ' With no rows at all, a new row is added through the New button's own handler, so the
             ' control never shows an empty table; that handler comes back here once the row
             ' exists.
-            btnNew.PerformClick()
+            Call btnNew_Click(btnNew, EventArgs.Empty)
             Exit Sub
         End If
 
@@ -271,7 +273,7 @@ Public Class RecordSelector
             btnPrev.Enabled = True
         End If
 
-        If BindingContext(ds, TableNameString).Position = ds.Tables(TableNameString).Rows.Count - 1 Then    '最後のレコードだと
+        If BindingContext(ds, TableNameString).Position = BindingContext(ds, TableNameString).Count - 1 Then    '最後のレコードだと
             btnNext.Enabled = False
         Else
             btnNext.Enabled = True
@@ -280,11 +282,11 @@ Public Class RecordSelector
         btnDelete.Enabled = IsAllowDelete
         btnNew.Enabled = IsAllowNew
 
-        lblCount.Text = "/" & ds.Tables(TableNameString).Rows.Count
+        lblCount.Text = "/" & BindingContext(ds, TableNameString).Count
         ' Positions are 0-based and shown 1-based, e.g. index 0 shows "1".
         txtPosition.Text = BindingContext(ds, TableNameString).Position + 1
         Dim drTemp As DataRow
-        drTemp = ds.Tables(TableNameString).Rows(BindingContext(ds, TableNameString).Position)
+        If BindingContext(ds, TableNameString).Position >= 0 Then drTemp = CType(BindingContext(ds, TableNameString).Current, DataRowView).Row
         RaiseEvent AfterPositionChange(Me, drTemp)
     End Sub
 
