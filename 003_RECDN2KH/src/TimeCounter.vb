@@ -25,7 +25,7 @@ Module TimeCounter
         If TimerString(num) = "" Then TimerString(num) = str
     End Function
     Function EndTimer(num As Integer)
-        TimerResult(num) = TimerResult(num) + GetTickCount() - TimerStart(num)
+        TimerResult(num) = TimerResult(num) + CInt((CLng(GetTickCount()) - TimerStart(num)) And &HFFFFFFFFL)
         TimerCount(num) = TimerCount(num) + 1
     End Function
     Function OutputTimerLog()
