@@ -165,9 +165,10 @@ Partial Module WriteDetailRecord
 
                             MessageBox.Show(parmErr.Message & "処理を中断します")
 
-                            ' An IOException ends the function here, before closeByMaste and
-                            ' before the pantb tables are closed.
-                            Exit Function
+                            ' An IOException ends the export here. The masters, the tables
+                            ' and rs_rec2 are still closed.
+                            rs_rec2.Close()
+                            GoTo pausekaiji3
                         End Try
                     End If
 
@@ -334,7 +335,8 @@ Partial Module WriteDetailRecord
 
                                             MessageBox.Show(parmErr.Message & "処理を中断します")
 
-                                            Exit Function
+                                            rs_rec.Close()
+                                            GoTo pausekaiji3
                                         End Try
 
                                         ' The buffer is cleared after each WRT write, so that the
@@ -439,7 +441,7 @@ endofWhile:
                             If Not bNoMsg Then
                                 Dim response As Integer
                                 Dim MsgStr As String
-                                MsgStr = Trim(rs_hdr.Fields("yomi").Value) _
+                                MsgStr = If(yomifield <> 0, Trim(rs_hdr.Fields("yomi").Value), "") _
                                         & "(患者番号=" & rs_hdr.Fields("kanja").Value _
                                         & ")の電算データが " & MsDBname & " に存在しないためこの患者の電算レセプトを出力できません。" _
                                         & vbCrLf & "YCのサポートスタッフまで連絡してください。" _
@@ -453,6 +455,8 @@ endofWhile:
                                 ' Answering No leaves the department loop at once. The totals line
                                 ' is not written, but the masters and tables are still closed.
                                 If response = MsgBoxResult.No Then
+                                    rs_rec.Close()
+                                    System.Runtime.InteropServices.Marshal.FinalReleaseComObject(rs_rec)
                                     GoTo pausekaiji3
                                 End If
                             End If
