@@ -234,7 +234,7 @@ Partial Module WriteDetailRecord
                                     LastWriteRec = LastWriteRcd
                                 Catch ex As IOException
                                     MessageBox.Show(ex.Message & "処理を中断します")
-                                    GoTo EXIT_WRITEMS
+                                    GoTo ChushiReturn
                                 End Try
                                 LastWriteRcd = ""
                             Case "NUM", "RE2"
@@ -256,7 +256,7 @@ Partial Module WriteDetailRecord
                                         WriteToCsv(LastWriteRcd)
                                     Catch ex As IOException
                                         MessageBox.Show(ex.Message & "処理を中断します")
-                                        GoTo EXIT_WRITEMS
+                                        GoTo ChushiReturn
                                     End Try
                                 End If
 
@@ -289,7 +289,7 @@ Partial Module WriteDetailRecord
                                     WriteToCsv(rs_henrei.Fields.Item("rec").Value.ToString)
                                 Catch ex As IOException
                                     MessageBox.Show(ex.Message & "処理を中断します")
-                                    GoTo EXIT_WRITEMS
+                                    GoTo ChushiReturn
                                 End Try
                                 rs_henrei.MoveNext()
                             Loop
@@ -303,7 +303,9 @@ Partial Module WriteDetailRecord
                     If bNoMsg = 0 Then
                         Dim strMsg As String
                         Dim iRET As Integer
-                        strMsg = Trim(dr("yomi")) & "(患者番号=" & dr("kanja") & ")の電算データが " & _
+                        Dim strYomi As String = ""
+                        If yomiCount > 0 Then strYomi = Trim(dr("yomi"))
+                        strMsg = strYomi & "(患者番号=" & dr("kanja") & ")の電算データが " & _
                                     MsDBName & " に存在しないためこの患者の電算レセプトを出力できません。" & vbNewLine & _
                                     "YCのサポートスタッフまで連絡してください。" & vbNewLine & _
                                     "お急ぎの場合には月末計算プログラムで、この患者の診療月 = " & _
