@@ -231,7 +231,7 @@ Partial Module WriteDetailRecord
                                         MessageBox.Show(ioe.Message & "処理を中断します")
                                         ' A write failure stops the whole export, not only this
                                         ' patient.
-                                        GoTo ExitFunc
+                                        GoTo EndFunc
                                     End Try
                                     recstr = ""
                                 Case "NUM", "RE2"
@@ -255,7 +255,7 @@ Partial Module WriteDetailRecord
                                             CsvWriter.WriteToCsv(recstr)
                                         Catch ioe As System.IO.IOException
                                             MessageBox.Show(ioe.Message & "処理を中断します")
-                                            GoTo ExitFunc
+                                            GoTo EndFunc
                                         End Try
                                     End If
                                     llPosS = CsvWriter.CommaInstr(4, recstr)
@@ -294,7 +294,7 @@ NextRec:
                                         CsvWriter.WriteToCsv(adoHenreiCSV.Fields("rec").Value.ToString())
                                     Catch ioe As System.IO.IOException
                                         MessageBox.Show(ioe.Message & "処理を中断します")
-                                        GoTo ExitFunc
+                                        GoTo EndFunc
                                     End Try
                                     adoHenreiCSV.MoveNext()
                                 End While
@@ -310,7 +310,7 @@ NextRec:
                 Else
                     ' With bNoMsg set, a patient with no detail data is skipped without asking.
                     If Not ImportFromDB.bNoMsg Then
-                        msgStr = Trim(rs_hdr.Fields("yomi").Value) & "(患者番号=" _
+                        msgStr = If(isTargetField <> 0, Trim(rs_hdr.Fields("yomi").Value), "") & "(患者番号=" _
                                  & rs_hdr.Fields("kanja").Value _
                                  & ")の電算データが " & MsDBName & " に存在しないためこの患者の電算レセプトを出力できません。" & vbCrLf _
                                  & "YCのサポートスタッフまで連絡してください。" & vbCrLf _
@@ -320,9 +320,10 @@ NextRec:
                                  & "のデータを再度計算していただくことでこの問題を回避できる可能性があります。" _
                                  & "この患者をスキップして残りの処理を続けますか？"
                         yh = MsgBox(msgStr, vbYesNo)
-                        ' Choosing No jumps to EndFunc, so the return value is not set. The open
-                        ' return-claim files are still closed.
+                        ' Choosing No returns the count written so far and jumps to EndFunc. The
+                        ' open return-claim files and recordsets are still closed.
                         If yh = MsgBoxResult.No Then
+                            WriteMS_DAO = num - 1
                             GoTo EndFunc
                         End If
                     End If
@@ -334,6 +335,7 @@ NextRec:
                 ' handles do not pile up over many patients.
                 rsMondth.Close()
                 System.Runtime.InteropServices.Marshal.FinalReleaseComObject(rsMondth)
+                rsMondth = Nothing
             End While
             If outNum <> (num - 1) Then
                 'スルー　エラー発生
@@ -342,6 +344,15 @@ NextRec:
         ' num always points at the next number, so the count written is num - 1.
         WriteMS_DAO = num - 1
 EndFunc:
+        If rsMondth IsNot Nothing Then
+            rsMondth.Close()
+            System.Runtime.InteropServices.Marshal.FinalReleaseComObject(rsMondth)
+            rsMondth = Nothing
+        End If
+        If adoHenreiCSV IsNot Nothing Then
+            adoHenreiCSV.Close()
+            adoHenreiCSV = Nothing
+        End If
         If bPANTB_UseP = True Then
             mypantb.closedb()
             mypantb = Nothing
