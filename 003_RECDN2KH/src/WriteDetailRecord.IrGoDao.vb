@@ -14,7 +14,7 @@ Partial Module WriteDetailRecord
     Public Function WriteIR_YK_DAO(ByRef rs_hdr As DAO.Recordset, ByVal MsDBName As String, ByVal KokuhoShahoRousai As Integer)
 
         Dim db As DAO.Database = db_current
-        Dim rs_dtl As DAO.Recordset
+        Dim rs_dtl As DAO.Recordset = Nothing
         Dim sql As String
         Dim DtlData(5) As String
         Dim i, temnum As Integer
@@ -70,6 +70,10 @@ Partial Module WriteDetailRecord
 
         End If
 
+        If rs_dtl Is Nothing Then
+            Exit Function
+        End If
+
 
         If rs_dtl.RecordCount <> 0 Then
 
@@ -93,13 +97,18 @@ Partial Module WriteDetailRecord
 
             Catch ex As System.IO.IOException
                 MessageBox.Show(ex.Message & "処理を中断します")
-                ' Leaves without closing rs_dtl, so processing stops after a failed write.
-                Exit Function
+                ' Closes rs_dtl and, as WriteIR_YK does, returns the IOException itself.
+                rs_dtl.Close()
+                System.Runtime.InteropServices.Marshal.FinalReleaseComObject(rs_dtl)
+                Return ex
             End Try
 
             rs_dtl.Close()
             System.Runtime.InteropServices.Marshal.FinalReleaseComObject(rs_dtl)
 
+        Else
+            rs_dtl.Close()
+            System.Runtime.InteropServices.Marshal.FinalReleaseComObject(rs_dtl)
         End If
 
     End Function
