@@ -109,10 +109,10 @@ Partial Module WriteDetailRecord
                 converted_rchndl = Henrei.GetM16FldValue(hdData, "RC_HNDL")
                 ' The low byte is the last two characters of RC_HNDL, and Substring(2, 2) is its
                 ' high byte. This assumes the "0x" + four hex digits form.
-                Dim r_rchndl_i As Integer = Convert.ToInt32(Right(converted_rchndl, 2), 16)
-                If GetYoushiShurui(i_rchndl_org) = GetYoushiShurui(r_rchndl_i) _
+                Dim r_rchndl_i As Integer = If(Trim(converted_rchndl) = "", 0, Convert.ToInt32(Right(converted_rchndl, 2), 16))
+                If Trim(converted_rchndl) <> "" AndAlso (GetYoushiShurui(i_rchndl_org) = GetYoushiShurui(r_rchndl_i) _
                     And (i_rchndl_org Mod 2 = r_rchndl_i Mod 2) _
-                    And IsSameShuhoken(strPidnum, Val("&H" + strRCHndl_org.Substring(0, 2)), Val("&H" + converted_rchndl.Substring(2, 2))) Then
+                    And IsSameShuhoken(strPidnum, Val("&H" + strRCHndl_org.Substring(0, 2)), Val("&H" + converted_rchndl.Substring(2, 2)))) Then
                     i_same_year_month = False
                     Exit For
                 End If
@@ -123,7 +123,7 @@ Partial Module WriteDetailRecord
             LogH("createHenreiRecordSet 5")
             If (i_same_year_month = True) Then
                 hdtbl.Movetop()
-                Dim i_flag_same_year_month As Boolean = True
+                Dim i_flag_same_year_month As Boolean = False
                 For hdIdx = 1 To selcnt
                     hdData = hdtbl.getfields
                     converted_rchndl = Henrei.GetM16FldValue(hdData, "RC_HNDL")
@@ -145,9 +145,9 @@ Partial Module WriteDetailRecord
                 For recIdx = 1 To selcnt
                     hdData = hdtbl.getfields
                     converted_rchndl = Henrei.GetM16FldValue(hdData, "RC_HNDL")
-                    Dim r_rchndl_i As Integer = Convert.ToInt32(Right(converted_rchndl, 2), 16)
+                    Dim r_rchndl_i As Integer = If(Trim(converted_rchndl) = "", 0, Convert.ToInt32(Right(converted_rchndl, 2), 16))
 
-                    If (i_same_year_month Or IsSameShuhoken(strPidnum, Val("&H" + strRCHndl_org.Substring(0, 2)), Val("&H" + converted_rchndl.Substring(2, 2)))) _
+                    If (i_same_year_month OrElse (Trim(converted_rchndl) <> "" AndAlso IsSameShuhoken(strPidnum, Val("&H" + strRCHndl_org.Substring(0, 2)), Val("&H" + converted_rchndl.Substring(2, 2))))) _
                         AndAlso ((Not i_same_year_month And GetYoushiShurui(i_rchndl_org) = GetYoushiShurui(r_rchndl_i) And i_rchndl_org Mod 2 = r_rchndl_i Mod 2) _
                             Or (i_same_year_month And (Trim(converted_rchndl) = "" Or Trim(converted_rchndl) = "0x0000"))) Then
 
@@ -382,8 +382,8 @@ createHenreiRecordSet_EXIT:
                     If (byKigen09 = 0 Or dtby_haisi09 <= simonth_9) Then
                         Return tmpByoumei
                     End If
-                    by_rtn = bymaste_obj.MoveNext()
                 End If
+                by_rtn = bymaste_obj.MoveNext()
             Next
         End If
 
