@@ -98,7 +98,7 @@ Module WriteDetailRecord_WOMDB
                 If sbrows.Length = 0 Then
 
                     If Not ImportFromDB.bNoMsg Then
-                        If MsgBox(VB.Trim(sbRowView.Item("yomi")) & "(患者番号=" & sbRowView.Item("kanja") & ")の電算データが " & MsDBName & " に存在しないためこの患者の電算レセプトを出力できません。" & vbCrLf & "YCのサポートスタッフまで連絡してください。" & vbCrLf & "お急ぎの場合には月末計算プログラムで、この患者の診療月 = " & GetNenTsukiStr(sbRowView.Item("SIMONTH")) & " 用紙番号=" & sbRowView.Item("paperid") & "のデータを再度計算していただくことでこの問題を回避できる可能性があります。" & "この患者をスキップして残りの処理を続けますか？", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
+                        If MsgBox(If(include_YOMI <> 0, VB.Trim(sbRowView.Item("yomi")), "") & "(患者番号=" & sbRowView.Item("kanja") & ")の電算データが " & MsDBName & " に存在しないためこの患者の電算レセプトを出力できません。" & vbCrLf & "YCのサポートスタッフまで連絡してください。" & vbCrLf & "お急ぎの場合には月末計算プログラムで、この患者の診療月 = " & GetNenTsukiStr(sbRowView.Item("SIMONTH")) & " 用紙番号=" & sbRowView.Item("paperid") & "のデータを再度計算していただくことでこの問題を回避できる可能性があります。" & "この患者をスキップして残りの処理を続けますか？", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
                             GoTo LABEL_CLOSE_DB
                         End If
                     End If
@@ -206,7 +206,7 @@ Module WriteDetailRecord_WOMDB
                                     Call WriteToCsv(line)
                                 Catch ex As System.IO.IOException
                                     MessageBox.Show(ex.Message & "処理を中断します")
-                                    Exit Function
+                                    GoTo LABEL_CLOSE_DB
                                 End Try
 
                                 line = ""
@@ -231,7 +231,7 @@ Module WriteDetailRecord_WOMDB
                                     Call WriteToCsv(line)
                                 Catch ex As System.IO.IOException
                                     MessageBox.Show(ex.Message & "処理を中断します")
-                                    Exit Function
+                                    GoTo LABEL_CLOSE_DB
                                 End Try
 
                                 i = CommaInstr(4, line)
@@ -274,7 +274,7 @@ Continue_For_WOMDB:
                                     Call WriteToCsv(srcRecsSorted.Item(null_myRowIDX).Item("rec").ToString)
                                 Catch ex As System.IO.IOException
                                     MessageBox.Show(ex.Message & "処理を中断します")
-                                    Exit Function
+                                    GoTo LABEL_CLOSE_DB
                                 End Try
                             Next
                         End If
@@ -365,7 +365,7 @@ LABEL_CLOSE_DB:
                 If kakuteiFind Then
                     Call hdtbl.Movetop
 
-                    flagi = True
+                    flagi = False
                     For i = 1 To idxSelectR
                         work = hdtbl.getfields
                         laterrcehndl_str = GetM16FldValue(work, "RC_HNDL")
