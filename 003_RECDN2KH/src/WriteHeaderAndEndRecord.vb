@@ -178,8 +178,8 @@ Module WriteHeaderAndEndRecord
             CsvWriter.WriteToCsv(s_np)
         Catch exioe As System.IO.IOException
             MessageBox.Show(exioe.Message + "処理を中断します")
-            ' On a write failure the function returns Nothing and the caller is not told.
-            Exit Function
+            ' On a write failure the IOException itself is returned.
+            Return exioe
         End Try
 
     End Function
@@ -231,6 +231,9 @@ Module WriteHeaderAndEndRecord
                 End While
                 ' Stored line breaks are stripped so that the template stays on one CSV line.
                 readstr = readstr.Replace(Chr(13), "").Replace(Chr(10), "")
+                If readstr = "" Then
+                    Exit Function
+                End If
 
                 '文字列分割
                 Dim orgStr() As String = readstr.Split(",")
@@ -290,7 +293,7 @@ Module WriteHeaderAndEndRecord
             End Try
         End Using
 
-        ' An empty list is returned on success, and Nothing after a write failure.
+        ' An empty list is returned on success, and Nothing after a write failure or with no template row.
         Return rtn
 
     End Function
@@ -337,6 +340,9 @@ Module WriteHeaderAndEndRecord
                     Exit While
                 End While
                 readstr = readstr.Replace(Chr(13), "").Replace(Chr(10), "")
+                If readstr = "" Then
+                    Exit Function
+                End If
 
                 '文字列分割
                 Dim orgStr() As String = readstr.Split(",")
@@ -484,7 +490,7 @@ Module WriteHeaderAndEndRecord
             CsvWriter.WriteToCsv(s_np)
         Catch exioe As System.IO.IOException
             MessageBox.Show(exioe.Message + "処理を中断します")
-            Exit Function
+            Return exioe
         End Try
 
     End Function
