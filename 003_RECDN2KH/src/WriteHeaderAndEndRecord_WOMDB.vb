@@ -98,8 +98,9 @@ Module WriteHeaderAndEndRecord_WOMDB
         Try
             CsvWriter.WriteToCsv(CrlfOut)
         Catch ex As IO.IOException
-            ' No exception is returned here, so the caller cannot tell that the write failed.
+            ' The exception goes back to the caller; a successful write returns Nothing.
             MessageBox.Show(ex.Message + "処理を中断します")
+            Return ex
         End Try
 
     End Function
