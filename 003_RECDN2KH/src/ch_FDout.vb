@@ -35,6 +35,7 @@ Public Class ch_FDout
         Dim msters, mastert, masterb, masterty As String
         Dim mastertk, mastertc, mastertt, mastero As String
         Dim mastertz As String
+        Dim iFile1 As Integer
 
         'ダブルクリックかどうかを調べる
         If (flag_ch_FDout_Clicked = 1) Then
@@ -137,7 +138,6 @@ Public Class ch_FDout
                 ' RecednChecker.xmlが存在しない
             Else
                 On Error GoTo RecednCheckerERR
-                Dim iFile1 As Integer
                 iFile1 = FreeFile()
                 FileOpen(iFile1, xmlfile, OpenMode.Input)
 
@@ -193,6 +193,7 @@ Public Class ch_FDout
             End If
 
 RecednCheckerERR:
+            If iFile1 <> 0 Then FileClose(iFile1)
             MsgBox("RecednChecker.xmlの読み込みに失敗しました。")
             GoTo RecednCheckerEND
 
