@@ -102,7 +102,7 @@ Public Class ch_receUKE_rule_inputform
     Private Sub SetRecordSelector()
         'connect
 
-        Using Cnct As New System.Data.OleDb.OleDbConnection
+        Dim Cnct As New System.Data.OleDb.OleDbConnection
             Dim Comm As New System.Data.OleDb.OleDbCommand
             Dim CnctString As String
             Dim Adp As New System.Data.OleDb.OleDbDataAdapter
@@ -131,11 +131,18 @@ Public Class ch_receUKE_rule_inputform
             End If
 
             'append where
+            Dim OrderPos As Integer = SelectSentence.ToLower().IndexOf(" order by ")
+            Dim OrderPart As String = ""
+            If OrderPos <> -1 And FilterString <> "" Then
+                OrderPart = SelectSentence.Substring(OrderPos)
+                SelectSentence = SelectSentence.Substring(0, OrderPos)
+            End If
             If SelectSentence.ToLower().IndexOf(" where ") <> -1 And FilterString <> "" Then
                 SelectSentence = SelectSentence & " and " & FilterString
             ElseIf FilterString <> "" Then
                 SelectSentence = SelectSentence & " Where " & FilterString
             End If
+            SelectSentence = SelectSentence & OrderPart
 
             'append sort sentence.
             If SelectSentence.ToLower().IndexOf(" order by ") <> -1 And OrderByString <> "" Then
@@ -170,7 +177,6 @@ Public Class ch_receUKE_rule_inputform
             Me.RecordSelector1.DataAdapter = Adp
             Me.RecordSelector1.AllowDBEdit = True
             Me.RecordSelector1.AllowNew = True
-        End Using
     End Sub
 
 
