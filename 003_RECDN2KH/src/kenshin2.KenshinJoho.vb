@@ -337,19 +337,27 @@ Partial Module kenshin2
                                             For Each mrsTest As DataRow In kensakekkaTable.Rows
                                                 If IsGroupRecord(mrsTest, .Item("一連検査グループ識別")) Then
                                                     eNode = CreateNode(outNode, "entryRelationship")
-                                                    ' This reader is opened once per group head and only
-                                                    ' moves forward, so each member is found only if its
-                                                    ' XMLhc08tab row comes after the previous member's
-                                                    ' match.
+                                                    ' The reader is reopened for each member, so every
+                                                    ' search starts from the first XMLhc08tab row. A
+                                                    ' member with no matching row gets no typeCode and
+                                                    ' no observation.
+                                                    reader.Close()
+                                                    reader = dbCommand.ExecuteReader
+                                                    Dim flag As Boolean = False
                                                     While reader.Read
                                                         If reader.Item("項目コード１５桁") = GetJLAC10codeFromKusuridbf(mrsTest("data0")) Then
+                                                            flag = True
                                                             Exit While
                                                         End If
                                                     End While
-                                                    SetNodeAttribute(eNode, "typeCode", reader.Item("一連検査グループ関係コード"))
-                                                    AddObservation(eNode, mrsTest, kanjanum, SIMONTH, reader)
+                                                    If flag Then
+                                                        SetNodeAttribute(eNode, "typeCode", reader.Item("一連検査グループ関係コード"))
+                                                        AddObservation(eNode, mrsTest, kanjanum, SIMONTH, reader)
+                                                    End If
                                                 End If
                                             Next
+                                            reader.Close()
+                                            dbCommand.Dispose()
 
                                         End If
 
@@ -430,9 +438,8 @@ Partial Module kenshin2
                 '第一段階：必須項目が存在するかを、一件ずつ検査
                 CheckHissuKensa(kanjanum, SIMONTH)
 
-                ' The reader is opened once for the whole loop and never reopened, so each row's
-                ' search resumes after the previous match in XMLhc08tab. Once one search reads to
-                ' the end, every later row in this loop is reported as not found.
+                ' The reader is reopened before each row's search, so every search starts from the
+                ' first record of XMLhc08tab.
                 reader = recdn2kh.OpenRecordSet(kenshinTableName)
 
                 '第二段階：実体の作成。検診データにあり、かつ記録すべき項目を、一件ずつ検査
@@ -454,6 +461,8 @@ Partial Module kenshin2
 
                         '項目コードの検索
                         recordFound = False
+                        reader.Close()
+                        reader = recdn2kh.OpenRecordSet(kenshinTableName)
                         While reader.Read
                             If reader.Item("項目コード１５桁") = jlac10code Then
                                 recordFound = True
@@ -528,7 +537,11 @@ Partial Module kenshin2
                                                 eNode = CreateNode(outNode, "entryRelationship")
                                                 ' A member with no matching XMLhc08tab row still
                                                 ' gets an entryRelationship node, but with no
-                                                ' typeCode and no observation.
+                                                ' typeCode and no observation. The reader is
+                                                ' reopened for each member, so every search
+                                                ' starts from the first XMLhc08tab row.
+                                                rreader.Close()
+                                                rreader = dbCommand.ExecuteReader
                                                 Dim flag As Boolean = False
                                                 While rreader.Read
                                                     If rreader.Item("項目コード１５桁") = GetJLAC10codeFromKusuridbf(mrsTest("data0")) Then
@@ -542,6 +555,8 @@ Partial Module kenshin2
                                                 End If
                                             End If
                                         Next
+                                        rreader.Close()
+                                        dbCommand.Dispose()
 
                                     End If
                                 End If

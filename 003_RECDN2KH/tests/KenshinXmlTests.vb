@@ -303,6 +303,23 @@ Public Class KenshinXmlTests
     End Sub
 
     <Fact>
+    Public Sub CheckupScreenWritesAdditionalItemsWhateverTheOrderOfTheResults()
+        ' 体重 before 身長, both entered as additional items (<L>19089</L>); XMLhc08tab lists 身長 first
+        Dim results As String(,) = {{"010002", "52.0", "<L>19089</L>体重"}, {"010001", "158.5", "<L>19089</L>身長"},
+                                    {"010003", "異常なし", "医師の診断"}, {"010004", "鈴木一郎", "医師の氏名"}}
+        MakeIntermediate("kenshin.dbf", Patient(1001, 135, "6132013", "山田　花子", New Dictionary(Of String, String) From {{"17", "7000"}, {"18", "1000"}}, results))
+
+        Using user As New User(Typed()), screen As New KenshinFDOutMonths
+            Run(screen)
+            Assert.Contains("書き込みが無事終了しました。", user.Messages)
+        End Using
+
+        Dim data As XmlDocument = Load(Folder("06132013", 1) & "DATA/h" & Kikan & "_" & today & "_0_1_000000.xml")
+        Assert.Equal("52.0", Value(data, "//h:observation[h:code/@code='9N006000000000001']/h:value/@value"))
+        Assert.Equal("158.5", Value(data, "//h:observation[h:code/@code='9N001000000000001']/h:value/@value"))
+    End Sub
+
+    <Fact>
     Public Sub ClaimProgramsCheckupOutputWritesTheClaimMonthsFolderAndZipAndShowsTheReport()
         ' 002 (GetuGamen) calls Recdn.OutputKenshin with the claim month (R2.5, in the table as 50205) and its output folder
         MakeIntermediate("kenshin.dbf", Patient(1001, 135, "6132013", "山田　花子", New Dictionary(Of String, String) From {{"17", "7000"}, {"18", "1000"}}, Checkup("158.5", "52.0"), "50205"))
