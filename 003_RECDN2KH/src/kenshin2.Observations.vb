@@ -73,9 +73,10 @@ Partial Module kenshin2
 
                     '対象行を探す
                     bFound = False
-                    ' The reader is opened once before the loop and only moves forward, never
-                    ' rewound. Each search starts just after the master row matched for an earlier
-                    ' result.
+                    ' The reader only moves forward, so it is opened afresh for each result row
+                    ' and each search starts at the first master row.
+                    reader.Close()
+                    reader = rec.OpenRecordSet(kenshinTableName)
                     While reader.Read
                         If reader("項目コード１５桁") = stdItemcode Then
                             bFound = True
@@ -154,9 +155,10 @@ Partial Module kenshin2
                                     If IsGroupRecord(grouprecord, reader("一連検査グループ識別")) Then
                                         DataNode = kenshin_xml.CreateNode(ObservationNode, "entryRelationship")
 
-                                        ' rs is a fresh reader for each group, but all members of
-                                        ' the group share it. Each member's search starts after
-                                        ' the previous member's master row.
+                                        ' rs is reopened for each member, so each member's search
+                                        ' starts at the first master row.
+                                        rs.Close()
+                                        rs = cmd.ExecuteReader()
                                         While rs.Read
                                             If rs("項目コード１５桁") = kenshin_util.GetJLAC10codeFromKusuridbf(grouprecord("data0")) Then
                                                 Exit While
@@ -167,6 +169,7 @@ Partial Module kenshin2
                                         AddObservation(DataNode, grouprecord, kanjanum, SIMONTH, rs)
                                     End If
                                 Next
+                                rs.Close()
                             End If
                         End If
                     End If
@@ -417,11 +420,11 @@ loop_Next_kekka:
         ' ensures value has a following sibling.
         kensaNode = kensaNode.NextSibling
 
-        ' Val of an unset bound is 0, and a result that is not numeric also reads as 0.
-        If kensa_value < Val(low_value) Then
+        ' Val of an unset bound is 0 and a non-numeric result reads as 0, so neither is compared.
+        If IsNumeric(kensaRow(KENSAKEKKA_FIELD)) AndAlso low_value <> "" AndAlso kensa_value < Val(low_value) Then
             codeNode = kenshin_xml.CreateNodeBefore(kensaNode, "interpretationCode")
             kenshin_xml.SetNodeAttribute(codeNode, "code", "L")
-        ElseIf Val(hight_value) < kensa_value Then
+        ElseIf IsNumeric(kensaRow(KENSAKEKKA_FIELD)) AndAlso hight_value <> "" AndAlso Val(hight_value) < kensa_value Then
             codeNode = kenshin_xml.CreateNodeBefore(kensaNode, "interpretationCode")
             kenshin_xml.SetNodeAttribute(codeNode, "code", "H")
         End If
