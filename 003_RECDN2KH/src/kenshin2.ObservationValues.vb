@@ -33,6 +33,7 @@ Partial Module kenshin2
         ' One connection is opened on every call, even for types that run no query, and it is
         ' closed at the end.
         Dim cnADO As New OleDb.OleDbConnection(ConnStr)
+        Try
         cnADO.Open()
         Select Case xmlDataType
             '   データ型：PQ(タイプ＆単位つき数値)
@@ -80,9 +81,9 @@ Partial Module kenshin2
                         SetNodeAttribute(cxmlValue, "value", FormatKensaKekka(strKensaKekka, strMaxLength))
                         If VB.Len(unitCode) <> 0 Then SetNodeAttribute(cxmlValue, "unit", unitCode)
                     End If
-                    rsItemBasicInfo.Close()
-                    cmdADO.Dispose()
                 End If
+                rsItemBasicInfo.Close()
+                cmdADO.Dispose()
 
                 ' The check runs on the formatted string, even when an H or L code replaced the
                 ' value. Any character other than a digit or period logs one error record, so a
@@ -151,8 +152,10 @@ Partial Module kenshin2
                 End If
         End Select
 
-        cnADO.Close()
-        cnADO.Dispose()
+        Finally
+            cnADO.Close()
+            cnADO.Dispose()
+        End Try
     End Sub
 
     'DB ver.
