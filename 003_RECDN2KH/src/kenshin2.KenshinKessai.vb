@@ -90,7 +90,7 @@ Partial Module kenshin2
         Dim kensakekkaTable As DataTable
         Dim itakuryoDataTable As DataTable
         ' Unlike the results table, this is filtered by patient only and not by month.
-        itakuryoDataTable = MakeTableFromTyukanDataTable("KANJA = " & kanjanum & "AND RECORD = 'KI'")
+        itakuryoDataTable = MakeTableFromTyukanDataTable("KANJA = " & kanjanum & " AND RECORD = 'KI'")
         kensakekkaTable = MakeKensakekkaTable(kanjanum, SIMONTH)
 
         'Collectionキーが存在しない場合は-1をセットする
@@ -387,7 +387,7 @@ Partial Module kenshin2
         Dim detailedRecord As DataRow
         ' With several matching KI rows, the first one in NUM order gives the price. No match
         ' gives "0".
-        Dim tyukanItakuryoSelectstr As String = "KANJA = " & kanjanum & "AND RECORD = 'KI' AND DATA0 = '" & id3ncode & "'"
+        Dim tyukanItakuryoSelectstr As String = "KANJA = " & kanjanum & " AND RECORD = 'KI' AND DATA0 = '" & id3ncode & "'"
         Dim tyukanItakuryoTable As DataTable = MakeTableFromTyukanDataTable(tyukanItakuryoSelectstr)
         GetItakuryo = "0"
         If Not tyukanItakuryoTable.Rows.Count = 0 Then
