@@ -78,12 +78,15 @@ Partial Module kenshin2
                 If JLAC10Code = "1020000001" Or JLAC10Code = "1020000002" Then
 
                     ' Single quotes are doubled so the values stay inside the SQL string literals.
+                    If Not koumokuRecord Is Nothing Then koumokuRecord.Close()
+                    If Not shidoutableRecord Is Nothing Then shidoutableRecord.Close()
                     koumokuRecord = DB.OpenQuery("SELECT * FROM XMLCodeValue WHERE XML用項目コード = '" & Replace(JLAC10Code, "'", "''") & "' AND code = '" & Replace(todokedeKoumokuName, "'", "''") & "'")
                     shidoutableRecord = DB.OpenQuery("SELECT * FROM XMLhg08tab WHERE XML用項目コード = '" & Replace(JLAC10Code, "'", "''") & "'")
                     ' A result value not listed for this item is reported so the chart can be
                     ' checked.
                     If koumokuRecord.HasRows = False Then
                         kenshin_PrintErrorRecord("検査項目「" & row.Item(NAME_FIELD) & "」の検査結果「" & row.Item(KENSAKEKKA_FIELD) & "」は特定保健指導の項目ではありません。", "カルテを見直してください。", kanjanum, SIMONTH)
+                        Continue For
                     Else
                         koumokuRecord.Read()
                         shidouKoumokuName = koumokuRecord("text")
@@ -221,6 +224,7 @@ Partial Module kenshin2
                     kenshin_PrintErrorRecord("異常なid3ncode : " & todokedeKoumokuCode, "", kanjanum, SIMONTH)
                 End If
 
+                If Not shidoutableRecord Is Nothing Then shidoutableRecord.Close()
                 shidoutableRecord = DB.OpenQuery("SELECT * FROM XMLhg08tab WHERE XML用項目コード = '" & Replace(JLAC10Code, "'", "''") & "'")
                 ' Codes with no XMLhg08tab row are not totals items and are skipped.
                 If shidoutableRecord.HasRows = False Then
@@ -309,6 +313,7 @@ Partial Module kenshin2
                     kenshin_PrintErrorRecord("異常なid3ncode : " & todokedeKoumokuCode, "", kanjanum, SIMONTH)
                 End If
 
+                If Not shidoutableRecord Is Nothing Then shidoutableRecord.Close()
                 shidoutableRecord = DB.OpenQuery("SELECT * FROM XMLhg08tab WHERE XML用項目コード = '" & Replace(JLAC10Code, "'", "''") & "'")
                 If shidoutableRecord.HasRows = False Then
                     Continue For
