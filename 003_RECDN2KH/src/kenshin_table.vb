@@ -168,6 +168,10 @@ Module kenshin_table
                                     wstrw = Trim(CutString(strw, ","))
                                     wstrw = Trim(TrimChar(wstrw, ","))
                                     drNew.Item(strFld) = wstrw
+                                Case Else
+                                    wstrw = Trim(CutString(strw, ","))
+                                    wstrw = Trim(TrimChar(wstrw, ","))
+                                    drNew.Item(strFld) = wstrw
                             End Select
                         Loop
 
@@ -214,8 +218,8 @@ Module kenshin_table
             Dim item2 As String
             Dim cnt2 As Integer
 
-            rs.MoveFirst()
-            rs.MoveFirst()
+            If Not rs.EOF Then rs.MoveFirst()
+            If Not rs.EOF Then rs.MoveFirst()
             ' Merges KK rows that share data0 into one row. The text is the first row's Data1,
             ' then Data1, Data2, Data3 and EXTRA of each following row with that data0. For
             ' example, "ab" followed by "c", "d", "", "" gives "abcd". Only consecutive rows are
@@ -608,6 +612,7 @@ ErrExit:
             ByVal strTblName As String, _
             ByVal lMonthCount As Integer, _
             ByVal semonthTaisho As Integer) As Boolean
+        On Error GoTo ErrExit
         Dim i As Integer
         Dim strw, fldName, fldType As String
         Dim wlen, w As Integer
@@ -675,6 +680,10 @@ ErrExit:
                                     fldVal = Trim(CutString(strw, ","))
                                     fldVal = Trim(TrimChar(fldVal, ","))
                                     drNew.Item(fldName) = fldVal
+                                Case Else
+                                    fldVal = Trim(CutString(strw, ","))
+                                    fldVal = Trim(TrimChar(fldVal, ","))
+                                    drNew.Item(fldName) = fldVal
                             End Select
                             ' With semonthTaisho 0 every row is kept. Otherwise a row of another
                             ' month is still parsed in full but not added.
@@ -711,6 +720,11 @@ ErrExit:
         End Using
 
         Import = True
+        Exit Function
+
+ErrExit:
+        Err.Clear()
+        Import = False
     End Function
 
     ''' <summary>
@@ -932,7 +946,7 @@ ErrExit:
                     dc.ColumnName = fldType
                 Case "N" '数値型
                     dc = New System.Data.DataColumn
-                    dc.DataType = System.Type.GetType("System.Int32")
+                    dc.DataType = System.Type.GetType("System.Double")
                     dc.ColumnName = fldType
                 Case "I" '数値型
                     dc = New System.Data.DataColumn
