@@ -24,7 +24,7 @@ Module kenshin_util
             ' returns 0.
             Do While dt <> 0
                 .Movetop()
-                For cnt1 = 0 To dt
+                For cnt1 = 0 To dt - 1
                     '取り出し
                     idncode = .getfields
                     ' Records whose first character is "*" are skipped.
@@ -67,9 +67,7 @@ Module kenshin_util
 
         jlac10codeFound = False
         Do While dr1.Read()
-            ' This is a linear scan where the first match wins. The reader is left on the matching
-            ' row, so the dr1 field reads below depend on no further Read or Close happening
-            ' before them.
+            ' This is a linear scan where the first match wins.
             If dr1("項目コード１５桁") = jlac10code Then
                 jlac10codeFound = True
                 Exit Do
@@ -78,13 +76,15 @@ Module kenshin_util
         If jlac10codeFound = True Then
             id3ncode = MakeId3Ncode(rec)
             updateSQL = "UPDATE XMLhc08tab SET " _
-            & dr1("id3ncode") _
-            & " = " & id3ncode
-            updateSQL = SQLstr _
-            & " WHERE " & dr1("項目コード１５桁") _
-            & " = " & jlac10code
+            & "[id3ncode]" _
+            & " = ?"
+            updateSQL = updateSQL _
+            & " WHERE " & "[項目コード１５桁]" _
+            & " = ?"
             cmd2 = cn.CreateCommand
-            cmd2.CommandText = SQLstr
+            cmd2.CommandText = updateSQL
+            cmd2.Parameters.AddWithValue("@id3ncode", id3ncode)
+            cmd2.Parameters.AddWithValue("@jlac10code", jlac10code)
             sqlcount = cmd2.ExecuteNonQuery()
             rv = True
         Else
