@@ -72,10 +72,25 @@ Module kenshin_zip
 
         FileCount = NameSpacefolder.Items.count
         NameSpacefolder.CopyHere(shellframe.Namespace(ReturnGetAbsolutePathName))
-        ' CopyHere returns before the copy completes, so wait a fixed 5 seconds and then pump
-        ' messages.
-        Sleep(5000)
-        Call System.Windows.Forms.Application.DoEvents()
+        ' CopyHere returns before the copy completes, so wait until the item appears in the zip
+        ' and the file can be opened for writing, pumping messages meanwhile.
+        Do While NameSpacefolder.Items.count <= FileCount
+            Sleep(100)
+            Call System.Windows.Forms.Application.DoEvents()
+        Loop
+        On Error Resume Next
+        Do
+            Err.Clear()
+            ZipFile = fs.OpenTextFile(ZipFileName, 8)
+            If Err.Number = 0 Then
+                ZipFile.Close()
+                ZipFile = Nothing
+                Exit Do
+            End If
+            Sleep(100)
+            Call System.Windows.Forms.Application.DoEvents()
+        Loop
+        On Error GoTo 0
         MakeKenshinZipArchive = 0
     End Function
 
