@@ -166,9 +166,9 @@ Module MakeRecordSet
                                     targetsimonth = String.Format("5{0:D2}{1:D2}", targetdata.ShinryoYear - 2018, targetdata.ShintyoMonth)
                                 Else
                                     If targetdata.ShintyoMonth >= 10 Then
-                                        targetsimonth = 4 & (targetdata.ShinryoYear - 1988).ToString & targetdata.ShintyoMonth.ToString
+                                        targetsimonth = 4 & (targetdata.ShinryoYear - 1988).ToString("00") & targetdata.ShintyoMonth.ToString
                                     Else
-                                        targetsimonth = 4 & (targetdata.ShinryoYear - 1988).ToString & "0" & targetdata.ShintyoMonth.ToString
+                                        targetsimonth = 4 & (targetdata.ShinryoYear - 1988).ToString("00") & "0" & targetdata.ShintyoMonth.ToString
                                     End If
                                 End If
 
