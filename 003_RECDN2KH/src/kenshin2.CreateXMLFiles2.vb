@@ -245,8 +245,8 @@ Func_Exit:
 
         ' KANJA and SIMONTH go into the filter unquoted, so they are compared as numbers; RECORD
         ' is quoted.
-        Dim criteria As String = "KANJA = " & kanjanum & "AND SIMONTH = " & _
-                                  SIMONTH & "AND RECORD = '" & key & "'"
+        Dim criteria As String = "KANJA = " & kanjanum & " AND SIMONTH = " & _
+                                  SIMONTH & " AND RECORD = '" & key & "'"
         Dim dr() As DataRow = dt.Select(criteria)
 
         Dim nLoop As Integer = dr.Length
