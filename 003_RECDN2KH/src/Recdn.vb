@@ -573,11 +573,11 @@ end_of_function:
             ImportFromDB.MakeKhhdKhmsPastDbfArray(shinryoYYMMStr, pastKhhdDbf, pastKhmsDbf)
             '過去dbfを取得,ないときは要素数1の配列がセットされる
 
-            Dim pastDdhd As String = KhhdName(shinryoYear, seikyuMonthMinus1, 0, False)
+            Dim pastKhhd As String = KhhdName(shinryoYear, seikyuMonthMinus1, 0, False)
             If Not pastKhhdDbf Is Nothing And pastKhhdDbf.Length > 0 Then
-                If (pastKhhdDbf(0) = pastDdhd) And ImportFromDB.ExistKhhdDbf() Then
+                If (pastKhhdDbf(0) = pastKhhd) And ImportFromDB.ExistKhhdDbf() Then
                     '両方存在するとき
-                    Dim ans As DialogResult = MessageBox.Show("khhd.dbfと" + pastDdhd + ".dbfが両方存在しています。" &
+                    Dim ans As DialogResult = MessageBox.Show("khhd.dbfと" + pastKhhd + ".dbfが両方存在しています。" &
                     vbCrLf & "GetuGamenを使用するので、khhd????.dbfを削除する場合は「はい」を、" &
                     "GetuSB.exeを使用するので、khhd.dbfを削除する場合は「いいえ」を、" &
                     "いずれも削除しない場合は「キャンセル」を選択してください。", "質問", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
@@ -601,7 +601,7 @@ end_of_function:
                     Integrate = 1
                     If ImportFromDB.IsKhhdM16() Then
                     End If
-                ElseIf Not ImportFromDB.ExistKhhdDbf() And pastKhhdDbf.Length > 0 And (pastKhhdDbf(0) = pastDdhd) Then
+                ElseIf Not ImportFromDB.ExistKhhdDbf() And pastKhhdDbf.Length > 0 And (pastKhhdDbf(0) = pastKhhd) Then
                     'khhdがなく、過去khhdが計算対象の場合
                     Integrate = 0
                 End If
