@@ -303,9 +303,7 @@ Partial Module WriteDetailRecord
                     If bNoMsg = 0 Then
                         Dim strMsg As String
                         Dim iRET As Integer
-                        Dim strYomi As String = ""
-                        If yomiCount > 0 Then strYomi = Trim(dr("yomi"))
-                        strMsg = strYomi & "(患者番号=" & dr("kanja") & ")の電算データが " & _
+                        strMsg = If(yomiCount > 0, Trim(dr("yomi")), "") & "(患者番号=" & dr("kanja") & ")の電算データが " & _
                                     MsDBName & " に存在しないためこの患者の電算レセプトを出力できません。" & vbNewLine & _
                                     "YCのサポートスタッフまで連絡してください。" & vbNewLine & _
                                     "お急ぎの場合には月末計算プログラムで、この患者の診療月 = " & _
