@@ -93,7 +93,7 @@ namespace Scripting
         public TextStream CreateTextFile(string FileName, bool Overwrite = true, bool Unicode = false) =>
             new TextStream(new FileStream(Local(FileName), Overwrite ? FileMode.Create : FileMode.CreateNew, FileAccess.Write));
 
-        /// <summary>IOMode 8 (ForAppending) with Create True, as the caller opens it.</summary>
+        /// <summary>IOMode 8 (ForAppending), as the callers open it: with Create True a missing file is made, without it the file must exist.</summary>
         public TextStream OpenTextFile(string FileName, int IOMode = 1, bool Create = false, int Format = 0) =>
             new TextStream(new FileStream(Local(FileName), Create ? FileMode.Append : FileMode.Open, FileAccess.Write));
     }
