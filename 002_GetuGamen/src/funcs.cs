@@ -1690,7 +1690,7 @@ namespace GetuGamen
                     DB_STATUS dbS2 = CheckDBStatus(tableName);
                     if (basename != "kghdr" && dbS2 != DB_STATUS.NOT_EXIST_TABLE)
                     {
-                        if (!bViewDbase3Msg && DrsIni.Settings.ReceDN_format_dbase3 == 1 && DrsIni.Settings.YAKKYOKU != 1)
+                        if (!bViewDbase3Msg && DrsIni.Settings.ReceDN_format_dbase3 == 1 && DrsIni.Settings.YAKKYOKU != 1 && dbS2 != DB_STATUS.IS_DBASE3)
                         {
                             string msg = string.Format("drs.iniの[getu]セクションにrecedn_format_dbase3=1が設定されていますが、{0}.dbfがM16形式になっています。月末計算プログラムが正しく動作しないおそれがあります。\ndrs.ini設定をrecedn_format_dbase3=0に変更してインデックスを再作成するか、{0}を削除してください。", tableName);
                             MessageBox.Show(msg);

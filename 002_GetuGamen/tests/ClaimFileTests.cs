@@ -228,6 +228,17 @@ namespace GetuGamen.Tests
         }
 
         [Fact]
+        public void ADatedTableOfTheMonthInDbase3LayoutBringsNoM16Warning()
+        {
+            // drs.ini asks for dBASE III (recedn_format_dbase3, 1 when absent); the table of 2026/10 is so
+            Table("khhd2610.dbf", "KANJA N 8,PAPERID N 3,HOHDL N 3,SIMONTH N 5,SEMONTH N 5,KIKAN N 1", "khhd2610.ndx", "KANJA PAPERID HOHDL SIMONTH");
+            UCYoushiList fdmo = Open(0);
+            Click(fdmo, "btnShiwake");
+
+            Assert.Empty(Messages);
+        }
+
+        [Fact]
         public void ErrorCheckListsTheFileOfTheFolderWrittenToAndChecksIt()
         {
             UCYoushiList fdmo = Open(0);
