@@ -588,10 +588,10 @@ Module CsvWriter
         slen = ch_YClen(TODATE, i)
         If TODATE <> "" And slen > 40 Then
             result = MakeErrorLogTbl(TODATE, "", 10)
-            startpos = InStr(str, TODATE)
-            ' Keeps the record up to 20 characters from where TODATE first occurs in it and drops
-            ' everything after, including any later fields.
-            gt = Left(str, startpos + 19)
+            startpos = CommaInstr(9, str)
+            endpos = CommaInstr(10, str) - 1
+            ' Only this field is cut to its first 20 characters; the fields after it are kept.
+            gt = Left(str, startpos) & Left(TODATE, 20) & Right(str, Len(str) - endpos)
         Else
             gt = str
 

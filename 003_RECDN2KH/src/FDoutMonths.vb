@@ -129,13 +129,13 @@ Public Class FDoutMonths
     '           リストに追加ボタンクリック
     '----------------------------------------------------------------
     Private Sub btnAddMonth_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddMonth.Click
-        ' The text is converted to a number for these comparisons; only 1 to 12 pass.
-        If Kmonth.Text < 1 Or 12 < Kmonth.Text Then
+        ' Only 1 to 12 pass; Val reads an empty or non-numeric box as 0.
+        If Val(Kmonth.Text) < 1 Or 12 < Val(Kmonth.Text) Then
             MsgBox("計算月が" & Kmonth.Text & "になっています。" & Chr(13) & "計算月には、1～12のいずれかを入力してください。")
             Exit Sub
         End If
 
-        If Smonth.Text < 1 Or 12 < Smonth.Text Then
+        If Val(Smonth.Text) < 1 Or 12 < Val(Smonth.Text) Then
             MsgBox("請求月が" & Smonth.Text & "になっています。" & Chr(13) & "請求月には、1～12のいずれかを入力してください。")
             Exit Sub
         End If

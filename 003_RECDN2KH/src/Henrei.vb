@@ -1160,7 +1160,8 @@ ReadHRHDDBFErr1:
                 For j = 1 To selcon1
                     rec = mstbl.GetFields
                     tmpstr = GetM16FldValue(rec, "HRMONTH")
-                    If tmpstr = henreiYYYYMM.ToString Then
+                    If tmpstr = henreiYYYYMM.ToString Or _
+                        tmpstr = Flag1yyyymm.ToString Then
                         mstbl.RemoveFromDB()
                         mstbl.MoveNext()
                     Else

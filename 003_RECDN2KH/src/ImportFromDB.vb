@@ -1144,6 +1144,7 @@ ErrReturn1:
                         flag = True
                         Exit For
                     End If
+                    PanTb.MoveNext()
                 Next
                 If (flag) Then khhdList.Add(dbName.Substring(0, 8))
                 pantbValue = PanTb.CloseDB()

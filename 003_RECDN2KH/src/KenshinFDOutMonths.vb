@@ -60,8 +60,9 @@ Public Class KenshinFDOutMonths
         objCm = objConnect.CreateCommand
         objCm.CommandText = sql
         objDr = objCm.ExecuteReader
-        ' Every registered calculation/billing month is removed before the run starts.
-        If objDr.HasRows Then
+        ' The registered calculation/billing months are removed before the run starts, unless
+        ' MakeMonthsList reads them below (Integrate_ReceDN other than 1).
+        If objDr.HasRows And DRSGetProfileInt("drs.ini", "getu", "Integrate_ReceDN", 1) = 1 Then
             Dim strDel As String
 
             strDel = "DELETE * FROM SIMONTHandSEMONTH"
@@ -337,13 +338,12 @@ error_catch:
     End Function
 
     Private Sub btnAddMonth_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddMonth.Click
-        ' Both month boxes must hold numeric text, since CDbl raises an error on anything else.
-        ' Only 1 to 12 is accepted.
-        If CDbl(Kmonth.Text) < 1 Or 12 < CDbl(Kmonth.Text) Then
+        ' Only 1 to 12 is accepted; Val reads an empty or non-numeric box as 0.
+        If Val(Kmonth.Text) < 1 Or 12 < Val(Kmonth.Text) Then
             MsgBox("計算月が" & Kmonth.Text & "になっています。" & Chr(13) & "計算月には、1～12のいずれかを入力してください。")
             Exit Sub
         End If
-        If CDbl(Smonth.Text) < 1 Or 12 < CDbl(Smonth.Text) Then
+        If Val(Smonth.Text) < 1 Or 12 < Val(Smonth.Text) Then
             MsgBox("請求月が" & Smonth.Text & "になっています。" & Chr(13) & "請求月には、1～12のいずれかを入力してください。")
             Exit Sub
         End If

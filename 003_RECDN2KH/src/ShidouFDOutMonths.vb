@@ -141,13 +141,13 @@ Datasource_err:
     Private Sub btnAddMonth_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddMonth.Click
         Dim m1, m2 As String
 
-        ' The text is converted to a number for the comparison, and only 1 to 12 is accepted.
-        If Kmonth.Text < 1 Or 12 < Kmonth.Text Then
+        ' Only 1 to 12 is accepted; Val reads an empty or non-numeric box as 0.
+        If Val(Kmonth.Text) < 1 Or 12 < Val(Kmonth.Text) Then
             MsgBox("計算月が" & Kmonth.Text & "になっています。" & _
                      vbCr & "計算月には、1～12のいずれかを入力してください。")
             Exit Sub
         End If
-        If Smonth.Text < 1 Or 12 < Smonth.Text Then
+        If Val(Smonth.Text) < 1 Or 12 < Val(Smonth.Text) Then
             MsgBox("請求月が" & Smonth.Text & "になっています。" & _
                      vbCr & "請求月には、1～12のいずれかを入力してください。")
             Exit Sub

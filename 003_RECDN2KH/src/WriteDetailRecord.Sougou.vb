@@ -152,9 +152,8 @@ Partial Module WriteDetailRecord
                             GoTo errExit
                         End Try
 
-                        reader.Close()
-
                     End If
+                    reader.Close()
 
                 End If
 

@@ -153,10 +153,10 @@ Partial Module WriteDetailRecord
                     Dim hoKey As String
                     If rs_mult.HasRows Then
                         If UseHenrei Then
-                            kanjaStr = rs_mult("kanja")
-                            yobi = rs_mult("SIMONTH")
-                            hoKey = Henrei.HexIndex(Val(rs_mult("hohdl")), 2) _
-                                    & Henrei.HexIndex(Val(rs_mult("paperid")), 2)
+                            kanjaStr = rs_hdr("kanja")
+                            yobi = rs_hdr("SIMONTH")
+                            hoKey = Henrei.HexIndex(Val(rs_hdr("hohdl")), 2) _
+                                    & Henrei.HexIndex(Val(rs_hdr("paperid")), 2)
 
                         End If
                         ' Cleared for each patient so one patient's return-claim data is not

@@ -223,8 +223,8 @@ Func_Normally_Exit:
 
         ' 正常終了なのでデータ件数を返す
         Call UninitPantbForKusuridbf()
-        ' Because ix is reset at the start of each pass, this is the count from pass 2.
-        ret = ix
+        ' hokenjaix counts the persons written in both passes.
+        ret = hokenjaix
 
 Func_Exit:
         If ret = -1 Then Call UninitPantbForKusuridbf()

@@ -29,7 +29,7 @@ Public Class kenshinMessage
         End If
         Dim FSO
         FSO = CreateObject("Scripting.FileSystemObject")
-        ' Built here but only shown on GotFocus, which sets the label text.
+        ' Built here and shown in the label; GotFocus sets it again.
         Msg = "zipファイル作成機能が利用できません。WindowsXP上で実行してください。" & vbCrLf & vbCrLf & _
             "手動でアーカイブファイルを作成する場合は" & vbCrLf & "(1)ｄｒｓフォルダの下の「" & FSO.GetFileName(OpenArgs) & _
             "」というフォルダをアーカイブしてください。" & vbCrLf & _

@@ -77,6 +77,42 @@ Public Class FDoutTests
     End Sub
 
     <Fact>
+    Public Sub ClaimMonthScreenCutsALongMaterialNameAndKeepsTheFieldsAfterIt()
+        Dim p = Taro()
+        p.Lines.Add("TO,40,1,700590000,1,100,1,,,特定保険医療材料試験用名称ＡＢＣＤＥＦＧＨＩＪＫＬ" & Blank(37) & ",1")
+        WriteClaims("", 50606, 50605, 1, {p})
+        WriteSeisan(50606, 50605, {p})
+
+        Click(menu, "GoFDoutForm_Tsuki")
+        Dim screen As FDoutSeikyuMonth = Opened(Of FDoutSeikyuMonth)()
+        Pick(screen)
+        Click(screen, "FDout")
+
+        Assert.Equal("TO,40,1,700590000,1,100,1,,,特定保険医療材料試験用名称ＡＢＣＤＥＦＧ" & Blank(37) & ",1",
+                     ReadUke(Path.Combine(Win3, "A:", "RECEIPTC.UKE")).Single(Function(l) l.StartsWith("TO")))
+    End Sub
+
+    <Fact>
+    Public Sub ClaimMonthScreenReadsAPastMonthsTableWhoseFirstClaimWasRemoved()
+        WriteClaims("", 50606, 50605, 1, {})
+        WriteClaims("2404", 50606, 50604, 1, {Taro(), Hanako()})
+        WriteSeisan(50606, 50604, {Hanako()})
+        Dim hd As New PantbObject
+        hd.OpenDB(Path.Combine(Win3, "khhd2404.dbf"), "")
+        hd.Select(1)
+        hd.MoveTop()
+        hd.RemoveFromDB()
+        hd.CloseDB()
+
+        Click(menu, "GoFDoutForm_Tsuki")
+        Dim screen As FDoutSeikyuMonth = Opened(Of FDoutSeikyuMonth)()
+        Pick(screen)
+        Click(screen, "FDout")
+
+        Assert.Equal({"試験　花子"}, ReNames(Path.Combine(Win3, "A:", "RECEIPTC.UKE")))
+    End Sub
+
+    <Fact>
     Public Sub TheOldDriveLetterScreenAsksForTheDrive()
         SetDrsIni("UseReceOldUI", 1)
         WriteClaims("", 50606, 50605, 1, {Taro()})
@@ -142,8 +178,12 @@ Public Class FDoutTests
         ' SHINRYOKA only in khms: the headers get their department from their claim lines (WriteSougou_Old)
         WriteClaims("2405", 50606, 50605, 1, {p1, p2}, True, headerToo:=False)
         WriteSeisan(50606, 50605, {p1, p2})
+        ' with returned claims on (ReceOnlineHenrei, read when the menu opens): none are stored
+        SetDrsIni("ReceOnlineHenrei", 1)
+        Dim henreiMenu As New FDmenu
+        henreiMenu.Show()
 
-        Click(menu, "GoFDoutForm")
+        Click(henreiMenu, "GoFDoutForm")
         Dim screen As FDoutMonths = Opened(Of FDoutMonths)()
         Pick(screen)
         Find(Of TextBox)(screen, "Kyear").Text = "2024"

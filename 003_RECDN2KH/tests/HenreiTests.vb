@@ -107,6 +107,29 @@ Public Class HenreiTests
     End Sub
 
     <Fact>
+    Public Sub DeletingAClaimOfAWesternReturnMonthRemovesItsReasonLinesToo()
+        WriteReturnedFile("RECEIPTC.HEN", yamada)
+        System.IO.File.WriteAllText(Path.Combine(Win3, "RECEIPTC.HEN"), System.IO.File.ReadAllText(Path.Combine(Win3, "RECEIPTC.HEN"), sjis).Replace("HI,1,50812,", "HI,1,202612,"), sjis)
+        Dim rec As New Recdn
+        rec.ImportHENFile("/drs/win3/RECEIPTC.HEN")
+
+        rec.DeleteHenreiData(rec.ReadHenreiDbf(), {0})
+
+        Dim ms As New PantbObject
+        ms.OpenDB(Path.Combine(Win3, "hrms.dbf"), "")
+        Dim count As Integer = ms.Select(1)
+        Dim live As New List(Of String)
+        ms.MoveTop()
+        For i As Integer = 1 To count
+            If Not ms.GetFields().StartsWith("*") Then live.Add(ms.GetFields())
+            ms.MoveNext()
+        Next
+        ms.CloseDB()
+        Assert.Empty(live)
+        Assert.Empty(rec.ReadHenreiDbf().Rows)
+    End Sub
+
+    <Fact>
     Public Sub ImportAfterTheIndexWasLostKeepsTheClaimsReadBefore()
         WriteReturnedFile("RECEIPTC.HEN", yamada)
         Dim rec As New Recdn

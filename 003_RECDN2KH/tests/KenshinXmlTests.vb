@@ -320,6 +320,20 @@ Public Class KenshinXmlTests
     End Sub
 
     <Fact>
+    Public Sub MonthScreensAnswerAnEmptyMonthWithTheRangeMessage()
+        For Each screen As Form In New Form() {New KenshinFDOutMonths, New ShidouFDOutMonths, New FDoutMonths}
+            Using user As New User(Typed())
+                screen.Show()
+                screen.Controls.Find("Kmonth", True)(0).Text = ""
+                CType(screen.Controls.Find("btnAddMonth", True)(0), Button).PerformClick()
+                Application.DoEvents()
+                Assert.Equal({"計算月がになっています。" & vbCr & "計算月には、1～12のいずれかを入力してください。"}, user.Messages)
+            End Using
+            screen.Dispose()
+        Next
+    End Sub
+
+    <Fact>
     Public Sub ClaimProgramsCheckupOutputWritesTheClaimMonthsFolderAndZipAndShowsTheReport()
         ' 002 (GetuGamen) calls Recdn.OutputKenshin with the claim month (R2.5, in the table as 50205) and its output folder
         MakeIntermediate("kenshin.dbf", Patient(1001, 135, "6132013", "山田　花子", New Dictionary(Of String, String) From {{"17", "7000"}, {"18", "1000"}}, Checkup("158.5", "52.0"), "50205"))
