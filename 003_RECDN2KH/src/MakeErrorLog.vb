@@ -73,12 +73,13 @@ Module MakeErrorLog
     End Function
 
     ''' <summary>
-    ''' Both status labels get the failure text in black. rv is never assigned, so this returns 0.
+    ''' Both status labels, of the open forms where they are open, get the failure text in black.
+    ''' rv is never assigned, so this returns 0.
     ''' </summary>
     Function Atoshimatsu() As Integer
         Dim rv As Integer
-        Dim fd As New FileDisk
-        Dim fdmon As New FDoutMonths
+        Dim fd As FileDisk = If(Application.OpenForms("FileDisk"), New FileDisk)
+        Dim fdmon As FDoutMonths = If(Application.OpenForms("FDoutMonths"), New FDoutMonths)
         fd.label_status.ForeColor = System.Drawing.Color.Black
         fd.label_status.Text = "CSVファイル出力に失敗しました。"
         fdmon.label_status.ForeColor = System.Drawing.Color.Black

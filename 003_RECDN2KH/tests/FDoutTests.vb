@@ -197,6 +197,17 @@ Public Class FDoutTests
         Assert.Equal({"GO,1,560,99", "GO,1,320,99"}, lines.Where(Function(l) l.StartsWith("GO")))
     End Sub
 
+    <Fact>
+    Public Sub MonthsScreenWithNoMonthListedSaysSoAndShowsTheFailure()
+        SetSetting("ReceDn_Output1Disk", 1)
+        Click(menu, "GoFDoutForm")
+        Dim screen As FDoutMonths = Opened(Of FDoutMonths)()
+        Click(screen, "FDout")
+
+        Assert.StartsWith("リストボックスに、計算年月・請求年月を登録してください。", Messages.Single())
+        Assert.Equal("CSVファイル出力に失敗しました。", Find(Of Label)(screen, "label_status").Text)
+    End Sub
+
     ''' <summary>差分請求 on the months screen (計算年月 2024/kmonth, 請求年月 2024/smonth): the batch screen it opens.</summary>
     Private Function OpenBatches(ByVal kmonth As String, ByVal smonth As String) As batchNo
         SetSetting("ReceDn_Output1Disk", 1)
