@@ -141,17 +141,17 @@ Public Class FDoutMonths
         End If
         Dim SeikyuuNengetsu As String
         Dim KeisanNengetsu As String
-        ' Months below 10 get a leading zero, so year 2019 and month 5 give "2019年05月".
+        ' Months below 10 get a leading zero, so year 2019 and month 5 (or 05) give "2019年05月".
         ' MakeMonthsList and Form_Load slice this format by position.
         If Kmonth.Text >= 10 Then
             KeisanNengetsu = Kyear.Text & "年" & Kmonth.Text & "月"
         Else
-            KeisanNengetsu = Kyear.Text & "年0" & Kmonth.Text & "月"
+            KeisanNengetsu = Kyear.Text & "年0" & Val(Kmonth.Text) & "月"
         End If
         If Smonth.Text >= 10 Then
             SeikyuuNengetsu = Syear.Text & "年" & Smonth.Text & "月"
         Else
-            SeikyuuNengetsu = Syear.Text & "年0" & Smonth.Text & "月"
+            SeikyuuNengetsu = Syear.Text & "年0" & Val(Smonth.Text) & "月"
         End If
         '-----------recedn2kh-------------
         Using cnRece As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=\drs\win3\recdn2kh.mdb")
@@ -507,8 +507,8 @@ Public Class FDoutMonths
                 i3 = MakeFukuhon.MakefukuhonFD(Strings.Left(strDriveName, 1), strFileName)
             Else
                 ' In FileSystemObject, DriveType 1 is a removable drive; other drives get no
-                ' duplicate disk.
-                If fso.Drives(strDriveName).DriveType = 1 Then
+                ' duplicate disk. Drives is keyed by the drive of the chosen folder.
+                If fso.Drives(fso.GetDriveName(strDriveName)).DriveType = 1 Then
                     i3 = MakeFukuhon.MakefukuhonFD2(strDriveName, strFileName)
                 Else
                     MsgBox("FDまたはMOドライブでないため、副本作成は行いません。")
@@ -778,12 +778,12 @@ Err_Form_Load:
         If Kmonth.Text >= 10 Then
             KeisanNengetsu = Kyear.Text & "年" & Kmonth.Text & "月"
         Else
-            KeisanNengetsu = Kyear.Text & "年0" & Kmonth.Text & "月"
+            KeisanNengetsu = Kyear.Text & "年0" & Val(Kmonth.Text) & "月"
         End If
         If Smonth.Text >= 10 Then
             SeikyuuNengetsu = Syear.Text & "年" & Smonth.Text & "月"
         Else
-            SeikyuuNengetsu = Syear.Text & "年0" & Smonth.Text & "月"
+            SeikyuuNengetsu = Syear.Text & "年0" & Val(Smonth.Text) & "月"
         End If
         ' The next form opens with "計算年月-請求年月-khhd name", e.g. "2019年05月-2019年06月-khhd1905". This
         ' form is closed first.

@@ -2125,6 +2125,9 @@ ErrReturn1:
         Dim dataRow As System.Data.DataRow
         Dim strPaperId As String
         Dim lonVal As Long
+        ' A failure (such as a later month's field that the table lacks) returns False, and the
+        ' caller releases the files and sets flag_Chudan.
+        On Error GoTo ErrReturn1
 
         intDbase3 = DRSGetProfileInt("drs.ini", "getu", "ReceDN_format_dbase3", 1)
 
@@ -2276,6 +2279,13 @@ NextDbRecord:
                 Return True
             End Using
         End Using
+
+ErrReturn1:
+        If bNoMsg = False Then
+            MsgBox(strTblName + "テーブルへの読み込み中にエラーが発生しました。処理を中断します。" + vbCrLf + vbCrLf + "エラー内容：" + Err.Description)
+        End If
+        Err.Clear()
+        Return False
 
     End Function 'Import
 

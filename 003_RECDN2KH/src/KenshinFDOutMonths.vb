@@ -352,17 +352,17 @@ error_catch:
         Dim keisanStr As String
 
         ' Months below 10 get a leading zero so the stored text has the fixed positions
-        ' MakeMonthsList reads. For example, year "2008" and month "4" give "2008年04月".
+        ' MakeMonthsList reads. For example, year "2008" and month "4" (or "04") give "2008年04月".
         If (CDbl(Kmonth.Text) >= 10) Then
             keisanStr = Kyear.Text & "年" & Kmonth.Text & "月"
         Else
-            keisanStr = Kyear.Text & "年0" & Kmonth.Text & "月"
+            keisanStr = Kyear.Text & "年0" & Val(Kmonth.Text) & "月"
         End If
 
         If (CDbl(Smonth.Text) >= 10) Then
             syoukyuStr = Syear.Text & "年" & Smonth.Text & "月"
         Else
-            syoukyuStr = Syear.Text & "年0" & Smonth.Text & "月"
+            syoukyuStr = Syear.Text & "年0" & Val(Smonth.Text) & "月"
         End If
 
         Using mgr As New OleDbRecdn2kh("\drs\win3\recdn2kh.mdb")
@@ -472,6 +472,8 @@ error_catch:
         ' The command builder supplies the DELETE command for the row marked above. When nothing
         ' is selected, no row is changed and nothing is written.
         dataAdapter.Update(dataSet, "SIMONTHandSEMONTH")
+        ' 一覧も表の中身に合わせる（リストに追加と同じ）
+        lstMonths.DataSource = DBItemListCreate("QrySIMONTHandSEMONTH", New Integer() {86, 96, 37})
 
     End Sub
 

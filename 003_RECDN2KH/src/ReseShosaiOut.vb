@@ -133,6 +133,9 @@ Public Class ReseShosaiOut
         cm.CommandText = strSelect
         'データリーダーを取得する
         Dim dr As OleDbDataReader = cm.ExecuteReader()
+        ' Each SI, IY and TO line opens its own reader on cm, and a command allows only one open
+        ' reader, so this one is closed first.
+        dr.Close()
         Dim moji As String
         Dim ku_ncode As Integer
         Dim tuuti_tanni As String

@@ -160,19 +160,19 @@ Datasource_err:
         Dim sqlstr2 As String
         Dim ins_cmd As OleDb.OleDbCommand
 
-        ' Single-digit months get a leading zero, e.g. 2020 and 5 give "2020年05月". MakeMonthsList
-        ' reads this string by fixed positions.
+        ' Single-digit months get a leading zero, e.g. 2020 and 5 (or 05) give "2020年05月".
+        ' MakeMonthsList reads this string by fixed positions.
         If Kmonth.Text >= 10 Then
             m2 = Kyear.Text & "年" & Kmonth.Text & "月"
         Else
-            m2 = Kyear.Text & "年" & "0" & Kmonth.Text & "月"
+            m2 = Kyear.Text & "年" & "0" & Val(Kmonth.Text) & "月"
 
         End If
 
         If Smonth.Text >= 10 Then
             m1 = Syear.Text & "年" & Smonth.Text & "月"
         Else
-            m1 = Syear.Text & "年" & "0" & Smonth.Text & "月"
+            m1 = Syear.Text & "年" & "0" & Val(Smonth.Text) & "月"
         End If
 
         sel_con = New OleDb.OleDbConnection _
@@ -264,6 +264,8 @@ Datasource_err:
         ' The CommandBuilder supplies the DELETE statement that Update needs to write back the
         ' rows marked as deleted.
         adp.Update(ds, "SIMONTHandSEMONTH")
+        ' 一覧も表の中身に合わせる（リストに追加と同じ）
+        lstMonths.DataSource = CommonAccessClass.DBItemListCreate("QrySIMONTHandSEMONTH", New Integer() {124, 96})
 
     End Sub
 

@@ -217,7 +217,9 @@ Partial Module WriteDetailRecord
                     ' Counts every record of the month, whichever patient it belongs to.
                     retCount = retCount + 1
                     s = ch_ErrorCheckUtil.ch_YCsplit(getlines, 1)
-                    If s.IndexOf(CStr(pidnum)) <> -1 Then
+                    ' The patient number is the field's value, its last word ("NAME TYPE SIZE value"),
+                    ' compared whole.
+                    If Val(TrimChar(Mid(s, InStrRev(s, " ") + 1), """")) = pidnum Then
                         fDetail_Match = True
                         If Microsoft.VisualBasic.Left(str, 2) = "HO" Then
                             half_tksTekyo = ch_ErrorCheckUtil.ch_YCsplit(getlines, 10)
@@ -232,9 +234,10 @@ Partial Module WriteDetailRecord
                             Dim ss As Integer = s.IndexOf("""")
                             Dim ln As Integer = TEKYO.Length
                             ' Requires field 10 to hold a double quote followed by at least eight
-                            ' more characters; otherwise Substring throws.
+                            ' more characters; otherwise Substring throws. A TEKYO longer than
+                            ' those nine characters keeps all nine.
                             mayhalf_tksTekyo = s.Substring(ss, 9)
-                            mayhalf_tksTekyo = mayhalf_tksTekyo.Substring(mayhalf_tksTekyo.Length - ln, ln)
+                            mayhalf_tksTekyo = mayhalf_tksTekyo.Substring(mayhalf_tksTekyo.Length - Math.Min(ln, 9))
 
                         End If
                     End If

@@ -226,6 +226,7 @@ ErrorHandler:
                             If ret = 0 Then
                                 dr.Item("title") = strBATCH_NO
                             Else
+                                btc.Movetop()
                                 dr.Item("title") = Henrei.GetM16FldValue(btc.getfields, "BATCH_NAME")
                             End If
                         Else

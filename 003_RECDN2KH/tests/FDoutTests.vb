@@ -208,6 +208,27 @@ Public Class FDoutTests
         Assert.Equal("CSVファイル出力に失敗しました。", Find(Of Label)(screen, "label_status").Text)
     End Sub
 
+    <Fact>
+    Public Sub MonthsScreenStopsWithAMessageWhenALaterMonthsTableHasAFieldTheFirstLacks()
+        SetSetting("ReceDn_Output1Disk", 1)
+        ' 2024/04's tables were made with the 総合病院 field SHINRYOKA, 2024/05's (read first, the newest) without it
+        WriteClaims("2404", 50606, 50604, 1, {Taro()}, True)
+        WriteClaims("2405", 50606, 50605, 1, {Hanako()})
+        Click(menu, "GoFDoutForm")
+        Dim screen As FDoutMonths = Opened(Of FDoutMonths)()
+        Pick(screen)
+        For Each month As String In {"4", "5"}
+            Find(Of TextBox)(screen, "Kyear").Text = "2024"
+            Find(Of TextBox)(screen, "Kmonth").Text = month
+            Click(screen, "btnAddMonth")
+        Next
+        Click(screen, "FDout")
+
+        Assert.StartsWith("khhd2405テーブルへの読み込み中にエラーが発生しました。処理を中断します。", Messages.Single())
+        Assert.Equal("CSVファイル出力に失敗しました。", Find(Of Label)(screen, "label_status").Text)
+        Assert.False(File.Exists(Path.Combine(Win3, "A:", "RECEIPTC.UKE")))
+    End Sub
+
     ''' <summary>差分請求 on the months screen (計算年月 2024/kmonth, 請求年月 2024/smonth): the batch screen it opens.</summary>
     Private Function OpenBatches(ByVal kmonth As String, ByVal smonth As String) As batchNo
         SetSetting("ReceDn_Output1Disk", 1)

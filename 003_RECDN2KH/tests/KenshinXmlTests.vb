@@ -334,6 +334,30 @@ Public Class KenshinXmlTests
     End Sub
 
     <Fact>
+    Public Sub MonthScreensListAMonthTypedWithALeadingZeroAndDropADeletedOne()
+        For Each screen As Form In New Form() {New KenshinFDOutMonths, New ShidouFDOutMonths, New FDoutMonths}
+            Using user As New User(Typed())
+                screen.Show()
+                Dim list As ListBox = CType(screen.Controls.Find("lstMonths", True)(0), ListBox)
+                screen.Controls.Find("Syear", True)(0).Text = "2020"
+                screen.Controls.Find("Smonth", True)(0).Text = "06"
+                For Each month As String In {"04", "05"}
+                    screen.Controls.Find("Kyear", True)(0).Text = "2020"
+                    screen.Controls.Find("Kmonth", True)(0).Text = month
+                    CType(screen.Controls.Find("btnAddMonth", True)(0), Button).PerformClick()
+                Next
+                Assert.Equal({"2020年04月", "2020年05月"}, list.Items.Cast(Of ItemListData).Select(Function(i) CStr(i.ListData1)))
+                Assert.Equal("2020年06月", CStr(list.Items.Cast(Of ItemListData).First().ListData2))
+                list.SelectedIndex = 0
+                CType(screen.Controls.Find("btnDeleteMonth", True)(0), Button).PerformClick()
+                Assert.Equal({"2020年05月"}, list.Items.Cast(Of ItemListData).Select(Function(i) CStr(i.ListData1)))
+                Assert.Empty(user.Messages)
+            End Using
+            screen.Dispose()
+        Next
+    End Sub
+
+    <Fact>
     Public Sub ClaimProgramsCheckupOutputWritesTheClaimMonthsFolderAndZipAndShowsTheReport()
         ' 002 (GetuGamen) calls Recdn.OutputKenshin with the claim month (R2.5, in the table as 50205) and its output folder
         MakeIntermediate("kenshin.dbf", Patient(1001, 135, "6132013", "山田　花子", New Dictionary(Of String, String) From {{"17", "7000"}, {"18", "1000"}}, Checkup("158.5", "52.0"), "50205"))
